@@ -1,0 +1,59 @@
+Partial Class FrmQN1
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents GroupBox1 As System.Windows.Forms.GroupBox
+    Friend WithEvents RMoney As System.Windows.Forms.TextBox
+    Friend WithEvents SNumRec As System.Windows.Forms.TextBox
+    Friend WithEvents NumB As System.Windows.Forms.TextBox
+    Friend WithEvents Label5 As System.Windows.Forms.Label
+    Friend WithEvents Label4 As System.Windows.Forms.Label
+    Friend WithEvents Label2 As System.Windows.Forms.Label
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents Label6 As System.Windows.Forms.Label
+    Friend WithEvents CmdExit As System.Windows.Forms.Button
+    Friend WithEvents CmdSave As System.Windows.Forms.Button
+    Friend WithEvents CmdNew As System.Windows.Forms.Button
+    Friend WithEvents SDate As System.Windows.Forms.DateTimePicker
+    Friend WithEvents SMoney As System.Windows.Forms.ComboBox
+    Friend WithEvents SP As System.Windows.Forms.CheckBox
+    Friend WithEvents SolM As System.Windows.Forms.TextBox
+    Friend WithEvents DG As System.Windows.Forms.DataGridView
+    Friend WithEvents Text1 As System.Windows.Forms.TextBox
+    Friend WithEvents ACombo1 As System.Windows.Forms.ComboBox
+    Friend WithEvents CmdInsert As System.Windows.Forms.Button
+    Friend WithEvents CmdCopy As System.Windows.Forms.Button
+    Friend WithEvents CmdCut As System.Windows.Forms.Button
+    Friend WithEvents CmdPast As System.Windows.Forms.Button
+    Friend WithEvents CmdDel As System.Windows.Forms.Button
+    Friend WithEvents CmdFind As System.Windows.Forms.Button
+    Friend WithEvents CmdXls As System.Windows.Forms.Button
+    Friend WithEvents Maden As System.Windows.Forms.TextBox
+    Friend WithEvents Daen As System.Windows.Forms.TextBox
+    Friend WithEvents Betwen As System.Windows.Forms.TextBox
+    Friend WithEvents GroupBox3 As System.Windows.Forms.GroupBox
+    Friend WithEvents Note As System.Windows.Forms.ComboBox
+    Friend WithEvents Label24 As System.Windows.Forms.Label
+    Friend WithEvents CmdPrint As System.Windows.Forms.Button
+    Friend WithEvents CmdMaster As System.Windows.Forms.Button
+    Friend WithEvents CmdRef As System.Windows.Forms.Button
+    Friend WithEvents ToolTip1 As System.Windows.Forms.ToolTip
+    Friend WithEvents TDate As System.Windows.Forms.DateTimePicker
+    Friend WithEvents PopMnu As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents EditAC As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator12 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents MoveAC As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents Audit As System.Windows.Forms.CheckBox
+    Friend WithEvents CmdXls1 As System.Windows.Forms.Button
+    Friend WithEvents CmdFields As System.Windows.Forms.Button
+    Friend WithEvents DGMaden As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents DGDaen As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents DGCode As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents DGName As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents SGNote As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents DGMoney As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents DGSolM As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents DGRMoney As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents DGDate As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents Column1 As System.Windows.Forms.DataGridViewTextBoxColumn
+
+End Class

@@ -1,0 +1,50 @@
+Partial Class FrmBN3
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents GroupBox1 As System.Windows.Forms.GroupBox
+    Friend WithEvents Label5 As System.Windows.Forms.Label
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents Label6 As System.Windows.Forms.Label
+    Friend WithEvents CmdExit As System.Windows.Forms.Button
+    Friend WithEvents CmdSave As System.Windows.Forms.Button
+    Friend WithEvents CmdNew As System.Windows.Forms.Button
+    Friend WithEvents SDate As System.Windows.Forms.DateTimePicker
+    Friend WithEvents GroupBox3 As System.Windows.Forms.GroupBox
+    Friend WithEvents CmdPrint As System.Windows.Forms.Button
+    Friend WithEvents ToolTip1 As System.Windows.Forms.ToolTip
+    Friend WithEvents SNumRec As System.Windows.Forms.TextBox
+    Friend WithEvents Label3 As System.Windows.Forms.Label
+    Friend WithEvents NumErs As System.Windows.Forms.ComboBox
+    Friend WithEvents City As System.Windows.Forms.ComboBox
+    Friend WithEvents GroupBox2 As System.Windows.Forms.GroupBox
+    Friend WithEvents Label15 As System.Windows.Forms.Label
+    Friend WithEvents Label14 As System.Windows.Forms.Label
+    Friend WithEvents Label13 As System.Windows.Forms.Label
+    Friend WithEvents Label11 As System.Windows.Forms.Label
+    Friend WithEvents FNameA As System.Windows.Forms.TextBox
+    Friend WithEvents FAddrE As System.Windows.Forms.TextBox
+    Friend WithEvents FAddrA As System.Windows.Forms.TextBox
+    Friend WithEvents FPhone As System.Windows.Forms.TextBox
+    Friend WithEvents TPhone As System.Windows.Forms.TextBox
+    Friend WithEvents TAddrA As System.Windows.Forms.TextBox
+    Friend WithEvents TNameE As System.Windows.Forms.TextBox
+    Friend WithEvents TNameA As System.Windows.Forms.TextBox
+    Friend WithEvents NumTard As System.Windows.Forms.TextBox
+    Friend WithEvents Label2 As System.Windows.Forms.Label
+    Friend WithEvents Label8 As System.Windows.Forms.Label
+    Friend WithEvents Code2 As System.Windows.Forms.RadioButton
+    Friend WithEvents Code1 As System.Windows.Forms.RadioButton
+    Friend WithEvents GroupBox5 As System.Windows.Forms.GroupBox
+    Friend WithEvents GroupBox4 As System.Windows.Forms.GroupBox
+    Friend WithEvents Sum03 As System.Windows.Forms.TextBox
+    Friend WithEvents Label9 As System.Windows.Forms.Label
+    Friend WithEvents Money1 As System.Windows.Forms.ComboBox
+    Friend WithEvents Label20 As System.Windows.Forms.Label
+    Friend WithEvents SolM1 As System.Windows.Forms.TextBox
+    Friend WithEvents RMoney1 As System.Windows.Forms.TextBox
+    Friend WithEvents Label21 As System.Windows.Forms.Label
+    Friend WithEvents Text03 As System.Windows.Forms.CheckBox
+    Friend WithEvents Text02 As System.Windows.Forms.CheckBox
+    Friend WithEvents Sum01 As System.Windows.Forms.TextBox
+    Friend WithEvents Label23 As System.Windows.Forms.Label
+End Class

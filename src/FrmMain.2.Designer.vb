@@ -1,0 +1,62 @@
+Partial Class FrmMain
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents ToolStripSeparator5 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolQ2 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripSeparator4 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolB1 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolQ3 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolQ1 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolS2 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripSeparator10 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripMenuItem9 As System.Windows.Forms.ToolStripSeparator
+    Public WithEvents SP7 As System.Windows.Forms.ToolStripStatusLabel
+    Public WithEvents Bar1 As System.Windows.Forms.ToolStripProgressBar
+    Friend WithEvents MenuA2 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem17 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripSeparator11 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents MenuC6 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem22 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents MenuQ4 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolB3 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents AnalogClock1 As Analog.AnalogClock
+    Friend WithEvents Panel1 As System.Windows.Forms.Panel
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents Timer2 As System.Windows.Forms.Timer
+    Friend WithEvents FileListBox1 As Microsoft.VisualBasic.Compatibility.VB6.FileListBox
+    Friend WithEvents ToolA1 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripSeparator3 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolS1 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolB4 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripMenuItem6 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents MenuA51 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem8 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents MenuA52 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MenuA53 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MenuA4 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem19 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripMenuItem20 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents SaleMenu As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents SectionMenu As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MenuS2 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MenuI1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MenuS1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem12 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripMenuItem2 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents MenuQ5 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator6 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents MenuF7 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem27 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents MenuI2 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem7 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents MenuI3 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem10 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents MenuB5 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MenuC7 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem13 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripMenuItem11 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents MenuS3 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem15 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents MenuS4 As System.Windows.Forms.ToolStripMenuItem
+
+End Class
