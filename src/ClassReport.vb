@@ -5,7 +5,7 @@ Imports CrystalDecisions.CrystalReports.Engine
 Imports CrystalDecisions.Shared
 
 Public Class ClassReport
-    Public Shared Sub Print_Crystal(ByVal DataSet1 As DataSet, ByVal SType As Byte, ByVal Ok As Boolean)
+    Public Shared Sub Print_Crystal(ByVal DataSet1 As DataSet, ByVal SType As Byte, Optional ByVal Ok As Boolean = False)
         Try
             Dim FrmRep As New FrmRep(SType)
             ' Cancelling the report choice returns before any database write.

@@ -1,4 +1,3 @@
-Imports ADODB.DataTypeEnum
 
 Public Class FrmAN4
     Dim Ok As Boolean

@@ -343,7 +343,7 @@ Partial Public Class FrmMain
     Private Sub FrmMain_SizeChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.SizeChanged
         ' The background is read from back.jpg beside the executable on every resize, so that file
         ' must exist there.
-        Me.BackgroundImage = Image.FromFile(Application.StartupPath & "\back.jpg")
+        Me.BackgroundImage = Image.FromFile(Application.StartupPath & "/back.jpg")
     End Sub
 
     Private Sub FrmMain_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing

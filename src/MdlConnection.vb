@@ -206,7 +206,7 @@ Module MdlConnection
         End Try
     End Sub
 
-    Public Sub GeneralConnection(ByVal GStr As String, ByVal Oky As Boolean)
+    Public Sub GeneralConnection(ByVal GStr As String, Optional ByVal Oky As Boolean = False)
 
         GetConnection()
         Try
