@@ -1,0 +1,3 @@
+Public Class FrmBM1
+
+End Class

@@ -1,0 +1,3 @@
+Public Class FrmBM2
+
+End Class

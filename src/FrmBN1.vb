@@ -1,0 +1,3 @@
+Public Class FrmBN1
+
+End Class

@@ -1,0 +1,399 @@
+''' <summary>
+''' Shared data and text helpers called from the forms: writes to the open company database, the
+''' empty row a new record starts from, the grid columns of the List table, the literals the
+''' hand-written SQL takes for bit columns, and amounts in words. DatabaseType True selects
+''' SQL Server (GSQLConnection), False the Access file (AccessConnection).
+''' </summary>
+Module Module1
+
+#Region "Write"
+
+    ''' <summary>
+    ''' SWhere is the whole condition with its keyword, e.g. " Where [Number] = 5". Without it
+    ''' every row of STable is changed (FrmNDoc zeroes all ACC_A balances this way).
+    ''' </summary>
+    Public Sub Data_UpDate(ByVal STable As String, ByVal SSet As String, Optional ByVal SWhere As String = "")
+        Run_Sql("UPDATE [" & STable & "] SET " & SSet & SWhere)
+    End Sub
+
+    ''' <summary>
+    ''' Without SWhere the whole table is emptied (FrmNDoc.vb, new financial year).
+    ''' </summary>
+    Public Sub Data_Delete(ByVal STable As String, Optional ByVal SWhere As String = "")
+        Run_Sql("DELETE FROM [" & STable & "]" & SWhere)
+    End Sub
+
+    ''' <summary>
+    ''' SFields is the bracketed column list and SValues the matching literals, both as the caller
+    ''' wrote them.
+    ''' </summary>
+    Public Sub Data_Insert(ByVal STable As String, ByVal SFields As String, ByVal SValues As String)
+        Run_Sql("INSERT INTO [" & STable & "] (" & SFields & ") Values (" & SValues & ")")
+    End Sub
+
+    ''' <summary>
+    ''' Report\Report.mdb is always an Access file; the caller (ClassReport) opens ReportCon first.
+    ''' </summary>
+    Public Sub Data_Report_UpDate(ByVal STable As String, ByVal SSet As String, ByVal SWhere As String)
+        Try
+            OleCmd.CommandText = "UPDATE [" & STable & "] SET " & SSet & SWhere
+            OleCmd.ExecuteNonQuery()
+        Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.OkOnly, STitle)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Runs one statement on the open company database. A failure is shown and the caller goes
+    ''' on, as its own On Error Resume Next would do.
+    ''' </summary>
+    Private Sub Run_Sql(ByVal S As String)
+        Try
+            If DatabaseType = True Then
+                GSQLCmd = New SqlClient.SqlCommand(S, GSQLConnection)
+                GSQLCmd.ExecuteNonQuery()
+            Else
+                AccessCmd = New OleDb.OleDbCommand(S, AccessConnection)
+                AccessCmd.ExecuteNonQuery()
+            End If
+        Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.OkOnly, STitle)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Adds an empty row to STable and returns its Number (the IDENTITY/AutoNumber key), which the
+    ''' caller then fills with Data_UpDate(..., " Where [Number] = n"). TableNo names the table and
+    ''' picks the bit NOT NULL columns Module3 creates without a default: they get False here or
+    ''' the INSERT is refused. Tables without such columns get one nullable column set to NULL,
+    ''' since Access has no DEFAULT VALUES. Returns 0 if the row could not be added.
+    ''' </summary>
+    Public Function Add_Rec_Empty(ByVal TableNo As Integer, ByVal STable As String) As Integer
+        Dim F As New List(Of String), SValues As String, I As Integer
+        Select Case TableNo
+            Case 2 ' Users
+                F.Add("Net") : F.Add("Code")
+                For I = 1 To 169 : F.Add(Trim(Str(I))) : Next
+            Case 4 ' Constants
+                For I = 0 To 39 : F.Add("Check" & Trim(Str(I))) : Next
+            Case 10 ' ACC_A
+                F.Add("NoName") : F.Add("SP")
+            Case 12 ' ACC_D
+                F.Add("Abeer") : F.Add("SP") : F.Add("Audit") : F.Add("Send")
+            Case 19 ' ACC_B
+                F.Add("NoName")
+        End Select
+        If F.Count = 0 Then
+            ' Items1 (3) has no UserName column; Ship_A/E/G and ACC_W/X/Y/Z have.
+            F.Add(If(TableNo = 3, "Code", "UserName"))
+            SValues = "NULL"
+        Else
+            SValues = String.Join(", ", Enumerable.Repeat(Change_To_String(False), F.Count))
+        End If
+        Dim S As String = "INSERT INTO [" & STable & "] ([" & String.Join("], [", F) & "]) Values (" & SValues & ")"
+        Try
+            If DatabaseType = True Then
+                GSQLCmd = New SqlClient.SqlCommand(S, GSQLConnection)
+                GSQLCmd.ExecuteNonQuery()
+                GSQLCmd.CommandText = "SELECT Max([Number]) FROM [" & STable & "]"
+                Return CInt(GSQLCmd.ExecuteScalar)
+            Else
+                AccessCmd = New OleDb.OleDbCommand(S, AccessConnection)
+                AccessCmd.ExecuteNonQuery()
+                AccessCmd.CommandText = "SELECT Max([Number]) FROM [" & STable & "]"
+                Return CInt(AccessCmd.ExecuteScalar)
+            End If
+        Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.OkOnly, STitle)
+            Return 0
+        End Try
+    End Function
+
+#End Region
+
+#Region "Grid columns (List table)"
+
+    ''' <summary>
+    ''' Appends the List rows of table ListNo, in Serial_Number order, to the four lists (the
+    ''' callers clear them first and may put their own Number column in front), and returns in
+    ''' STable the column list "[f1], [f2], ..." that the callers put after "SELECT [Number], ".
+    ''' Smaden and Sdaen of list 15 (FrmQA5, ACC_D_E) are not columns: they become the same
+    ''' expression FrmFilter compares for them.
+    ''' </summary>
+    Public Sub Read_Records(ByRef STable As String, ByVal Field_List As ListBox, ByVal Caption1_List As ListBox, ByVal Caption2_List As ListBox, ByVal Width_List As ListBox, ByVal ListNo As Integer)
+        Dim DT As New DataTable, SField As String, SCol As String
+        STable = ""
+        Try
+            If DatabaseType = True Then
+                GSQLCmd = New SqlClient.SqlCommand("SELECT * FROM [List] Where [Table_Number] = @Table_Number Order By [Serial_Number]", GSQLConnection)
+                GSQLCmd.Parameters.AddWithValue("@Table_Number", ListNo)
+                GDR = GSQLCmd.ExecuteReader
+                DT.Load(GDR)
+                GDR.Close() : GSQLCmd.Parameters.Clear()
+            Else
+                AccessCmd = New OleDb.OleDbCommand("SELECT * FROM [List] Where [Table_Number] = ? Order By [Serial_Number]", AccessConnection)
+                AccessCmd.Parameters.AddWithValue("?", ListNo)
+                AccessDR = AccessCmd.ExecuteReader
+                DT.Load(AccessDR)
+                AccessDR.Close() : AccessCmd.Parameters.Clear()
+            End If
+        Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.OkOnly, STitle)
+        End Try
+        For Each R As DataRow In DT.Rows
+            SField = R("Field_Name").ToString
+            Field_List.Items.Add(SField)
+            Caption1_List.Items.Add(R("Field_Caption1").ToString)
+            Caption2_List.Items.Add(R("Field_Caption2").ToString)
+            Width_List.Items.Add(CInt(Val(R("Field_Width").ToString)))
+            If ListNo = 15 And (SField = "Smaden" Or SField = "Sdaen") Then
+                SCol = If(SField = "Smaden", "E_Daen", "E_Maden")
+                If DatabaseType = True Then
+                    SCol = "CASE [Code] WHEN 1 THEN " & SCol & " WHEN 2 THEN " & SCol & " ELSE 0 END AS " & SField
+                Else
+                    SCol = "IIf ([Code] = 1 Or [Code] = 2, " & SCol & ", 0) AS " & SField
+                End If
+            Else
+                SCol = "[" & SField & "]"
+            End If
+            STable = If(STable = "", SCol, STable & ", " & SCol)
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' Gives grid column I the header Caption2_List(I) and the width Width_List(I), column I being
+    ''' the I-th field of the SELECT built from Field_List. Width 0 hides the column and width 1
+    ''' lets it fill the rest of the grid, as the forms' own DG_Size read the same lists.
+    ''' </summary>
+    Public Sub Flex_Size_Caption(ByVal DG As DataGridView, ByVal Field_List As ListBox, ByVal Caption2_List As ListBox, ByVal Width_List As ListBox)
+        On Error Resume Next
+        Dim W As Integer
+        For I As Integer = 0 To Math.Min(DG.ColumnCount, Field_List.Items.Count) - 1
+            DG.Columns(I).HeaderText = Caption2_List.Items(I).ToString
+            W = Val(Width_List.Items(I).ToString)
+            DG.Columns(I).Visible = (W <> 0)
+            If W = 1 Then
+                DG.Columns(I).AutoSizeMode = DataGridViewAutoSizeColumnMode.Fill
+            ElseIf W > 1 Then
+                DG.Columns(I).Width = W
+            End If
+        Next
+    End Sub
+
+#End Region
+
+#Region "Literals"
+
+    ''' <summary>
+    ''' A bit value as the hand-written SQL takes it: 'True'/'False' for SQL Server, bare
+    ''' True/False for Access (the same rule FrmFilter and FrmCN2 follow).
+    ''' </summary>
+    Public Function Change_To_String(ByVal B As Boolean) As String
+        If DatabaseType = True Then
+            Return "'" & B & "'"
+        Else
+            Return B.ToString
+        End If
+    End Function
+
+    ''' <summary>
+    ''' A check box kept in a text column: "X" when ticked, "" when not (FrmBN3.2 reads back "X",
+    ''' FrmIA3 filters on [Text02] = '' / &lt;&gt; '').
+    ''' </summary>
+    Public Function Change_To_Char(ByVal B As Boolean) As String
+        Return If(B, "X", "")
+    End Function
+
+#End Region
+
+#Region "Amount in words"
+
+    ''' <summary>
+    ''' An amount in Arabic words from aWords1-6, e.g. "125" gives "مئة وخمسة وعشرون". The callers
+    ''' split off the fraction themselves and pass it scaled (grams, the currency's fraction), so
+    ''' SRound True (every caller) rounds the value to a whole number first, e.g. Val(".345") * 1000;
+    ''' False drops the fraction. Zero gives "".
+    ''' </summary>
+    Public Function NumberToArWord(ByVal SNumber As String, ByVal SRound As Boolean) As String
+        Return Ar_Words(Whole_Number(SNumber, SRound))
+    End Function
+
+    ''' <summary>
+    ''' The same in English from eWords1-6, e.g. "1250" gives "One thousand, Two hundred and Fifty".
+    ''' </summary>
+    Public Function NumberToEnWord(ByVal SNumber As String, ByVal SRound As Boolean) As String
+        Return En_Words(Whole_Number(SNumber, SRound))
+    End Function
+
+    Private Function Whole_Number(ByVal SNumber As String, ByVal SRound As Boolean) As Long
+        Dim N As Double = Math.Abs(Val(SNumber))
+        If SRound = True Then Return CLng(Math.Round(N, MidpointRounding.AwayFromZero)) Else Return CLng(Fix(N))
+    End Function
+
+    Private Function Ar_Words(ByVal N As Long) As String
+        Dim G As Long, S As String = ""
+        If N >= 1000000 Then
+            G = N \ 1000000 : N = N Mod 1000000
+            S = If(G <= 10, aWords6(G - 1), Ar_Words(G) & " مليون")
+        End If
+        If N >= 1000 Then
+            G = N \ 1000 : N = N Mod 1000
+            S = If(S = "", "", S & " و") & If(G <= 10, aWords5(G - 1), Ar_Words(G) & " ألف")
+        End If
+        If N >= 100 Then
+            S = If(S = "", "", S & " و") & aWords4(N \ 100 - 1)
+            N = N Mod 100
+        End If
+        If N > 0 Then
+            If S <> "" Then S = S & " و"
+            If N <= 10 Then
+                S = S & aWords1(N - 1)
+            ElseIf N < 20 Then
+                S = S & aWords2(N - 11)
+            ElseIf N Mod 10 = 0 Then
+                S = S & aWords3(N \ 10 - 1)
+            Else
+                ' Arabic puts the units before the tens: 25 = "خمسة وعشرون".
+                S = S & aWords1(N Mod 10 - 1) & " و" & aWords3(N \ 10 - 1)
+            End If
+        End If
+        Return S
+    End Function
+
+    Private Function En_Words(ByVal N As Long) As String
+        Dim G As Long, S As String = ""
+        If N >= 1000000 Then
+            G = N \ 1000000 : N = N Mod 1000000
+            S = If(G <= 9, eWords6(G - 1), En_Words(G) & " million")
+        End If
+        If N >= 1000 Then
+            G = N \ 1000 : N = N Mod 1000
+            S = If(S = "", "", S & ", ") & If(G <= 10, eWords5(G - 1), En_Words(G) & " thousand")
+        End If
+        If N >= 100 Then
+            S = If(S = "", "", S & ", ") & eWords4(N \ 100 - 1)
+            N = N Mod 100
+        End If
+        If N > 0 Then
+            If S <> "" Then S = S & " and "
+            If N <= 10 Then
+                S = S & eWords1(N - 1)
+            ElseIf N < 20 Then
+                S = S & eWords2(N - 11)
+            Else
+                S = S & eWords3(N \ 10 - 1) & If(N Mod 10 = 0, "", " " & eWords1(N Mod 10 - 1))
+            End If
+        End If
+        Return S
+    End Function
+
+#End Region
+
+End Module
+
+''' <summary>
+''' Add_To_Data is the import counterpart of FrmImp2.Add_To_Temp: it reads the form's own
+''' recordsets on the imported file, so it has to be a member of FrmImp2.
+''' </summary>
+Partial Public Class FrmImp2
+
+    ''' <summary>
+    ''' Copies the current record of the recordset FrmImp2.3 has positioned for STable into the
+    ''' company database. Tables whose row the caller made with Add_Rec_Empty (ACC_A, ACC_B, ACC_W,
+    ''' Ship_A, Ship_E, Items1) are updated at [Number] = Num; the line tables (Ship_B/C/D, Ship_F,
+    ''' ACC_E, Items2/3) get a new row with [Number] = Num. An imported account starts with zero
+    ''' balances, because the caller posts the imported entries to it again with Make_HR. NumInv of
+    ''' Ship_E/Ship_F becomes the consignment just imported (NumInv), which is what the caller looks
+    ''' them up by.
+    ''' </summary>
+    Private Sub Add_To_Data(ByVal Num As Integer, ByVal STable As String)
+        On Error Resume Next
+        Dim Rc As ADODB.Recordset = TDataRc1, SF As String = "", SAdd As String = "", IsNew As Boolean = False
+        Select Case STable
+            Case "ACC_W"
+                SF = "City,RCity,Money,RMoney,SolM,Stage1,Stage2,Stage3,Stage4,Stage5,UserName,LastDate"
+            Case "Items1"
+                SF = "Code,Desc,DescE,Price"
+            Case "Ship_A"
+                SF = "NumRec,Date,Customer,City,NumErs,FNameA,FAddrA,TNameA,TAddrA,FNameE,FAddrE,TNameE,TAddrE,Money,RMoney,SolM,NumTard,KgAll,KgNet,SolAll,Stage1,Stage2,Stage3,Stage4,Stage5," & _
+                    "Text01,Text02,Text03,Text04,Text05,Text06,Text07,Text08,Text09,Text10,Text11,Text12,Text13,Text14," & _
+                    "Txt01,Txt02,Txt03,Txt04,Txt05,Txt06,Txt07,Txt08,Txt09,Txt10,Txt11,Txt12,Txt13,Txt14,Txt15,Txt16,Txt17,Txt18,Txt19," & _
+                    "Note1,Note2,Note3,Note4,Locked,NumCode1,Code1,Name1,NumCode2,Code2,Name2,UserName,LastDate"
+            Case "ACC_A"
+                Rc = TDataRc
+                SF = "Code,Name,CodeR,NameR,Mos,NoName,SNoName,NameKh,Sol,Money,RMoney,Kind,KindR,Date,Note,Nationality,Phone1,Phone2,Phone3,Fax,Identity,EMail,Web," & _
+                    "Addr1,Addr2,Addr3,Addr4,Addr5,Addr6,SP,Select,UserName,LastDate"
+                SAdd = ", [Maden] = 0, [Daen] = 0, [Bak] = 0, [Rased] = 0, [SRased] = ''"
+            Case "ACC_B"
+                Rc = TDataRc
+                SF = "Code,NameA,NameE,CodeR,NameR,NoName,SNoName,Mos,AddrA,AddrE,Phone1,Phone2,Phone3,Note,FileName,UserName,LastDate"
+            Case "Ship_E"
+                Rc = TDataRc2
+                SF = "NumB,NumRec,NumInv,Num_G,Code,Date,City,NumErs,FCode,FNameA,FAddrA,FNameE,FAddrE,FPhone,TCode,TNameA,TAddrA,TNameE,TAddrE,TPhone," & _
+                    "OCode,ONameA,OAddrA,ONameE,OAddrE,OPhone,Money1,RMoney1,SolM1,Money2,RMoney2,SolM2,NumTard,FromTard,ToTard,KgAll,KgS,KgO,SolKg," & _
+                    "Sum01,Sum02,Sum03,Sum04,Sum05,Sum06,Sum07,Sum08,Sum09,Sum10,Text01,Text02,Text03,Text04,Text05,Goods," & _
+                    "NumCode1,Code1,Name1,NumCode2,Code2,Name2,NumCode3,Code3,Name3,Note,Locked,UserName,LastDate"
+            Case "Ship_B"
+                Rc = TDataRc2 : IsNew = True
+                SF = "NumP,Code,DescA,DescE,TypeA,TypeE,NumTrd,Num,SolOne,SolAll,Lines,Gomrok,KgS,KgAll,Quality,SSize"
+            Case "Ship_C"
+                Rc = TDataRc2 : IsNew = True
+                SF = "NumP,Code,DescA,DescE,TypeA,TypeE,NumTrd,Num,SolOne,SolAll,Lines,Gomrok,KgS,KgAll,Notes"
+            Case "Ship_D"
+                Rc = TDataRc2 : IsNew = True
+                SF = "NumP,Code,DescA,DescE,NumTrd,KgAll,Note"
+            Case "Items2"
+                Rc = TDataRc2 : IsNew = True
+                SF = "Num,Code,Item,ItemE,Price,Type"
+            Case "Items3"
+                Rc = TDataRc2 : IsNew = True
+                SF = "Num,City,Price,Type"
+            Case "ACC_E"
+                Rc = TDataRc3 : IsNew = True
+                SF = "Num,Money,RMoney,SolM,NumCode,Code,Name,Maden,Daen,Note,Abeer,Date"
+            Case "Ship_F"
+                Rc = TDataRc3 : IsNew = True
+                SF = "NumP,NumInv,NumErs,NumTrd,FrmTrd,ToTrd,DescA,DescE,TypeA,TypeE,Num,KgOne,S1,S2,S3,KgAll,First,SNum,SKgOne,Quality,SSize,SolOne,SolAll,PType,Num_G,Stock"
+            Case Else
+                Exit Sub
+        End Select
+
+        Dim F() As String = Split(SF, ","), V(UBound(F)) As Object, S As String = "", SV As String = "", P As String
+        For I As Integer = 0 To UBound(F)
+            ' Reset first: with On Error Resume Next a failed read would keep the previous value.
+            V(I) = DBNull.Value
+            V(I) = Rc.Fields(F(I)).Value
+            If F(I) = "NumInv" Then V(I) = NumInv
+            If V(I) Is Nothing Then V(I) = DBNull.Value
+            P = If(DatabaseType, "@P" & I, "?")
+            If IsNew Then
+                S = S & ", [" & F(I) & "]" : SV = SV & ", " & P
+            Else
+                S = S & ", [" & F(I) & "] = " & P
+            End If
+        Next
+        P = If(DatabaseType, "@Number", "?")
+        If IsNew Then
+            S = "INSERT INTO [" & STable & "] ([Number]" & S & ") Values (" & P & SV & ")"
+        Else
+            S = "UPDATE [" & STable & "] SET " & Mid(S, 3) & SAdd & " Where [Number] = " & P
+        End If
+
+        If DatabaseType = True Then
+            GSQLCmd = New SqlClient.SqlCommand(S, GSQLConnection)
+            GSQLCmd.Parameters.AddWithValue("@Number", Num)
+            For I As Integer = 0 To UBound(F) : GSQLCmd.Parameters.AddWithValue("@P" & I, V(I)) : Next
+            GSQLCmd.ExecuteNonQuery()
+            GSQLCmd.Parameters.Clear()
+        Else
+            ' Access binds by position: Number comes first in the INSERT, last in the UPDATE.
+            AccessCmd = New OleDb.OleDbCommand(S, AccessConnection)
+            If IsNew Then AccessCmd.Parameters.AddWithValue("?", Num)
+            For I As Integer = 0 To UBound(F) : AccessCmd.Parameters.AddWithValue("?", V(I)) : Next
+            If Not IsNew Then AccessCmd.Parameters.AddWithValue("?", Num)
+            AccessCmd.ExecuteNonQuery()
+            AccessCmd.Parameters.Clear()
+        End If
+    End Sub
+
+End Class

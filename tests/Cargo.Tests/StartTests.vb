@@ -1,0 +1,18 @@
+' S1: the program's start.
+Public Class StartTests
+    <Fact>
+    Public Sub Start_ReadsSettings_LocksMenus_ShowsReady()
+        TestEnv.Fresh()
+        ' As My.Application's OnCreateMainForm does.
+        Dim f As FrmMain = Cargo.My.MyProject.Forms.FrmMain
+        f.Show()
+        TestEnv.Pump()
+        Assert.False(DatabaseType)
+        Assert.False(f.MenuA1.Enabled)
+        Assert.False(f.MenuF1.Enabled)
+        Assert.True(f.MenuF2.Enabled)
+        Assert.Equal("Ready", f.SP1.Text)
+        Assert.Contains(TestEnv.Boxes, Function(b) b.Contains("دارة الحماية"))
+        f.Hide()
+    End Sub
+End Class
