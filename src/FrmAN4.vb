@@ -203,7 +203,7 @@ Public Class FrmAN4
                 Call Sql_Text_Table(Data.Tables("ACC_A"))
                 For j As Integer = 0 To Data.Tables("ACC_A").Rows.Count - 1
                     T_NumRec = Add_Rec_Empty(10, "ACC_A")
-                    Call Data_UpDate("ACC_A", "[Code] = '" + Data.Tables("ACC_A").Rows(j).Item("Code").ToString + "'" + _
+                    Call Data_UpDate("ACC_A", "[Maden] = 0, [Daen] = 0, [Bak] = 0, [Rased] = 0, [Code] = '" + Data.Tables("ACC_A").Rows(j).Item("Code").ToString + "'" + _
                     ", [Name] = '" + Data.Tables("ACC_A").Rows(j).Item("Name").ToString + "'" + _
                     ", [CodeR] = '" + Data.Tables("ACC_A").Rows(j).Item("CodeR").ToString + "'" + _
                     ", [NameR] = '" + Data.Tables("ACC_A").Rows(j).Item("NameR").ToString + "'" + _

@@ -145,6 +145,7 @@ Partial Class FrmBN1
         Me.DG.ColumnHeadersDefaultCellStyle.ForeColor = System.Drawing.Color.Navy
         Me.DG.ColumnHeadersDefaultCellStyle.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Bold)
         Me.DG.ColumnHeadersHeightSizeMode = System.Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.AutoSize
+        Me.DG.ColumnHeadersDefaultCellStyle.WrapMode = System.Windows.Forms.DataGridViewTriState.[True]
         Me.DG.DefaultCellStyle.Font = New System.Drawing.Font("Tahoma", 9.0!)
         Dim Same As New System.Windows.Forms.DataGridViewCheckBoxColumn
         Same.Name = "Same" : Same.HeaderText = "مع السابق" : Same.Width = 45

@@ -153,7 +153,11 @@ Public Class FrmBN1
             SolKg.Text = Val(R("SolKg").ToString) : Sum01.Text = Val(R("Sum01").ToString) : Sum02.Text = Val(R("Sum02").ToString) : Sum03.Text = Val(R("Sum03").ToString)
             Text02.Checked = (R("Text02").ToString = "X") : Text03.Checked = (R("Text03").ToString = "X")
             Text04.Text = R("Text04").ToString : Note.Text = R("Note").ToString
-            SCode1.Text = R("Code1").ToString : SCode2.Text = R("Code2").ToString : SCode3.Text = R("Code3").ToString
+            ' A receipt notice has no accounts yet: the settings' cash, consignments and transfers accounts.
+            SCode1.Text = If(R("Code1").ToString = "", Users_Code1, R("Code1").ToString)
+            ' Ship_E keeps the transfers account in Code2 and the shipping office (freight) in Code3 (FrmChange).
+            SCode2.Text = If(R("Code3").ToString = "", Users_Code4, R("Code3").ToString)
+            SCode3.Text = If(R("Code2").ToString = "", Users_Code3, R("Code2").ToString)
             KgO = Val(R("KgO").ToString) : Sum05 = Val(R("Sum05").ToString) : Sum06 = Val(R("Sum06").ToString)
             Sum10 = Val(R("Sum10").ToString) : Text01 = R("Text01").ToString : Text05 = R("Text05").ToString
             Text = "بيان التعبئة / " & R("UserName").ToString & " - " & NumB
@@ -292,6 +296,7 @@ Public Class FrmBN1
     ''' Reverses and deletes the voucher lines posted before (as FrmBA1's delete does) and posts
     ''' the charges again: the debtor account (حـ / الذمة) against the freight account for Sum04 in
     ''' the user's currency, and against the transfers account for the transfer Sum03 in Money1.
+    ''' The lines carry in CCode the customer who bears the charges (FrmBA4 keeps such a customer).
     ''' With nothing to post the voucher is removed and Num_G becomes 0.
     ''' </summary>
     Private Sub Post_Voucher()
@@ -308,6 +313,7 @@ Public Class FrmBN1
         Dim SNote As String = "بيان تعبئة رقم " & SNumRec.Text & " - " & NumErs.Text & " / " & City.Text
         Dim Acc() As TextBox = {Nothing, SCode1, SCode2, SCode3}, Nm() As TextBox = {Nothing, Name1, Name2, Name3}
         Dim L As New List(Of Object())
+        Dim CC As String = If(Code1.Checked, F_Code.Text, If(Code2.Checked, T_Code.Text, If(Code3.Checked, O_Code.Text, "")))
         If Val(Sum04.Text) <> 0 Then
             L.Add({1, Val(Sum04.Text), 0, Users_Money, Users_RmzMoney, Users_SolM, "أجور شحن " & SNote})
             L.Add({2, 0, Val(Sum04.Text), Users_Money, Users_RmzMoney, Users_SolM, "أجور شحن " & SNote})
@@ -332,8 +338,8 @@ Public Class FrmBN1
             New List(Of Object)({SDate.Value.Date, SNumRec.Text, NumRec, 3, "بيان تعبئة", Tot, Tot, 0, Users_Money, Users_RmzMoney, Users_SolM, 0, "", "", SNote, True, "مرحل", Users_UserName, Now.Date}), Num_G)
         For I As Integer = 0 To L.Count - 1
             Dim A As Integer = L(I)(0)
-            Add_Row("ACC_E", "Number,Num,Money,RMoney,SolM,NumCode,Code,Name,Maden,Daen,Note,Abeer,Date", _
-                New List(Of Object)({Num_G, I + 1, L(I)(3), L(I)(4), L(I)(5), NumCode(A), Acc(A).Text, Nm(A).Text, L(I)(1), L(I)(2), L(I)(6), False, SDate.Value.Date}))
+            Add_Row("ACC_E", "Number,Num,Money,RMoney,SolM,NumCode,Code,Name,Maden,Daen,Note,Abeer,Date,CCode", _
+                New List(Of Object)({Num_G, I + 1, L(I)(3), L(I)(4), L(I)(5), NumCode(A), Acc(A).Text, Nm(A).Text, L(I)(1), L(I)(2), L(I)(6), False, SDate.Value.Date, CC}))
             If L(I)(1) <> 0 Then
                 Make_HR(L(I)(1), L(I)(5), L(I)(3), True, Acc(A).Text)
             Else
@@ -366,10 +372,10 @@ Public Class FrmBN1
             NumCode(1), SCode1.Text, Name1.Text, NumCode(2), SCode2.Text, Name2.Text, NumCode(3), SCode3.Text, Name3.Text, Note.Text, Locked, Users_UserName, Now.Date})
         Set_Row("Ship_E", "NumB,NumRec,NumInv,Num_G,Code,Date,City,NumErs," & PartyF & ",Money1,RMoney1,SolM1,Money2,RMoney2,SolM2,NumTard,FromTard,ToTard," & _
             "KgAll,KgS,KgO,SolKg,Sum01,Sum02,Sum03,Sum04,Sum05,Sum06,Sum07,Sum08,Sum09,Sum10,Text01,Text02,Text03,Text04,Text05,Goods," & _
-            "NumCode1,Code1,Name1,NumCode2,Code2,Name2,NumCode3,Code3,Name3,Note,Locked,UserName,LastDate", V, NumRec)
+            "NumCode1,Code1,Name1,NumCode3,Code3,Name3,NumCode2,Code2,Name2,Note,Locked,UserName,LastDate", V, NumRec)
         ' Lines are written again; Num_G (delivery receipt) of each line is kept.
         Run("DELETE FROM [Ship_F] Where [Number] = @P0", NumRec)
-        Dim J As Integer = 0, First As DataGridViewRow = Nothing, Rows As New List(Of DataGridViewRow)
+        Dim J As Integer = 0, Rows As New List(Of DataGridViewRow)
         For Each Rw As DataGridViewRow In DG.Rows
             If Used(Rw) Then Rows.Add(Rw)
         Next
@@ -603,7 +609,7 @@ Public Class FrmBN1
 
     Private Sub SolKg_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SolKg.TextChanged
         If Busy Then Exit Sub
-        Sum01.Text = Math.Round(Val(SolKg.Text) * Val(KgAll.Text), Users_Digits)
+        Sum01.Text = Math.Round(Val(SolKg.Text) * (Val(KgAll.Text) + KgO), Users_Digits)
     End Sub
 
     ''' <summary>Sum04 = freight + services; Sum09 the same in Money2 (as FrmBN3's Sum07 + Sum08).</summary>

@@ -10,8 +10,6 @@ Partial Public Class FrmBN2
     ''' </summary>
     Private Sub Fill_Card()
         On Error Resume Next
-        NumCode1 = 0
-        NumCode2 = 0
         Stage1 = ""
         SMoney.Text = Users_Money3
         SolM.Text = Users_SolM3

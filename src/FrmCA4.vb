@@ -167,16 +167,16 @@ Public Class FrmCA4
         If T_NumRec = 6 Then
             Me.Cursor = Cursors.WaitCursor
             Open_Net()
-            For Each dr As DataGridViewRow In DG.SelectedRows
-                R = CType(dr.DataBoundItem, DataRowView).Row
+            ' The rows are taken first: deleting a bound row takes it out of the grid.
+            For Each R In DG.SelectedRows.Cast(Of DataGridViewRow).Select(Function(X) CType(X.DataBoundItem, DataRowView).Row).ToList
                 If R.RowState = DataRowState.Added Then
                     ' Never saved: only the grid row goes.
-                    DG.Rows.RemoveAt(dr.Index)
+                    R.Delete()
                 ElseIf In_Use(R("Money", DataRowVersion.Original).ToString) Then
                     MsgBox("لا تستطيع حذف العملة لأنها مرتبطة بجداول أخرى", MsgBoxStyle.Exclamation, STitle)
                 Else
-                    Data_Delete("ACC_Y", " Where [Number] = " & Val(R("Number").ToString))
-                    DG.Rows.RemoveAt(dr.Index)
+                    Data_Delete("ACC_Y", " Where [Number] = " & Val(R("Number", DataRowVersion.Original).ToString))
+                    R.Delete()
                     R.AcceptChanges()
                 End If
                 Application.DoEvents()

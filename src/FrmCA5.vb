@@ -101,7 +101,8 @@ Public Class FrmCA5
             Open_Net()
             For Each dr As DataGridViewRow In DG.SelectedRows
                 Data_Delete("ACC_X", " Where [Number] = " & Val(DG.Item(0, dr.Index).Value))
-                DG.Rows.RemoveAt(dr.Index)
+                ' The bound row is deleted in the table (under Mono, grid RemoveAt leaves the table as it was).
+                CType(dr.DataBoundItem, DataRowView).Row.Delete()
                 Application.DoEvents()
             Next
             Me.Cursor = Cursors.Default

@@ -123,7 +123,8 @@ Public Class FrmCA7
                 End If
                 If PassGo Then
                     Data_Delete("ACC_Z", " Where [Number] = " & Val(DG.Item(0, dr.Index).Value))
-                    DG.Rows.RemoveAt(dr.Index)
+                    ' The bound row is deleted in the table (under Mono, grid RemoveAt leaves the table as it was).
+                    CType(dr.DataBoundItem, DataRowView).Row.Delete()
                 Else
                     MsgBox("لا تستطيع حذف الرصيد الخاص لأنه مرتبط بجداول أخرى", MsgBoxStyle.Exclamation, STitle)
                 End If

@@ -64,8 +64,7 @@ Public Class FrmFixed
         DG.EndEdit()
         Open_Net()
         For i As Integer = 0 To DG.RowCount - 1
-            Data_UpDate("List", "[Serial_Number] = " & Serial_List(i) & ", [Field_Caption2] = '" & Replace(DG.Item(2, i).Value & "", "'", "''") & _
-                        "', [Field_Width] = " & CInt(Val(DG.Item(3, i).Value & "")), " Where [Id] = " & DG.Item(0, i).Value)
+            Data_Run("UPDATE [List] SET [Serial_Number] = @P0, [Field_Caption2] = @P1, [Field_Width] = @P2 Where [Id] = @P3", Serial_List(i), DG.Item(2, i).Value & "", CInt(Val(DG.Item(3, i).Value & "")), DG.Item(0, i).Value)
         Next
         Close_Net()
         Me.Cursor = Cursors.Default

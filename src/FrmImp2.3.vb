@@ -368,11 +368,11 @@ Partial Public Class FrmImp2
                 Bar1.Value = i + 1
                 If DatabaseType Then
                     Adapt = New SqlClient.SqlDataAdapter("SELECT * FROM [ACC_W] Where [City] = @City", GSQLConnection)
-                    Adapt.SelectCommand.Parameters.AddWithValue("@City", TDataRc1.Fields("ACC_W").Value & "")
+                    Adapt.SelectCommand.Parameters.AddWithValue("@City", TDataRc1.Fields("City").Value & "")
                     Adapt.Fill(DS, "ACC_W")
                 Else
                     AAdapt = New OleDb.OleDbDataAdapter("SELECT * FROM [ACC_W] Where [City] = ?", AccessConnection)
-                    AAdapt.SelectCommand.Parameters.AddWithValue("@City", TDataRc1.Fields("ACC_W").Value & "")
+                    AAdapt.SelectCommand.Parameters.AddWithValue("@City", TDataRc1.Fields("City").Value & "")
                     AAdapt.Fill(DS, "ACC_W")
                 End If
                 If DS.Tables("ACC_W").Rows.Count = 0 Then
@@ -513,12 +513,12 @@ Partial Public Class FrmImp2
                         End If
                         If DS.Tables("Ship_E").Rows.Count = 0 Then
                             If DatabaseType Then
-                                Adapt = New SqlClient.SqlDataAdapter("SELECT * FROM [ACC_B] Where [Code] = @Code And [Name] = @Name", GSQLConnection)
+                                Adapt = New SqlClient.SqlDataAdapter("SELECT * FROM [ACC_B] Where [Code] = @Code And [NameA] = @Name", GSQLConnection)
                                 Adapt.SelectCommand.Parameters.AddWithValue("@Code", TDataRc2.Fields("FCode").Value & "")
                                 Adapt.SelectCommand.Parameters.AddWithValue("@Name", TDataRc2.Fields("FNameA").Value & "")
                                 Adapt.Fill(DS, "ACC_B")
                             Else
-                                AAdapt = New OleDb.OleDbDataAdapter("SELECT * FROM [ACC_B] Where [Code] = ? And [Name] = ?", AccessConnection)
+                                AAdapt = New OleDb.OleDbDataAdapter("SELECT * FROM [ACC_B] Where [Code] = ? And [NameA] = ?", AccessConnection)
                                 AAdapt.SelectCommand.Parameters.AddWithValue("@Code", TDataRc2.Fields("FCode").Value & "")
                                 AAdapt.SelectCommand.Parameters.AddWithValue("@Name", TDataRc2.Fields("FNameA").Value & "")
                                 AAdapt.Fill(DS, "ACC_B")
@@ -532,12 +532,12 @@ Partial Public Class FrmImp2
                             End If
                             DS.Tables("ACC_B").Clear()
                             If DatabaseType Then
-                                Adapt = New SqlClient.SqlDataAdapter("SELECT * FROM [ACC_B] Where [Code] = @Code And [Name] = @Name", GSQLConnection)
+                                Adapt = New SqlClient.SqlDataAdapter("SELECT * FROM [ACC_B] Where [Code] = @Code And [NameA] = @Name", GSQLConnection)
                                 Adapt.SelectCommand.Parameters.AddWithValue("@Code", TDataRc2.Fields("TCode").Value & "")
                                 Adapt.SelectCommand.Parameters.AddWithValue("@Name", TDataRc2.Fields("TNameA").Value & "")
                                 Adapt.Fill(DS, "ACC_B")
                             Else
-                                AAdapt = New OleDb.OleDbDataAdapter("SELECT * FROM [ACC_B] Where [Code] = ? And [Name] = ?", AccessConnection)
+                                AAdapt = New OleDb.OleDbDataAdapter("SELECT * FROM [ACC_B] Where [Code] = ? And [NameA] = ?", AccessConnection)
                                 AAdapt.SelectCommand.Parameters.AddWithValue("@Code", TDataRc2.Fields("TCode").Value & "")
                                 AAdapt.SelectCommand.Parameters.AddWithValue("@Name", TDataRc2.Fields("TNameA").Value & "")
                                 AAdapt.Fill(DS, "ACC_B")
@@ -551,12 +551,12 @@ Partial Public Class FrmImp2
                             End If
                             DS.Tables("ACC_B").Clear()
                             If DatabaseType Then
-                                Adapt = New SqlClient.SqlDataAdapter("SELECT * FROM [ACC_B] Where [Code] = @Code And [Name] = @Name", GSQLConnection)
+                                Adapt = New SqlClient.SqlDataAdapter("SELECT * FROM [ACC_B] Where [Code] = @Code And [NameA] = @Name", GSQLConnection)
                                 Adapt.SelectCommand.Parameters.AddWithValue("@Code", TDataRc2.Fields("OCode").Value & "")
                                 Adapt.SelectCommand.Parameters.AddWithValue("@Name", TDataRc2.Fields("ONameA").Value & "")
                                 Adapt.Fill(DS, "ACC_B")
                             Else
-                                AAdapt = New OleDb.OleDbDataAdapter("SELECT * FROM [ACC_B] Where [Code] = ? And [Name] = ?", AccessConnection)
+                                AAdapt = New OleDb.OleDbDataAdapter("SELECT * FROM [ACC_B] Where [Code] = ? And [NameA] = ?", AccessConnection)
                                 AAdapt.SelectCommand.Parameters.AddWithValue("@Code", TDataRc2.Fields("OCode").Value & "")
                                 AAdapt.SelectCommand.Parameters.AddWithValue("@Name", TDataRc2.Fields("ONameA").Value & "")
                                 AAdapt.Fill(DS, "ACC_B")

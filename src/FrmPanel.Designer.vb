@@ -161,6 +161,7 @@ Partial Class FrmPanel
         Me.Alert.Location = New System.Drawing.Point(111, 56)
         Me.Alert.Maximum = New Decimal(New Integer() {366, 0, 0, 0})
         Me.Alert.Name = "Alert"
+        Me.Alert.RightToLeft = System.Windows.Forms.RightToLeft.No
         Me.Alert.Size = New System.Drawing.Size(60, 23)
         Me.Alert.TabIndex = 3
         '

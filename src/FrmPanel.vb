@@ -1,7 +1,7 @@
 ''' <summary>
 ''' Reminders shown in FrmMain's scrolling ticker: rows of Panel (Desc, Type, Date, Alert days,
 ''' SAlert "قبل", "بعد" or empty for the exact day). Pick a row to edit it, New for a fresh one,
-''' Save writes it (Data_Insert / Data_UpDate), Delete removes it. FrmMain rebuilds the ticker
+''' Save writes it (Data_Run), Delete removes it. FrmMain rebuilds the ticker
 ''' when this window closes.
 ''' </summary>
 Public Class FrmPanel
@@ -52,11 +52,10 @@ Public Class FrmPanel
             Desc.Focus()
             Exit Sub
         End If
-        Dim SDesc As String = Replace(Desc.Text, "'", "''"), SPType As String = Replace(PType.Text, "'", "''")
         If NumRec = 0 Then
-            Data_Insert("Panel", "[Desc], [Type], [Alert], [SAlert], [Date]", "'" & SDesc & "', '" & SPType & "', " & Alert.Value & ", '" & SAlert.Text & "', '" & Format(SDate.Value, S_Date) & "'")
+            Data_Run("INSERT INTO [Panel] ([Desc], [Type], [Alert], [SAlert], [Date]) Values (@P0, @P1, @P2, @P3, @P4)", Desc.Text, PType.Text, CInt(Alert.Value), SAlert.Text, SDate.Value.Date)
         Else
-            Data_UpDate("Panel", "[Desc] = '" & SDesc & "', [Type] = '" & SPType & "', [Alert] = " & Alert.Value & ", [SAlert] = '" & SAlert.Text & "', [Date] = '" & Format(SDate.Value, S_Date) & "'", " Where [Number] = " & NumRec)
+            Data_Run("UPDATE [Panel] SET [Desc] = @P0, [Type] = @P1, [Alert] = @P2, [SAlert] = @P3, [Date] = @P4 Where [Number] = @P5", Desc.Text, PType.Text, CInt(Alert.Value), SAlert.Text, SDate.Value.Date, NumRec)
         End If
         Flex_Ref()
         Fill_Card()

@@ -9,6 +9,27 @@ Module Module1
 #Region "Write"
 
     ''' <summary>
+    ''' Runs one statement on the open company database with its values as parameters @P0, @P1 …
+    ''' (for the Access file they become the positional ? marks).
+    ''' </summary>
+    Public Sub Data_Run(ByVal SQL As String, ByVal ParamArray Values() As Object)
+        Try
+            If DatabaseType = True Then
+                Dim C As New SqlClient.SqlCommand(SQL, GSQLConnection)
+                For I As Integer = 0 To Values.Length - 1 : C.Parameters.AddWithValue("@P" & I, Values(I)) : Next
+                C.ExecuteNonQuery()
+            Else
+                Dim C As New OleDb.OleDbCommand(Text.RegularExpressions.Regex.Replace(SQL, "@P\d+", "?"), AccessConnection)
+                For I As Integer = 0 To Values.Length - 1 : C.Parameters.AddWithValue("@P" & I, Values(I)) : Next
+                C.ExecuteNonQuery()
+            End If
+        Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.OkOnly, STitle)
+        End Try
+    End Sub
+
+
+    ''' <summary>
     ''' SWhere is the whole condition with its keyword, e.g. " Where [Number] = 5". Without it
     ''' every row of STable is changed (FrmNDoc zeroes all ACC_A balances this way).
     ''' </summary>
@@ -164,18 +185,22 @@ Module Module1
     ''' Gives grid column I the header Caption2_List(I) and the width Width_List(I), column I being
     ''' the I-th field of the SELECT built from Field_List. Width 0 hides the column and width 1
     ''' lets it fill the rest of the grid, as the forms' own DG_Size read the same lists.
+    ''' A bound grid keeps the columns of its first load (the forms' DT.Clear keeps them), so
+    ''' there the field's column is found by name and shown at place I (FrmFixed's new order).
     ''' </summary>
     Public Sub Flex_Size_Caption(ByVal DG As DataGridView, ByVal Field_List As ListBox, ByVal Caption2_List As ListBox, ByVal Width_List As ListBox)
         On Error Resume Next
-        Dim W As Integer
+        Dim W As Integer, C As DataGridViewColumn
         For I As Integer = 0 To Math.Min(DG.ColumnCount, Field_List.Items.Count) - 1
-            DG.Columns(I).HeaderText = Caption2_List.Items(I).ToString
+            C = DG.Columns(I)
+            If DG.DataSource IsNot Nothing AndAlso DG.Columns.Contains(Field_List.Items(I).ToString) Then C = DG.Columns(Field_List.Items(I).ToString) : C.DisplayIndex = I
+            C.HeaderText = Caption2_List.Items(I).ToString
             W = Val(Width_List.Items(I).ToString)
-            DG.Columns(I).Visible = (W <> 0)
+            C.Visible = (W <> 0)
             If W = 1 Then
-                DG.Columns(I).AutoSizeMode = DataGridViewAutoSizeColumnMode.Fill
+                C.AutoSizeMode = DataGridViewAutoSizeColumnMode.Fill
             ElseIf W > 1 Then
-                DG.Columns(I).Width = W
+                C.Width = W
             End If
         Next
     End Sub

@@ -26,7 +26,7 @@ Module Module3
         GSQLCmd.ExecuteNonQuery()
         ' Id is the key of this table. Number holds the ACC_D.Number of the entry each row belongs
         ' to, as the ACC_D_E join shows, so one ACC_D row can have many rows here.
-        gStr = "CREATE TABLE [ACC_E] ([Id] bigint Primary Key NOT NULL IDENTITY (1, 1) NOT FOR REPLICATION, [Number] bigint NULL, [Num] int NULL, [Money] nvarchar (25) NULL, [RMoney] nvarchar (10) NULL, [SolM] float NULL, [NumCode] bigint NULL, [Code] nvarchar (9) NULL, [Name] nvarchar (50) NULL, [Maden] float NULL, [Daen] float NULL, [Note] nvarchar (255) NULL, [Abeer] bit NOT NULL, [Date] date NULL)"
+        gStr = "CREATE TABLE [ACC_E] ([Id] bigint Primary Key NOT NULL IDENTITY (1, 1) NOT FOR REPLICATION, [Number] bigint NULL, [Num] int NULL, [Money] nvarchar (25) NULL, [RMoney] nvarchar (10) NULL, [SolM] float NULL, [NumCode] bigint NULL, [Code] nvarchar (9) NULL, [Name] nvarchar (50) NULL, [Maden] float NULL, [Daen] float NULL, [Note] nvarchar (255) NULL, [Abeer] bit NOT NULL, [Date] date NULL, [CCode] nvarchar (9) NULL)"
         GSQLCmd = New SqlClient.SqlCommand(gStr, GSQLConnection)
         GSQLCmd.ExecuteNonQuery()
         gStr = "CREATE TABLE [ACC_W] ([Number] bigint Primary Key NOT NULL IDENTITY (1, 1) NOT FOR REPLICATION, [City] nvarchar (50) NULL, [RCity] nvarchar (10) NULL, [Money] nvarchar (25) NULL, [RMoney] nvarchar (10) NULL, [SolM] float NULL, [Stage1] nvarchar (50) NULL, [Stage2] nvarchar (50) NULL, [Stage3] nvarchar (50) NULL, [Stage4] nvarchar (50) NULL, [Stage5] nvarchar (50) NULL, [UserName] nvarchar (50) NULL, [LastDate] date NULL)"

@@ -34,7 +34,7 @@ CREATE TABLE [ACC_E] (
     [Id] INTEGER PRIMARY KEY AUTOINCREMENT, [Number] bigint, [Num] int, [Money] nvarchar(25),
     [RMoney] nvarchar(10), [SolM] float, [NumCode] bigint, [Code] nvarchar(9), [Name] nvarchar(50),
     [Maden] float, [Daen] float, [Note] nvarchar(255), [Abeer] bit NOT NULL DEFAULT 0, [Date] date,
-    [Velverio] bit NOT NULL DEFAULT 0);
+    [CCode] nvarchar(9), [Velverio] bit NOT NULL DEFAULT 0);
 CREATE TABLE [ACC_W] (
     [Number] INTEGER PRIMARY KEY AUTOINCREMENT, [City] nvarchar(50), [RCity] nvarchar(10),
     [Money] nvarchar(25), [RMoney] nvarchar(10), [SolM] float, [Stage1] nvarchar(50),
