@@ -567,7 +567,7 @@ Public Class FrmAN4
             Else
                 AccessB.Close() : AccessConnection.Close()
                 AccessConnection = New OleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Jet OLEDB:DataBase Password=YOUR_DB_PASSWORD;Data Source=" + DataName + ";")
-                AccessConnection.Open()
+                AccessConnection.Open() : AccessCmd.Connection = AccessConnection
             End If
             Me.Cursor = Cursors.Default : ToolText.Text = "" : Bar1.Visible = False
             MessageBox.Show("تمت عملية تدوير القيود بنجاح", STitle, MessageBoxButtons.OK, MessageBoxIcon.Information)

@@ -135,8 +135,8 @@ Public Class FrmEA2
         Is_SP = False
         TDate.Value = Now.Date
         FDate.Value = DateAdd("M", -1, Now.Date)
-        If Users_Check(5) Then
-            Call Get_Dates(FDate.Value, TDate.Value, "CardI")
+        If Users_Check(6) Then
+            Call Get_Dates(FDate.Value, TDate.Value, "Ship_G")
         End If
         TSFilter = ""
         Auto_Size()

@@ -93,6 +93,7 @@ Public Class FrmNDoc
             Me.Cursor = Cursors.Default
             Exit Sub
         End If
+        GeneralConnection(DataName)
         If MsgBox("هل أنت متأكد من التدوير ؟", vbYesNo + vbQuestion + vbSystemModal, STitle) = vbYes Then
             If DatabaseType = True Then
                 If CreateDatabase(SFile.Text, Folder.Text) = True Then

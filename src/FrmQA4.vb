@@ -216,13 +216,12 @@ Public Class FrmQA4
         With DG
             If Text1.Visible = True Then
                 If Col = 6 Then
-                    ' Typing "=" settles the whole balance. The sign is taken from the balance
-                    ' side in column 5.
+                    ' Typing "=" settles the whole balance.
                     If Text1.Text = "=" Then
                         If .Item(5, Row).Value = "مدين" Then
                             Text1.Text = Val(.Item(3, Row).Value)
                         Else
-                            Text1.Text = -Val(.Item(3, Row).Value)
+                            Text1.Text = Val(.Item(3, Row).Value)
                         End If
                     End If
                     .Item(Col, Row).Value = Val(Text1.Text)
@@ -487,7 +486,7 @@ Public Class FrmQA4
 
             ' Header totals are the converted sums kept by Add_Rec. Each pair adds the same amount
             ' to both, so Maden equals Daen when every pair wrote both lines.
-            Data_UpDate("ACC_D", "[NumB] = " & i & ", " & _
+            Data_UpDate("ACC_D", "[Code] = 0, [NoInv] = 'سند قيد', [Date] = '" & Format(Now.Date, S_Date) & "', [NumB] = " & i & ", " & _
             "[NumRec] = '" & Sql_Text(gStr1) & "', " & _
             "[Maden] = " & Maden & ", " & _
             "[Daen] = " & Daen & ", " & _

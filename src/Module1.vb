@@ -86,7 +86,8 @@ Module Module1
     ''' Adds an empty row to STable and returns its Number (the IDENTITY/AutoNumber key), which the
     ''' caller then fills with Data_UpDate(..., " Where [Number] = n"). TableNo names the table and
     ''' picks the bit NOT NULL columns Module3 creates without a default: they get False here or
-    ''' the INSERT is refused. Tables without such columns get one nullable column set to NULL,
+    ''' the INSERT is refused; a Users row gets every right but Net, since FrmNew's SQL Server
+    ''' owner keeps them (FrmCN2 and FrmAN4 set their own). Others get one nullable column NULL,
     ''' since Access has no DEFAULT VALUES. Returns 0 if the row could not be added.
     ''' </summary>
     Public Function Add_Rec_Empty(ByVal TableNo As Integer, ByVal STable As String) As Integer
@@ -109,8 +110,10 @@ Module Module1
             F.Add(If(TableNo = 3, "Code", "UserName"))
             SValues = "NULL"
         Else
-            SValues = String.Join(", ", Enumerable.Repeat(Change_To_String(False), F.Count))
+            SValues = String.Join(", ", F.Select(Function(X) Change_To_String(TableNo = 2 And X <> "Net")))
         End If
+        ' ACC_D's text columns that the lists match with Like '%…%' start empty, not NULL (FrmQA5).
+        If TableNo = 12 Then F.AddRange({"CodeD", "NameD", "Note"}) : SValues &= ", '', '', ''"
         Dim S As String = "INSERT INTO [" & STable & "] ([" & String.Join("], [", F) & "]) Values (" & SValues & ")"
         Try
             If DatabaseType = True Then
@@ -186,7 +189,8 @@ Module Module1
     ''' the I-th field of the SELECT built from Field_List. Width 0 hides the column and width 1
     ''' lets it fill the rest of the grid, as the forms' own DG_Size read the same lists.
     ''' A bound grid keeps the columns of its first load (the forms' DT.Clear keeps them), so
-    ''' there the field's column is found by name and shown at place I (FrmFixed's new order).
+    ''' there the field's column is found by name and shown at place I (FrmFixed's new order;
+    ''' Mono's grid ignores such a move, so there the new order shows when the list is reopened).
     ''' </summary>
     Public Sub Flex_Size_Caption(ByVal DG As DataGridView, ByVal Field_List As ListBox, ByVal Caption2_List As ListBox, ByVal Width_List As ListBox)
         On Error Resume Next

@@ -12,20 +12,20 @@ Public Class FileJobsTests
     ' Three consignments (E-01 packed, with a freight voucher), two customers, two cities, two
     ' posted vouchers, two goods. Balances as the vouchers posted them.
     Private Const Seed As String =
-        "INSERT INTO ACC_W (City,RCity,Money,RMoney,SolM,UserName,LastDate) SELECT 'دبي','DXB','دولار','$',1,'admin','2026-01-01' WHERE NOT EXISTS (SELECT 1 FROM ACC_W WHERE City='دبي');" &
-        "INSERT INTO ACC_W (City,RCity,Money,RMoney,SolM,UserName,LastDate) VALUES ('بيروت','BEY','دولار','$',1,'admin','2026-01-05');" &
-        "INSERT INTO ACC_B (Code,NameA,NameE,Mos,SNoName,NoName,UserName,LastDate) VALUES ('1','سامر خليل','Samer',1,'رئيسي',0,'admin','2026-01-05'),('2','ليلى حسن','Laila',1,'رئيسي',0,'admin','2026-01-05');" &
+        "INSERT INTO ACC_W (City,RCity,Money,RMoney,SolM,UserName,LastDate) SELECT 'دبي','DXB','دولار','$',1,'admin','2026-01-01 00:00:00' WHERE NOT EXISTS (SELECT 1 FROM ACC_W WHERE City='دبي');" &
+        "INSERT INTO ACC_W (City,RCity,Money,RMoney,SolM,UserName,LastDate) VALUES ('بيروت','BEY','دولار','$',1,'admin','2026-01-05 00:00:00');" &
+        "INSERT INTO ACC_B (Code,NameA,NameE,Mos,SNoName,NoName,UserName,LastDate) VALUES ('1','سامر خليل','Samer',1,'رئيسي',0,'admin','2026-01-05 00:00:00'),('2','ليلى حسن','Laila',1,'رئيسي',0,'admin','2026-01-05 00:00:00');" &
         "INSERT INTO Ship_A (NumRec,Date,City,NumErs,FNameA,TNameA,Money,SolM,NumTard,KgAll,NumCode1,Code1,Name1,NumCode2,Code2,Name2,UserName,LastDate) VALUES " &
-        "(1,'2026-01-10','دبي','E-01','سامر خليل','ليلى حسن','دولار',1,3,120.5,2,'11','الصندوق',8,'41','الإرساليات','admin','2026-01-10')," &
-        "(2,'2026-01-11','بيروت','E-02','ليلى حسن','سامر خليل','دولار',1,2,40,2,'11','الصندوق',8,'41','الإرساليات','admin','2026-01-11')," &
-        "(3,'2026-01-12','دبي','E-03','سامر خليل','ليلى حسن','دولار',1,1,10,2,'11','الصندوق',8,'41','الإرساليات','admin','2026-01-12');" &
+        "(1,'2026-01-10 00:00:00','دبي','E-01','سامر خليل','ليلى حسن','دولار',1,3,120.5,2,'11','الصندوق',8,'41','الإرساليات','admin','2026-01-10 00:00:00')," &
+        "(2,'2026-01-11 00:00:00','بيروت','E-02','ليلى حسن','سامر خليل','دولار',1,2,40,2,'11','الصندوق',8,'41','الإرساليات','admin','2026-01-11 00:00:00')," &
+        "(3,'2026-01-12 00:00:00','دبي','E-03','سامر خليل','ليلى حسن','دولار',1,1,10,2,'11','الصندوق',8,'41','الإرساليات','admin','2026-01-12 00:00:00');" &
         "INSERT INTO Ship_B (Number,NumP,Code,DescA,NumTrd,Num,SolOne,SolAll,KgAll) VALUES (1,1,1,'ملابس',2,20,5,100,80),(1,2,1,'أحذية',1,10,20,200,40.5),(2,1,1,'كتب',2,30,5,150,40);" &
         "INSERT INTO ACC_D (Date,NumB,NumRec,NumInv,Code,NoInv,Maden,Daen,Betwen,Money,RMoney,SolM,Send,SSend,UserName,LastDate) VALUES " &
-        "('2026-01-10',1,'1',1,3,'بيان تعبئة',300,300,0,'دولار','$',1,1,'مرحل','admin','2026-01-10'),('2026-01-10',1,'2',0,1,'سند قيد',50,50,0,'دولار','$',1,1,'مرحل','admin','2026-01-10');" &
-        "INSERT INTO ACC_E (Number,Num,Money,RMoney,SolM,NumCode,Code,Name,Maden,Daen,Note,Date) VALUES (1,1,'دولار','$',1,2,'11','الصندوق',300,0,'شحن','2026-01-10')," &
-        "(1,2,'دولار','$',1,8,'41','الإرساليات',0,300,'شحن','2026-01-10'),(2,1,'دولار','$',1,2,'11','الصندوق',50,0,'حوالة','2026-01-10'),(2,2,'دولار','$',1,4,'21','الحوالات',0,50,'حوالة','2026-01-10');" &
+        "('2026-01-10 00:00:00',1,'1',1,3,'بيان تعبئة',300,300,0,'دولار','$',1,1,'مرحل','admin','2026-01-10 00:00:00'),('2026-01-10 00:00:00',1,'2',0,1,'سند قيد',50,50,0,'دولار','$',1,1,'مرحل','admin','2026-01-10 00:00:00');" &
+        "INSERT INTO ACC_E (Number,Num,Money,RMoney,SolM,NumCode,Code,Name,Maden,Daen,Note,Date) VALUES (1,1,'دولار','$',1,2,'11','الصندوق',300,0,'شحن','2026-01-10 00:00:00')," &
+        "(1,2,'دولار','$',1,8,'41','الإرساليات',0,300,'شحن','2026-01-10 00:00:00'),(2,1,'دولار','$',1,2,'11','الصندوق',50,0,'حوالة','2026-01-10 00:00:00'),(2,2,'دولار','$',1,4,'21','الحوالات',0,50,'حوالة','2026-01-10 00:00:00');" &
         "INSERT INTO Ship_E (NumB,NumRec,NumInv,Num_G,Code,Date,City,NumErs,FCode,FNameA,TCode,TNameA,OCode,Money1,SolM1,NumTard,FromTard,ToTard,KgAll,NumCode1,Code1,Name1,NumCode2,Code2,Name2,UserName,LastDate) VALUES " &
-        "(1,'1',1,1,1,'2026-01-10','دبي','E-01','1','سامر خليل','2','ليلى حسن','','دولار',1,3,1,3,120.5,2,'11','الصندوق',8,'41','الإرساليات','admin','2026-01-10');" &
+        "(1,'1',1,1,1,'2026-01-10 00:00:00','دبي','E-01','1','سامر خليل','2','ليلى حسن','','دولار',1,3,1,3,120.5,2,'11','الصندوق',8,'41','الإرساليات','admin','2026-01-10 00:00:00');" &
         "INSERT INTO Ship_F (Number,NumP,NumInv,NumErs,NumTrd,FrmTrd,ToTrd,DescA,Num,KgOne,KgAll,First,SolOne,SolAll) VALUES (1,1,1,'E-01',2,1,2,'ملابس',20,4,80,1,5,100),(1,2,1,'E-01',1,3,3,'أحذية',10,4.05,40.5,1,20,200);" &
         "INSERT INTO Items1 (Code,Desc,DescE,Price) VALUES ('I1','ملابس','Clothes',5),('I2','أحذية','Shoes',20);" &
         "INSERT INTO Items2 (Number,Num,Code,Item,Price,Type) VALUES (1,1,'I1a','قمصان',4,'قطعة'),(1,2,'I1b','سراويل',6,'قطعة');" &
@@ -34,7 +34,7 @@ Public Class FileJobsTests
         "UPDATE ACC_A SET Maden=0, Daen=300, Rased=300 WHERE Code IN ('4','41');"
 
     Private Shared Seq As Integer
-    Private ReadOnly Main As FrmMain = Cargo.My.MyProject.Forms.FrmMain
+    Private ReadOnly Main As FrmMain
     ' What to do with each dialog the job opens, by class name, and the files to answer the
     ' program's file dialogs with, in order.
     Private ReadOnly Handlers As New Dictionary(Of String, Action(Of Form))
@@ -48,6 +48,7 @@ Public Class FileJobsTests
         TestEnv.AnswerWith(DialogResult.Yes)
         Directory.CreateDirectory(Path.Combine(Application.StartupPath, "Data"))
         Directory.CreateDirectory(Path.Combine(Application.StartupPath, "BackUp"))
+        Main = Cargo.My.MyProject.Forms.FrmMain
         Main.Show()
         Tick.Start()
     End Sub
@@ -58,7 +59,12 @@ Public Class FileJobsTests
     End Sub
 
     Private Sub Tick_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles Tick.Tick
-        Active.RemoveWhere(Function(O) Not DirectCast(O, Control).Visible)
+        ' A closed dialog the program made with New is disposed here: Mono's finalizer of an
+        ' undisposed modal form aborts the process.
+        For Each O As Control In Active.Where(Function(X) Not DirectCast(X, Control).Visible).ToList
+            Active.Remove(O)
+            If TypeOf O Is Form AndAlso Not IsDefault(O) Then O.Dispose()
+        Next
         For Each D As FileDialog In {Main.SaveFileDialog1, Main.OpenFileDialog1}
             Dim F As Form = GetType(FileDialog).GetField("form", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(D)
             If F Is Nothing OrElse Not F.Visible OrElse Active.Contains(F) Then Continue For
@@ -75,6 +81,19 @@ Public Class FileJobsTests
             Dim Form As Form = F
             F.BeginInvoke(New Action(Sub() Handlers(Form.GetType.Name).Invoke(Form)))
         Next
+    End Sub
+
+    ' True for the My.Forms instance of its class (FrmOpen, FrmNDoc, ...), which the program reads
+    ' again after it closes.
+    Private Shared Function IsDefault(ByVal F As Object) As Boolean
+        Dim M As FieldInfo = GetType(Cargo.My.MyProject.MyForms).GetField("m_" & F.GetType.Name, BindingFlags.Public Or BindingFlags.NonPublic Or BindingFlags.Instance)
+        Return M Is Nothing OrElse M.GetValue(Cargo.My.MyProject.Forms) Is F
+    End Function
+
+    ' Answers the next Yes/No boxes with No. Mono's message box gives its No button
+    ' DialogResult.Cancel (and Yes none), so TestEnv.AnswerWith(No) would press Yes.
+    Private Shared Sub No()
+        TestEnv.AnswerWith(DialogResult.Cancel)
     End Sub
 
     '------------------------------------------------------------------ data
@@ -107,9 +126,7 @@ Public Class FileJobsTests
     End Function
 
     ' A new company database of either engine, made through File › Open › إنشاء with owner
-    ' admin/1, filled with Fill, then opened from the same list and logged into. The owner of a
-    ' SQL Server database gets every right here (the template's Access owner has them already).
-    ' Returns its file.
+    ' admin/1, filled with Fill, then opened from the same list and logged into. Returns its file.
     Private Function Company(ByVal Sql As Boolean, Optional ByVal Fill As String = Seed) As String
         Seq += 1
         Dim Name As String = "FJ" & Date.Now.ToString("HHmmssfff") & Seq
@@ -128,7 +145,6 @@ Public Class FileJobsTests
                                   Dim O As FrmOpen = X
                                   If Sql Then O.Option1.Checked = True Else O.Option2.Checked = True
                                   O.CmdNew.PerformClick()
-                                  If Sql Then Run(F, "UPDATE Users SET Code = 1, " & String.Join(", ", Enumerable.Range(1, 169).Select(Function(I) "[" & I & "] = 1")))
                                   Run(F, Fill)
                                   O.DG.CurrentCell = O.DG.Item(1, O.DG.RowCount - 1)
                                   O.CmdOk.PerformClick()
@@ -141,17 +157,12 @@ Public Class FileJobsTests
         Return F
     End Function
 
-    ' A row count of the open company database through the program's own connection.
+    ' A row count of the open company database through the program's shared command, as FrmPass,
+    ' Open_Net and most lists read it.
     Private Shared Function Live(ByVal Table As String) As Integer
-        Dim DT As New DataTable
-        If DatabaseType Then
-            GSQLCmd = New SqlClient.SqlCommand("SELECT * FROM [" & Table & "]", GSQLConnection)
-            GDR = GSQLCmd.ExecuteReader : DT.Load(GDR) : GDR.Close()
-        Else
-            AccessCmd = New OleDb.OleDbCommand("SELECT * FROM [" & Table & "]", AccessConnection)
-            AccessDR = AccessCmd.ExecuteReader : DT.Load(AccessDR) : AccessDR.Close()
-        End If
-        Return DT.Rows.Count
+        Dim Cmd As Object = If(DatabaseType, CObj(GSQLCmd), CObj(AccessCmd))
+        Cmd.CommandText = "SELECT count(*) FROM [" & Table & "]"
+        Return CInt(Cmd.ExecuteScalar())
     End Function
 
     '------------------------------------------------------------------ F5
@@ -184,7 +195,7 @@ Public Class FileJobsTests
         Run(Rep, "INSERT INTO Ship_A (NumErs) VALUES ('R1');")
         Run(F, "WITH RECURSIVE c(x) AS (SELECT 1 UNION ALL SELECT x+1 FROM c WHERE x<2000) INSERT INTO ACC_X (Note) SELECT hex(randomblob(100)) FROM c; DELETE FROM ACC_X;")
         Dim Size As Long = New FileInfo(F).Length
-        TestEnv.AnswerWith(DialogResult.No)
+        No()
         Main.MenuF4.PerformClick()
         Assert.Equal(1, Count(Rep, "Ship_A"))
         TestEnv.AnswerWith(DialogResult.Yes)
@@ -309,7 +320,7 @@ Public Class FileJobsTests
                                           " (SELECT count(*) FROM ACC_A), (SELECT count(*) FROM ACC_B), (SELECT count(*) FROM ACC_W), (SELECT count(*) FROM Items1)"))
 
         Dim T As String = Company(Not Sql, "INSERT INTO ACC_W (City) SELECT 'دبي' WHERE NOT EXISTS (SELECT 1 FROM ACC_W WHERE City='دبي');" &
-                                          "INSERT INTO ACC_B (Code,NameA,Mos,NoName,LastDate) VALUES ('1','سامر خليل',1,0,'2026-01-05');")
+                                          "INSERT INTO ACC_B (Code,NameA,Mos,NoName,LastDate) VALUES ('1','سامر خليل',1,0,'2026-01-05 00:00:00');")
         Handlers("FrmImp2") = Sub(X)
                                   Dim I As FrmImp2 = X
                                   I.RadioButton2.Checked = True : I.Check2.Checked = True
@@ -410,7 +421,7 @@ Public Class FileJobsTests
         Users_Code2 = Code2
         RollOver(Path.GetFileNameWithoutExtension(F))
         Assert.Contains("قاعدة البيانات موجودة مسبقاً ، رجاء إنشاء قاعدة بيانات جديدة", TestEnv.Boxes)
-        TestEnv.AnswerWith(DialogResult.No)
+        No()
         RollOver("FJX" & Seq)
         Assert.Contains("هل أنت متأكد من التدوير ؟", TestEnv.Boxes)
         Assert.False(File.Exists(Path.Combine(Application.StartupPath, "Data", "FJX" & Seq & ".DAT")))

@@ -1,0 +1,457 @@
+Imports System.IO
+Imports System.Reflection
+
+' Q1-Q6: vouchers. Each test makes a company database from the shipped template through the
+' program's own File › Open › إنشاء (FrmOpen, FrmNew), logs in through FrmPass and opens the job
+' from FrmMain's menu in multi-window mode (Constants.Check10), so the forms stay reachable.
+Public Class VoucherTests
+
+#Region "Helpers"
+    Private Shared ReadOnly Pending As New List(Of KeyValuePair(Of String, Action(Of Form)))
+    Private Shared WithEvents Tm As Timer
+    Private Shared Main As FrmMain
+
+    ' Runs Act once on the next shown form whose class is Name (a modal dialog the program opens).
+    Private Shared Sub OnForm(ByVal Name As String, ByVal Act As Action(Of Form))
+        Pending.Add(New KeyValuePair(Of String, Action(Of Form))(Name, Act))
+    End Sub
+
+    Private Shared Sub Tm_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles Tm.Tick
+        For Each f As Form In Application.OpenForms.Cast(Of Form).ToList
+            Dim i = Pending.FindIndex(Function(p) p.Key = f.GetType.Name)
+            If i >= 0 AndAlso f.Visible AndAlso f.IsHandleCreated Then
+                Dim a = Pending(i).Value
+                Pending.RemoveAt(i)
+                f.BeginInvoke(Sub() a(f))
+            End If
+        Next
+    End Sub
+
+    Private Shared Function Top(Of T As Form)() As T
+        Return Application.OpenForms.OfType(Of T).LastOrDefault
+    End Function
+
+    Private Shared Sub Until(ByVal Cond As Func(Of Boolean), Optional ByVal ms As Integer = 15000)
+        Dim t = Date.Now.AddMilliseconds(ms)
+        Do Until Cond() OrElse Date.Now > t
+            TestEnv.Pump(50)
+        Loop
+        Assert.True(Cond(), "timed out")
+    End Sub
+
+    Private Shared Function Invoke(ByVal o As Object, ByVal Name As String, ParamArray Args() As Object) As Object
+        Return o.GetType.GetMethod(Name, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(o, Args)
+    End Function
+
+    ' A new company database on the chosen engine, opened and logged in as its owner.
+    Private Shared Sub Company(ByVal Sql As Boolean)
+        TestEnv.Fresh()
+        GetConnection() ' the engine choice of the fresh DataBase.Mdb, as at program start
+        Pending.Clear()
+        If Tm IsNot Nothing Then Tm.Dispose()
+        Tm = New Timer With {.Interval = 60}
+        Tm.Start()
+        Main = Cargo.My.MyProject.Forms.FrmMain
+        Main.Show()
+        ' FrmMain's first clock tick looks for a default database; wait for it to pass.
+        Until(Function() Not CBool(GetType(FrmMain).GetField("Def_Open", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Main)))
+        Directory.CreateDirectory(Path.Combine(Application.StartupPath, "Data"))
+        Dim Name = "V" & Date.Now.Ticks
+        Dim Opened = False
+        TestEnv.AnswerWith(DialogResult.Yes)
+        OnForm("FrmOpen", Sub(f)
+                              Dim o = DirectCast(f, FrmOpen)
+                              If Sql Then o.Option1.Checked = True Else o.Option2.Checked = True
+                              OnForm("FrmNew", Sub(n)
+                                                   Dim w = DirectCast(n, FrmNew)
+                                                   w.SName.Text = "شركة" : w.SFile.Text = Name
+                                                   w.UserName.Text = "owner" : w.Pass.Text = "pw"
+                                                   w.OK_Button.PerformClick()
+                                               End Sub)
+                              o.CmdNew.PerformClick()
+                              OnForm("FrmPass", Sub(p)
+                                                    Dim w = DirectCast(p, FrmPass)
+                                                    w.UserName.Text = "owner" : w.PassWord.Text = "pw"
+                                                    w.OK_Button.PerformClick()
+                                                End Sub)
+                              o.CmdOk.PerformClick()
+                              Opened = True
+                          End Sub)
+        Main.MenuF2.PerformClick()
+        Until(Function() Opened)
+        Assert.Equal(Sql, DatabaseType)
+        Assert.Equal("owner", Users_UserName)
+        Assert.True(Main.MenuQ1.Enabled)
+        Users_Check(10) = True ' multi-window mode (Constants.Check10)
+        TestEnv.AnswerWith(DialogResult.OK)
+    End Sub
+
+    Private Shared Function Rows(ByVal S As String) As DataTable
+        Dim DT As New DataTable
+        Dim Cn As Common.DbConnection = If(DatabaseType, CType(GSQLConnection, Common.DbConnection), AccessConnection)
+        Dim C = Cn.CreateCommand
+        C.CommandText = S
+        DT.Load(C.ExecuteReader)
+        Return DT
+    End Function
+
+    Private Shared Function Bal(ByVal Code As String) As String
+        Dim R = Rows("SELECT [Maden], [Daen], [Rased], [SRased] FROM [ACC_A] Where [Code] = '" & Code & "'").Rows(0)
+        Return R("Maden") & "/" & R("Daen") & "/" & R("Rased") & R("SRased")
+    End Function
+
+    ' Types Text into a cell of a voucher grid as the grid's overlay editor does (Enter writes it).
+    Private Shared Sub TypeCell(ByVal f As Form, ByVal DG As DataGridView, ByVal Col As Integer, ByVal Row As Integer, ByVal Text As String)
+        DG.CurrentCell = DG(Col, Row)
+        If TypeOf f Is FrmQA4 Then Invoke(f, "Activation_Item") Else Invoke(f, "Activation_Item", CByte(2))
+        Dim T1 = DirectCast(f.GetType.GetField("_Text1", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f), TextBox)
+        T1.Text = Text
+        Invoke(f, "Text1_KeyDown", T1, New KeyEventArgs(Keys.Enter))
+    End Sub
+
+    Private Shared Function Job(Of T As Form)(ByVal Item As Object) As T
+        Item.PerformClick()
+        Until(Function() Top(Of T)() IsNot Nothing)
+        TestEnv.Pump(200)
+        Return Top(Of T)()
+    End Function
+
+    ' S's rows as text: fields joined by "/", rows by " ".
+    Private Shared Function Col(ByVal S As String) As String
+        Return String.Join(" ", Rows(S).Rows.Cast(Of DataRow).Select(Function(R) String.Join("/", R.ItemArray)))
+    End Function
+
+    Private Shared Function Count(ByVal S As String) As Integer
+        Return Rows(S).Rows.Count
+    End Function
+
+    ' Sets fields of account Code (its credit limit Sol) as the account card (FrmAN1) would.
+    Private Shared Sub SetAccount(ByVal Code As String, ByVal SSet As String)
+        Data_UpDate("ACC_A", SSet, " Where [Code] = '" & Code & "'")
+    End Sub
+
+    Private Shared ReadOnly Zero As String = "0/0/0"
+
+    ' Answers the next file dialog (FrmMain.SaveFileDialog1 / OpenFileDialog1) with FileName.
+    Private Shared Sub SaveAs(ByVal FileName As String)
+        OnForm("DialogForm", Sub(f)
+                                     Main.SaveFileDialog1.FileName = FileName
+                                     f.DialogResult = DialogResult.OK
+                                 End Sub)
+    End Sub
+
+    ' Answers FrmRep with "PDF" and returns the text of the exported report (its tables).
+    Private Shared Function Report(ByVal Print As Action) As String
+        Dim F = Path.Combine(Application.StartupPath, "Data", "R" & Date.Now.Ticks & ".pdf")
+        OnForm("FrmRep", Sub(r)
+                             DirectCast(r, FrmRep).Option3.Checked = True
+                             SaveAs(F)
+                             DirectCast(r, FrmRep).OK_Button.PerformClick()
+                         End Sub)
+        Print()
+        Assert.Contains("تم تصدير التقرير بنجاح", TestEnv.Boxes.Last)
+        Return File.ReadAllText(F)
+    End Function
+
+#End Region
+
+    ' Q1: a journal voucher through MenuQ1 › FrmQA1 › FrmQN1: refused while unbalanced, posted,
+    ' re-posted after an edit, printed, and deleted with its posting reversed.
+    <Theory, InlineData(False), InlineData(True)>
+    Public Sub Q1_JournalVoucher_PostsRepostsPrintsDeletes(ByVal IsSql As Boolean)
+        Company(IsSql)
+        Dim QA = Job(Of FrmQA1)(Main.MenuQ1)
+        Dim QN = Job(Of FrmQN1)(QA.P05)
+        TypeCell(QN, QN.DG, 0, 0, "100") : TypeCell(QN, QN.DG, 2, 0, "11")
+        TypeCell(QN, QN.DG, 1, 1, "60") : TypeCell(QN, QN.DG, 2, 1, "21")
+        QN.CmdSave.PerformClick()
+        Assert.Contains("دون مساواة المجاميع", TestEnv.Boxes.Last)
+        Assert.Equal(0, Count("SELECT * FROM [ACC_D]"))
+        TypeCell(QN, QN.DG, 1, 2, "40") : TypeCell(QN, QN.DG, 2, 2, "31")
+        Assert.Equal("الأرباح والخسائر", QN.DG(3, 2).Value)
+        TestEnv.AnswerWith(DialogResult.Yes)
+        QN.CmdSave.PerformClick()
+        Assert.Contains("هل تريد ترحيل السند", TestEnv.Boxes.Last)
+        Dim D = Rows("SELECT * FROM [ACC_D]").Rows(0)
+        Assert.Equal("100/100/0/مرحل", D("Maden") & "/" & D("Daen") & "/" & D("Code") & "/" & D("SSend"))
+        Assert.Equal(3, Count("SELECT * FROM [ACC_E] Where [Number] = " & D("Number")))
+        Assert.Equal("100/0/100مدين", Bal("11"))
+        Assert.Equal("100/0/100مدين", Bal("1"))
+        Assert.Equal("0/60/60دائن", Bal("21"))
+        Assert.Equal("0/40/40دائن", Bal("31"))
+        QN.Close()
+
+        QA.P06.PerformClick()
+        Assert.Equal(1, QA.DG.RowCount)
+        QN = Job(Of FrmQN1)(QA.P04)
+        Assert.Equal("11", QN.DG(2, 0).Value)
+        TypeCell(QN, QN.DG, 0, 0, "150") : TypeCell(QN, QN.DG, 1, 1, "110")
+        QN.CmdSave.PerformClick()
+        Assert.Equal("150/0/150مدين", Bal("11"))
+        Assert.Equal("0/110/110دائن", Bal("21"))
+        Assert.Equal("0/40/40دائن", Bal("31"))
+        Assert.Equal(3, Count("SELECT * FROM [ACC_E]"))
+        Dim P = Report(Sub() QN.CmdPrint.PerformClick())
+        Assert.Contains("Report3.rpt", P)
+        Assert.Contains("سند قيد	150	150	0", P)
+        Assert.Contains("31	الأرباح والخسائر	0	40", P)
+        QN.Close()
+
+        QA.P06.PerformClick()
+        QA.DG.Rows(0).Selected = True
+        QA.P03.PerformClick()
+        Assert.Equal(0, Count("SELECT * FROM [ACC_D]") + Count("SELECT * FROM [ACC_E]"))
+        For Each C In {"1", "11", "2", "21", "3", "31"}
+            Assert.Equal(Zero, Bal(C))
+        Next
+        QA.Close()
+    End Sub
+
+
+    ' Q1 rules: the credit-limit warning of Make_HR, a free number already used, lines exported to
+    ' and imported from a spreadsheet (FrmExcel).
+    <Fact>
+    Public Sub Q1_CreditLimit_DuplicateNumber_SpreadsheetLines()
+        Company(False)
+        SetAccount("11", "[Sol] = 50")
+        Dim QN = Job(Of FrmQN1)(Job(Of FrmQA1)(Main.MenuQ1).P05)
+        TypeCell(QN, QN.DG, 0, 0, "80") : TypeCell(QN, QN.DG, 2, 0, "11")
+        TypeCell(QN, QN.DG, 1, 1, "80") : TypeCell(QN, QN.DG, 2, 1, "21")
+        TestEnv.AnswerWith(DialogResult.Yes)
+        QN.CmdSave.PerformClick()
+        Assert.Contains("تجاوز الحساب 11 - الصندوق اعتماده المخصص", TestEnv.Boxes.Last)
+        Assert.Equal("80/0/80مدين", Bal("11"))
+
+        Dim X = Path.Combine(Application.StartupPath, "Data", "Q" & Date.Now.Ticks & ".xlsx")
+        SaveAs(X)
+        QN.CmdXls1.PerformClick()
+        Assert.Contains("تمت عملية التصدير بنجاح", TestEnv.Boxes.Last)
+        Assert.Contains("0" & vbTab & "80" & vbTab & "21" & vbTab & "الحوالات", File.ReadAllText(X))
+
+        TestEnv.AnswerWith(DialogResult.No)
+        QN.CmdNew.PerformClick()
+        Assert.Equal("", QN.DG(2, 0).Value & "")
+        File.WriteAllText(X, "مدين	دائن	رمز	إسم	بيان" & vbLf & "25		21	الحوالات	أ" & vbLf & "	25	31	الأرباح والخسائر	ب" & vbLf)
+        OnForm("FrmExcel", Sub(f)
+                               Dim E = DirectCast(f, FrmExcel)
+                               E.FileName.Text = X : E.Sheet.Text = "Sheet1"
+                               E.CmdRead.PerformClick()
+                               E.CmdYes.PerformClick()
+                           End Sub)
+        QN.CmdXls.PerformClick()
+        Assert.Equal("21 31", QN.DG(2, 1).Value & " " & QN.DG(2, 2).Value)
+        Assert.Equal("25", QN.Maden.Text)
+        Assert.Equal("0", QN.Betwen.Text)
+        QN.SNumRec.Text = "1"
+        TestEnv.AnswerWith(DialogResult.Yes)
+        QN.CmdSave.PerformClick()
+        Assert.Contains("رقم السند المدخل موجود مسبقاً", TestEnv.Boxes.Last)
+        Assert.Equal(1, Count("SELECT * FROM [ACC_D]"))
+        QN.CmdSave.PerformClick()
+        Assert.Equal("2", Rows("SELECT [NumRec] FROM [ACC_D] Where [Number] = 2").Rows(0)(0))
+        Assert.Equal("25/80/55دائن", Bal("21"))
+        Assert.Equal("0/25/25دائن", Bal("31"))
+    End Sub
+
+    ' Q2: FrmQA1's P02 numbers NumB, FrmQA2's P02 numbers the cash vouchers' NumRec, both by date.
+    <Fact>
+    Public Sub Q2_Renumber_FollowsDates()
+        Company(False)
+        Dim QA = Job(Of FrmQA1)(Main.MenuQ1)
+        For Each Back In {0, 3}
+            Dim QN = Job(Of FrmQN1)(QA.P05)
+            QN.SDate.Value = Now.Date.AddDays(-Back)
+            TypeCell(QN, QN.DG, 0, 0, "5") : TypeCell(QN, QN.DG, 2, 0, "11")
+            TypeCell(QN, QN.DG, 1, 1, "5") : TypeCell(QN, QN.DG, 2, 1, "21")
+            TestEnv.AnswerWith(DialogResult.No)
+            QN.CmdSave.PerformClick()
+            QN.Close()
+        Next
+        Assert.Equal("1 2", Col("SELECT [NumB] FROM [ACC_D] Order By [Number]"))
+        QA.P06.PerformClick()
+        TestEnv.AnswerWith(DialogResult.Yes)
+        QA.P02.PerformClick()
+        Assert.Contains("ترقيم لا يمكنك الرجوع عنه", TestEnv.Boxes.Last)
+        Assert.Equal("2 1", Col("SELECT [NumB] FROM [ACC_D] Order By [Number]"))
+        Assert.Equal("1", QA.DG(1, 0).Value & "")
+        QA.Close()
+
+        Dim QA2 = Job(Of FrmQA2)(Main.MenuQ2)
+        For Each Back In {0, 3}
+            Dim QN = Job(Of FrmQN2)(QA2.P05)
+            QN.SDate.Value = Now.Date.AddDays(-Back)
+            TypeCell(QN, QN.DG, 0, 0, "5") : TypeCell(QN, QN.DG, 2, 0, "21")
+            TestEnv.AnswerWith(DialogResult.No)
+            QN.CmdSave.PerformClick()
+            QN.Close()
+        Next
+        Assert.Equal("1 2", Col("SELECT [NumRec] FROM [ACC_D] Where [Code] = 1 Order By [Number]"))
+        QA2.P06.PerformClick()
+        TestEnv.AnswerWith(DialogResult.Yes)
+        QA2.P02.PerformClick()
+        Assert.Equal("2 1", Col("SELECT [NumRec] FROM [ACC_D] Where [Code] = 1 Order By [Number]"))
+        QA2.Close()
+    End Sub
+
+    ' Q3: a daily cash voucher through MenuQ2 › FrmQA2 › FrmQN2: refused without a cash account,
+    ' every line posted against the cash account, re-posted after an edit, printed, its journal
+    ' view and back (CmdMaster both ways), deleted with the posting reversed.
+    <Theory, InlineData(False), InlineData(True)>
+    Public Sub Q3_CashVoucher_PostsAgainstCash(ByVal IsSql As Boolean)
+        Company(IsSql)
+        Dim QA = Job(Of FrmQA2)(Main.MenuQ2)
+        Dim QN = Job(Of FrmQN2)(QA.P05)
+        Assert.Equal("الصندوق", QN.NameD.Text)
+        QN.CodeD.Text = ""
+        TypeCell(QN, QN.DG, 0, 0, "70") : TypeCell(QN, QN.DG, 2, 0, "21")
+        TypeCell(QN, QN.DG, 1, 1, "30") : TypeCell(QN, QN.DG, 2, 1, "31")
+        QN.CmdSave.PerformClick()
+        Assert.Contains("دون إدخال الحساب النقدي", TestEnv.Boxes.Last)
+        Assert.Equal(0, Count("SELECT * FROM [ACC_D]"))
+        QN.CodeD.Text = "11"
+        TestEnv.AnswerWith(DialogResult.Yes)
+        QN.CmdSave.PerformClick()
+        Assert.Equal("1/سند نقدي/11/70/30", Col("SELECT [Code], [NoInv], [CodeD], [Maden], [Daen] FROM [ACC_D]"))
+        Assert.Equal("70/30/40مدين", Bal("11"))
+        Assert.Equal("0/70/70دائن", Bal("21"))
+        Assert.Equal("30/0/30مدين", Bal("31"))
+        TypeCell(QN, QN.DG, 0, 0, "90")
+        QN.CmdSave.PerformClick()
+        Assert.Equal("90/30/60مدين", Bal("11"))
+        Assert.Equal("0/90/90دائن", Bal("21"))
+        Assert.Equal(2, Count("SELECT * FROM [ACC_E]"))
+        Assert.Contains("21	الحوالات	0	90", Report(Sub() QN.CmdPrint.PerformClick()))
+
+        Dim J = Job(Of FrmQN1)(QN.CmdMaster)
+        Assert.True(J.CmdMaster.Visible And Not J.CmdSave.Visible)
+        Assert.Equal("سند نقدي", J.CmdMaster.Text)
+        Assert.Equal("11 21 31", String.Join(" ", Enumerable.Range(0, 3).Select(Function(R) J.DG(2, R).Value)))
+        QN.Close()
+        QN = Job(Of FrmQN2)(J.CmdMaster)
+        Assert.Equal("90", QN.Maden.Text)
+        QN.Close() : J.Close()
+
+        QA.P06.PerformClick()
+        QA.DG.Rows(0).Selected = True
+        QA.P03.PerformClick()
+        Assert.Equal(0, Count("SELECT * FROM [ACC_D]") + Count("SELECT * FROM [ACC_E]"))
+        For Each C In {"11", "21", "31"}
+            Assert.Equal(Zero, Bal(C))
+        Next
+        QA.Close()
+    End Sub
+
+    ' Q4: a receipt and a payment slip through MenuQ3 › FrmQA3 › FrmQN3: refused without a counter
+    ' account, posted, the slip printed with its amount in words (Report.mdb), the list printed,
+    ' both deleted with the posting reversed.
+    <Theory, InlineData(False), InlineData(True)>
+    Public Sub Q4_PaymentReceiptSlips(ByVal IsSql As Boolean)
+        Company(IsSql)
+        Dim QA = Job(Of FrmQA3)(Main.MenuQ3)
+        QA.NoInv.SelectedIndex = 1
+        Dim QN = Job(Of FrmQN3)(QA.P05)
+        Assert.Equal("إيصال قبض", QN.NoInv.Text)
+        Assert.Equal("الصندوق", QN.NameD.Text)
+        QN.Amount.Text = "125.5"
+        QN.CmdSave.PerformClick()
+        Assert.Contains("دون إدخال الحساب المقابل", TestEnv.Boxes.Last)
+        QN.SCode.Text = "21"
+        TestEnv.AnswerWith(DialogResult.Yes)
+        QN.CmdSave.PerformClick()
+        Assert.Equal("2/إيصال قبض/11/125.5/0", Col("SELECT [Code], [NoInv], [CodeD], [Maden], [Daen] FROM [ACC_D]"))
+        Assert.Equal("125.5/0/125.5مدين", Bal("11"))
+        Assert.Equal("0/125.5/125.5دائن", Bal("21"))
+        Dim P = Report(Sub() QN.CmdPrint.PerformClick())
+        Assert.Contains("Report6.rpt", P)
+        Assert.Contains("مئة وخمسة وعشرون	خمسون	دولار	سنت", P)
+
+        TestEnv.AnswerWith(DialogResult.No)
+        QN.CmdNew.PerformClick()
+        QN.NoInv.Text = "إيصال دفع" : QN.SCode.Text = "31" : QN.Amount.Text = "40"
+        TestEnv.AnswerWith(DialogResult.Yes)
+        QN.CmdSave.PerformClick()
+        Assert.Equal("125.5/40/85.5مدين", Bal("11"))
+        Assert.Equal("40/0/40مدين", Bal("31"))
+        QN.Close()
+
+        QA.NoInv.SelectedIndex = 0
+        Assert.Equal(2, QA.DG.RowCount)
+        P = Report(Sub() QA.P10.PerformClick())
+        Assert.Contains("إيصال دفع", P)
+        QA.DG.SelectAll()
+        QA.P03.PerformClick()
+        Assert.Equal(0, Count("SELECT * FROM [ACC_D]") + Count("SELECT * FROM [ACC_E]"))
+        For Each C In {"11", "21", "31"}
+            Assert.Equal(Zero, Bal(C))
+        Next
+        QA.Close()
+    End Sub
+
+    ' Q5: MenuQ4 › FrmQA4 lists the sub-accounts with a balance; "=" settles a debit and a credit
+    ' balance against a counter account in one journal voucher, which is posted when the user posts
+    ' without asking (Constants.Check12) and listed with the journal vouchers.
+    <Theory, InlineData(False), InlineData(True)>
+    Public Sub Q5_Settlement_ZeroesBalances(ByVal IsSql As Boolean)
+        Company(IsSql)
+        Dim QN = Job(Of FrmQN1)(Job(Of FrmQA1)(Main.MenuQ1).P05)
+        TypeCell(QN, QN.DG, 0, 0, "100") : TypeCell(QN, QN.DG, 2, 0, "11")
+        TypeCell(QN, QN.DG, 1, 1, "100") : TypeCell(QN, QN.DG, 2, 1, "21")
+        TestEnv.AnswerWith(DialogResult.Yes)
+        QN.CmdSave.PerformClick()
+        QN.Close() : Top(Of FrmQA1).Close()
+        Users_Check(12) = True
+        Dim QA = Job(Of FrmQA4)(Main.MenuQ4)
+        Assert.Equal("11 21", String.Join(" ", Enumerable.Range(0, QA.DG.RowCount).Select(Function(R) QA.DG(1, R).Value)))
+        For R = 0 To 1
+            TypeCell(QA, QA.DG, 6, R, "=") : TypeCell(QA, QA.DG, 7, R, "31")
+            Assert.Equal("الأرباح والخسائر", QA.DG(8, R).Value)
+            Assert.Equal("0", QA.DG(11, R).Value & "")
+        Next
+        QA.CmdSave.PerformClick()
+        Assert.Contains("هل أنت متأكد من حفظ التسوية", TestEnv.Boxes.Last)
+        For Each C In {"11", "21", "31"}
+            Assert.Equal("100/100/0", Bal(C))
+        Next
+        Assert.Equal(0, QA.DG.RowCount)
+        Assert.Equal(4, Count("SELECT * FROM [ACC_E] Where [Number] = 2"))
+        Assert.Equal("200/200", Col("SELECT [Maden], [Daen] FROM [ACC_D] Where [Number] = 2"))
+        Dim L = Job(Of FrmQA1)(Main.MenuQ1)
+        Assert.Equal(2, L.DG.RowCount)
+        L.Close() : QA.Close()
+    End Sub
+
+    ' Q6: MenuQ5 › FrmQA5 (empty until refreshed) lists the day's lines of every voucher type with both totals, leaves out
+    ' an unticked type, and a double click opens the line's own voucher.
+    <Theory, InlineData(False), InlineData(True)>
+    Public Sub Q6_DayBook_TotalsAndDrillDown(ByVal IsSql As Boolean)
+        Company(IsSql)
+        TestEnv.AnswerWith(DialogResult.Yes)
+        Dim QN = Job(Of FrmQN1)(Job(Of FrmQA1)(Main.MenuQ1).P05)
+        TypeCell(QN, QN.DG, 0, 0, "100") : TypeCell(QN, QN.DG, 2, 0, "11")
+        TypeCell(QN, QN.DG, 1, 1, "100") : TypeCell(QN, QN.DG, 2, 1, "21")
+        QN.CmdSave.PerformClick()
+        QN.Close() : Top(Of FrmQA1).Close()
+        Dim QC = Job(Of FrmQN2)(Job(Of FrmQA2)(Main.MenuQ2).P05)
+        TypeCell(QC, QC.DG, 0, 0, "70") : TypeCell(QC, QC.DG, 2, 0, "21")
+        QC.CmdSave.PerformClick()
+        QC.Close() : Top(Of FrmQA2).Close()
+
+        Dim DB = Job(Of FrmQA5)(Main.MenuQ5)
+        Assert.Equal("عدد الحركات : 0", DB.TQty.Text) ' opens empty until refreshed
+        DB.P07.PerformClick()
+        Assert.Equal("عدد الحركات : 3", DB.TQty.Text)
+        Assert.Equal("مجموع مدين : 170", DB.Maden.Text)
+        Assert.Equal("مجموع دائن : 170", DB.Daen.Text)
+        Assert.Equal("سند قيد سند قيد سند نقدي", String.Join(" ", Enumerable.Range(0, 3).Select(Function(R) DB.DG(4, R).Value)))
+        DB.DG.CurrentCell = DB.DG(1, 2)
+        Invoke(DB, "DG_CellDoubleClick", DB.DG, New DataGridViewCellEventArgs(1, 2))
+        Until(Function() Top(Of FrmQN2)() IsNot Nothing)
+        Assert.Equal("70", Top(Of FrmQN2).Maden.Text)
+        Top(Of FrmQN2).Close()
+        DB.List1.SetItemChecked(1, False)
+        DB.P07.PerformClick()
+        Assert.Equal("عدد الحركات : 2", DB.TQty.Text)
+        DB.Close()
+    End Sub
+
+End Class
