@@ -149,7 +149,7 @@ Public Class FrmBN5
                         AAdapt.SelectCommand.Parameters.AddWithValue("@City", TextValue)
                         AAdapt.Fill(DS, "ACC_W")
                     End If
-                    If DS.Tables("ACC_W").Rows.Count > 0 Then .Item(0, Row).Value = DS.Tables("ACC_W").Rows(0).Item("City").ToString()
+                    If DS.Tables("Card1").Rows.Count > 0 Then .Item(0, Row).Value = DS.Tables("ACC_W").Rows(0).Item("City").ToString()
                     DS.Clear()
                 End If
             End With

@@ -154,7 +154,7 @@ Public Class FrmCA6
                 End If
                 If PassGo Then
                     Data_Delete("ACC_W", " Where [Number] = " & DG.Item(0, dr.Index).Value)
-                    DG.Rows.RemoveAt(dr.Index)
+                    CType(dr.DataBoundItem, DataRowView).Row.Delete()
                 Else
                     MsgBox("لا تستطيع حذف المدينة الوجهة لأنها مرتبطة بجداول أخرى", MsgBoxStyle.Exclamation, STitle)
                 End If

@@ -114,6 +114,12 @@ Module Module1
         End If
         ' ACC_D's text columns that the lists match with Like '%…%' start empty, not NULL (FrmQA5).
         If TableNo = 12 Then F.AddRange({"CodeD", "NameD", "Note"}) : SValues &= ", '', '', ''"
+        ' A new user's Constants row (FrmCN2) is read back by FrmCN1 into its boxes: text and numbers
+        ' start empty, not NULL.
+        If TableNo = 4 Then
+            F.AddRange(Split("Money Money1 RMoney1 Money2 RMoney2 Money3 RMoney3 City Code1 Name1 Code2 Name2 Code3 Name3 Code4 Name4 Title1 Title2 Title3 DataBase SolM1 SolM2 SolM3 NumCode1 NumCode2 NumCode3 NumCode4 Digits"))
+            SValues &= Replace(Space(20), " ", ", ''") & Replace(Space(8), " ", ", 0")
+        End If
         Dim S As String = "INSERT INTO [" & STable & "] ([" & String.Join("], [", F) & "]) Values (" & SValues & ")"
         Try
             If DatabaseType = True Then

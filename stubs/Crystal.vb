@@ -37,7 +37,7 @@ Namespace Global.CrystalDecisions.CrystalReports.Engine
         End Sub
 
         Public Sub SetDataSource(ByVal DataSet As DataSet)
-            Data = DataSet
+            Data = DataSet.Copy()
         End Sub
 
         ' Each table: its name, a tab-separated header line, then one line per row.

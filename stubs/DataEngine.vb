@@ -324,7 +324,8 @@ Namespace Global.DataEngine
             If V Is Nothing OrElse TypeOf V Is DBNull Then Return DBNull.Value
             If TypeOf V Is Boolean Then Return If(CBool(V), 1L, 0L)
             If TypeOf V Is Date Then Return Iso(CDate(V))
-            If TypeOf V Is String Then Return V
+            ' A month-first date string, as SQL Server and Jet read it into a date column.
+            If TypeOf V Is String Then Return If(UsDate(CStr(V)).HasValue, CObj(Iso(UsDate(CStr(V)).Value)), V)
             If TypeOf V Is Char Then Return V.ToString
             If TypeOf V Is Double OrElse TypeOf V Is Single OrElse TypeOf V Is Decimal Then Return Convert.ToDouble(V)
             If TypeOf V Is [Enum] OrElse TypeOf V Is IConvertible AndAlso IsNumeric(V) Then Return Convert.ToInt64(V)

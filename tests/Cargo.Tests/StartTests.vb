@@ -3,8 +3,9 @@ Public Class StartTests
     <Fact>
     Public Sub Start_ReadsSettings_LocksMenus_ShowsReady()
         TestEnv.Fresh()
-        ' As My.Application's OnCreateMainForm does.
-        Dim f As FrmMain = Cargo.My.MyProject.Forms.FrmMain
+        ' A new main form, as My.Application's OnCreateMainForm creates it at start (other tests
+        ' keep the default instance open).
+        Dim f As New FrmMain
         f.Show()
         TestEnv.Pump()
         Assert.False(DatabaseType)
@@ -13,6 +14,7 @@ Public Class StartTests
         Assert.True(f.MenuF2.Enabled)
         Assert.Equal("Ready", f.SP1.Text)
         Assert.Contains(TestEnv.Boxes, Function(b) b.Contains("دارة الحماية"))
+        f.Timer1.Enabled = False
         f.Hide()
     End Sub
 End Class

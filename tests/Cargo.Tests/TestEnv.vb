@@ -30,6 +30,8 @@ Public Module TestEnv
             Directory.CreateDirectory(Path.GetDirectoryName(Path.Combine(dst, f)))
             File.Copy(Path.Combine(src, f), Path.Combine(dst, f), True)
         Next
+        Directory.CreateDirectory(Path.Combine(dst, "Data"))
+        Directory.CreateDirectory(Path.Combine(dst, "BackUp"))
         Boxes.Clear()
         Answer = DialogResult.OK
         ' A new timer each time: it ticks on the thread that runs this test.
@@ -50,7 +52,7 @@ Public Module TestEnv
             Boxes.Add(If(t Is Nothing, f.Text, CStr(t.GetValue(f))))
             Dim pick As Button = Nothing
             For Each b In f.Controls.OfType(Of Button)()
-                If b.DialogResult = Answer OrElse pick Is Nothing Then pick = b
+                If b.DialogResult = Answer OrElse b.Text = Answer.ToString OrElse pick Is Nothing Then pick = b
             Next
             If pick IsNot Nothing Then pick.PerformClick() Else f.Close()
         Next

@@ -77,12 +77,6 @@ Public Class WarehouseTests
                                                    w.OK_Button.PerformClick()
                                                End Sub)
                               o.CmdNew.PerformClick()
-                              ' FrmNew's SQL Server branch leaves the owner's Users row with no
-                              ' rights (Add_Rec_Empty); grant them as FrmCN2 would.
-                              If Sql Then
-                                  GeneralConnection(Name)
-                                  Data_UpDate("Users", "[Code] = 'True'" & String.Concat(Enumerable.Range(1, 169).Select(Function(i) ", [" & i & "] = 'True'")), " Where [Number] = 1")
-                              End If
                               OnForm("FrmPass", Sub(p)
                                                     Dim w = DirectCast(p, FrmPass)
                                                     w.UserName.Text = "owner" : w.PassWord.Text = "pw"
@@ -346,9 +340,10 @@ Public Class WarehouseTests
     End Sub
 
     ' W2 rules: an unknown waybill is not taken; a receipt number already used is refused and
-    ' replaced by the next; a line removed with F8 is released at the next save.
+    ' replaced by the next; a line removed with F8 is released at the next save; the list's
+    ' period follows the receipts when the user's settings ask for the whole period.
     <Fact>
-    Public Sub W2_UnknownWaybill_UsedNumber_RemovedLineReleased()
+    Public Sub W2_UnknownWaybill_UsedNumber_RemovedLine_WholePeriod()
         Company(False)
         Dim EN = Job(Of FrmEN2)(Job(Of FrmEA2)(Main.MenuS2).P05)
         TypeCell(EN, 0, 0, "999")
@@ -379,6 +374,17 @@ Public Class WarehouseTests
         Assert.Equal("1 0 0 2", Col("SELECT [Num_G] FROM [Ship_F] Order By [Id]"))
         Assert.Equal("3/30/1..3", Col("SELECT [NumTard], [KgAll], [STard] FROM [Ship_G] Where [Number] = 1"))
         EN.Close()
+
+        ' With "the whole period in lists" (Constants.Check6) the list starts at the oldest receipt.
+        Data_UpDate("Ship_G", "[Date] = '" & Format(Now.Date.AddMonths(-3), S_Date) & "'", " Where [Number] = 1")
+        Data_UpDate("Ship_G", "[Date] = '" & Today() & "'", " Where [Number] = 2")
+        Users_Check(6) = True
+        Dim A = Job(Of FrmEA2)(Main.MenuS2)
+        Users_Check(6) = False
+        Assert.Equal(Now.Date.AddMonths(-3), A.FDate.Value.Date)
+        A.P07.PerformClick()
+        Assert.Equal(2, A.DG.RowCount)
+        A.Close()
     End Sub
 
     ' W3: MenuS3 › FrmEA3 on consignment 101: scanned parcels 2 and 7 (a parcel not in it refused)
