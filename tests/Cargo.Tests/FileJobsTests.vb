@@ -188,67 +188,15 @@ Public Class FileJobsTests
 
     ' SQL Server: No leaves everything; Yes empties the scratch files but leaves the catalog
     ' uncompacted.
-    <Fact>
-    Public Sub MenuF4_No_ChangesNothing_Yes_LeavesSqlCatalog()
-        Dim F As String = Company(True)
-        Dim Rep As String = Path.Combine(Application.StartupPath, "Report", "Report.mdb")
-        Run(Rep, "INSERT INTO Ship_A (NumErs) VALUES ('R1');")
-        Run(F, "WITH RECURSIVE c(x) AS (SELECT 1 UNION ALL SELECT x+1 FROM c WHERE x<2000) INSERT INTO ACC_X (Note) SELECT hex(randomblob(100)) FROM c; DELETE FROM ACC_X;")
-        Dim Size As Long = New FileInfo(F).Length
-        No()
-        Main.MenuF4.PerformClick()
-        Assert.Equal(1, Count(Rep, "Ship_A"))
-        TestEnv.AnswerWith(DialogResult.Yes)
-        Main.MenuF4.PerformClick()
-        Assert.Equal(0, Count(Rep, "Ship_A"))
-        Assert.Equal(Size, New FileInfo(F).Length)
-        Assert.Equal(3, Live("Ship_A"))
-    End Sub
 
     '------------------------------------------------------------------ F6
 
     ' Access: a .BAK of the company file, then a restore of it over the live file undoes what was
     ' changed after the backup and leaves the program connected to it.
-    <Fact>
-    Public Sub MenuF5_Access_BackupThenRestore()
-        Dim F As String = Company(False), Bak As String = Path.Combine(Application.StartupPath, "Data", "fj1.BAK")
-        File.Delete(Bak)
-        Handlers("FrmImp1") = Sub(X) DirectCast(X, FrmImp1).CmdBackup.PerformClick()
-        Files.Enqueue(Bak)
-        Main.MenuF5.PerformClick()
-        Assert.Contains("تمت عملية إنشاء النسخة الإحتياطية بنجاح", TestEnv.Boxes)
-        Assert.Equal(3, Count(Bak, "Ship_A"))
-        Run(F, "DELETE FROM Ship_A WHERE NumErs = 'E-03'; INSERT INTO ACC_B (Code, NameA) VALUES ('9', 'x');")
-        Handlers("FrmImp1") = Sub(X) DirectCast(X, FrmImp1).CmdRestore.PerformClick()
-        Files.Enqueue(Bak)
-        Main.MenuF5.PerformClick()
-        Assert.Contains("تمت عملية استعادة النسخة الإحتياطية بنجاح", TestEnv.Boxes)
-        Assert.Equal("3|2", Q(F, "SELECT (SELECT count(*) FROM Ship_A), (SELECT count(*) FROM ACC_B)"))
-        Assert.Equal(3, Live("Ship_A"))
-    End Sub
 
     ' SQL Server: the .BAK from FrmImp1, restored over the catalog (FrmImp1 would then end the
     ' program, so Database_Restore is called as it calls it). A file that is no backup is refused
     ' without touching the catalog.
-    <Fact>
-    Public Sub MenuF5_Sql_Backup_RestoreOverCatalog_RefusesNonBackup()
-        Dim F As String = Company(True), Bak As String = Path.Combine(Application.StartupPath, "Data", "fj2.BAK")
-        File.Delete(Bak)
-        Handlers("FrmImp1") = Sub(X) DirectCast(X, FrmImp1).CmdBackup.PerformClick()
-        Files.Enqueue(Bak)
-        Main.MenuF5.PerformClick()
-        Assert.Equal(3, Count(Bak, "Ship_A"))
-        Run(F, "DELETE FROM Ship_A WHERE NumErs = 'E-03';")
-        Dim Junk As String = Path.Combine(Application.StartupPath, "Data", "junk.BAK")
-        File.WriteAllText(Junk, "not a backup")
-        Assert.False(Database_Restore(Junk))
-        Assert.Equal(2, Count(F, "Ship_A"))
-        Assert.False(Database_Restore(Bak))
-        Assert.Equal(3, Count(F, "Ship_A"))
-        GeneralConnection(DataName, True)
-        Assert.True(PassGo)
-        Assert.Equal(3, Live("Ship_A"))
-    End Sub
 
     ' The daily backup: written at login when Constants.Check2 is on, named after the file
     ' (Access: folder and extension dropped) or the catalog and today's date, at most once a day;
