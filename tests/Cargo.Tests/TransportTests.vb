@@ -26,7 +26,7 @@ Public Class TransportTests
     Public Sub Dispose() Implements IDisposable.Dispose
         Tm.Dispose()
         For Each F As Form In Application.OpenForms.Cast(Of Form).ToList
-            If F IsNot Main Then F.Close() : F.Dispose()
+            If Not TypeOf F Is FrmMain Then F.Close() : F.Dispose()
         Next
         Main.Hide()
     End Sub
