@@ -4,7 +4,7 @@ Imports System.Data.OleDb
 ''' <summary>
 ''' Criteria of the final accounts (MenuA4). Builds a scratch table TTi in Temp\Temp.mdb
 ''' (Create_Tables layout 3) of the accounts whose closing account ACC_A.NameKh is the chosen one,
-''' as FrmAA4 does for the trial balance, then opens FrmAN4 on it with tName = closing account,
+''' as FrmAA3 does for the trial balance, then opens FrmAN4 on it with tName = closing account,
 ''' CardG_Money/CardG_RMoney/CardG_SolM = currency and F_Date/T_Date = period. The balance sheet
 ''' also gets a row Number 0, the period's net profit or loss, which FrmAN4's roll-over (P03)
 ''' carries to the profit and loss account Users_Code2.

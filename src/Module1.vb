@@ -114,6 +114,8 @@ Module Module1
         End If
         ' ACC_D's text columns that the lists match with Like '%…%' start empty, not NULL (FrmQA5).
         If TableNo = 12 Then F.AddRange({"CodeD", "NameD", "Note"}) : SValues &= ", '', '', ''"
+        ' A new account's balances start at 0, not NULL: Make_HR adds to them (CDbl of their text).
+        If TableNo = 10 Then F.AddRange({"Maden", "Daen", "Rased"}) : SValues &= ", 0, 0, 0"
         ' A new user's Constants row (FrmCN2) is read back by FrmCN1 into its boxes: text and numbers
         ' start empty, not NULL.
         If TableNo = 4 Then
