@@ -12,7 +12,7 @@ Public Module TestEnv
 
     ' The folder the program's data files are built into (src/bin/Debug).
     Public Function BuiltData() As String
-        Dim d As New DirectoryInfo(AppDomain.CurrentDomain.BaseDirectory)
+        Dim d As New DirectoryInfo(Path.GetDirectoryName(GetType(TestEnv).Assembly.Location))
         Do While d IsNot Nothing
             Dim p = Path.Combine(d.FullName, "src", "bin", "Debug")
             If File.Exists(Path.Combine(p, "DataBase.Mdb")) Then Return p
@@ -24,6 +24,7 @@ Public Module TestEnv
     ' Lays fresh copies of the data files where the program looks for them (Application.StartupPath)
     ' and starts answering message boxes with OK.
     Public Sub Fresh()
+        If Not Leaving Then AddHandler AppDomain.CurrentDomain.ProcessExit, AddressOf LeaveNow : Leaving = True
         Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("en-US")
         Dim src = BuiltData(), dst = Application.StartupPath
         For Each f In {"DataBase.Mdb", "Data.dat", "Backup.dat", "back.jpg", "Report/Report.mdb", "Temp/Temp.mdb"}
@@ -38,6 +39,16 @@ Public Module TestEnv
         If BoxTimer IsNot Nothing Then BoxTimer.Dispose()
         BoxTimer = New Timer With {.Interval = 50}
         BoxTimer.Start()
+    End Sub
+
+    ' At the end of the run Mono's System.Drawing collects and finalizes the fonts left over, and
+    ' libgdiplus can free one twice and abort the test host after every test has passed. The host
+    ' leaves at once instead; this handler is added before any form is made, so it runs first.
+    Private Leaving As Boolean
+    Private Declare Sub ExitNow Lib "libc" Alias "_exit" (ByVal Code As Integer)
+
+    Private Sub LeaveNow(ByVal sender As Object, ByVal e As EventArgs)
+        ExitNow(0)
     End Sub
 
     ' The button the next message boxes are answered with (Yes, No, OK, Cancel).
