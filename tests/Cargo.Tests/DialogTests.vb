@@ -139,6 +139,32 @@ Public Class DialogTests
     ' FrmPanel: an empty Desc is refused; a picked row is edited in place; Delete asks, then
     ' removes. The ticker's rules: "قبل" shows a row Alert days ahead or less, "بعد" one at least
     ' Alert days away, "" only when the day gap equals Alert.
+    <Fact>
+    Public Sub S2_Panel_EmptyRefused_EditDelete_TickerRules()
+        Company(False)
+        Dim Refused = ""
+        Reminders(Sub(P)
+                      P.CmdSave.PerformClick()
+                      Refused = TestEnv.Boxes.Last & P.DG.RowCount
+                      Card(P, "قبل-ظاهر", 0, 0, "قبل")
+                      Card(P, "بعد-مخفي", 0, 1, "بعد")
+                      Card(P, "بعد-ظاهر", 0, 0, "بعد")
+                      Card(P, "محذوف", 0, 0, "")
+                      Pick(P, "قبل-ظاهر")
+                      P.Desc.Text = "قبل-معدل" : P.CmdSave.PerformClick()
+                      Pick(P, "محذوف")
+                      TestEnv.AnswerWith(DialogResult.Yes)
+                      P.CmdDel.PerformClick()
+                      TestEnv.AnswerWith(DialogResult.OK)
+                  End Sub)
+        Assert.Equal("! أدخل البيان أولاً0", Refused)
+        Assert.Equal("قبل-معدل بعد-مخفي بعد-ظاهر", Col("SELECT [Desc] FROM [Panel] Order By [Number]"))
+        Main.Label1.Text = "" ' a tick may have shown the cards while the editor was open
+        Until(Function() Main.Label1.Text.Contains("بعد-ظاهر"))
+        Assert.Contains("قبل-معدل", Main.Label1.Text)
+        Assert.DoesNotContain("بعد-مخفي", Main.Label1.Text)
+        Assert.DoesNotContain("محذوف", Main.Label1.Text)
+    End Sub
 
     ' FrmPass: a wrong password is refused and the window stays; a user without the owner flag
     ' and without rights 7 and 26 gets those rights off and the two [SP] filters.
@@ -308,6 +334,38 @@ Public Class DialogTests
 
     ' CmdXls of a journal voucher: lines written to a file by the program's own export (CmdXls1's
     ' Create_Excel_File) are read in FrmExcel and added to a new voucher, which saves them.
+    <Fact>
+    Public Sub ExcelImport_LinesAddedAndSaved()
+        Company(False)
+        Dim L = Job(Of FrmQA1)(Main.MenuQ1)
+        Dim Q1 = Job(Of FrmQN1)(L.P05)
+        Dim Lines = {"250,,11,الصندوق,أجور", ",250,41,الإرساليات,أجور", "40,,11,الصندوق,حوالة", ",40,21,الحوالات,حوالة"}
+        For r = 0 To 3
+            For c = 0 To 4 : Q1.DG(c, r).Value = Lines(r).Split(","c)(c) : Next
+        Next
+        Dim Xls = Path.Combine(Application.StartupPath, "Data", "X" & Date.Now.Ticks & ".xls")
+        Create_Excel_File(Xls, Q1.DG, 1)
+        L.P05.PerformClick()
+        Until(Function() Top(Of FrmQN1)() IsNot Q1)
+        Dim Q2 = Top(Of FrmQN1)()
+        Dim Read = 0
+        OnForm("FrmExcel", Sub(f)
+                               Dim x = DirectCast(f, FrmExcel)
+                               x.FileName.Text = Xls : x.CmdRead.PerformClick()
+                               Read = x.DG.RowCount
+                               x.CmdYes.PerformClick()
+                           End Sub)
+        Q2.CmdXls.PerformClick()
+        Assert.Equal(4, Read)
+        For r = 0 To 3
+            Assert.Equal(Lines(r), String.Join(",", Enumerable.Range(0, 5).Select(Function(c) Q2.DG(c, r + 1).Value & "")))
+        Next
+        Assert.Equal("290", Q2.Maden.Text)
+        TestEnv.AnswerWith(DialogResult.Yes)
+        Q2.CmdSave.PerformClick()
+        Assert.Equal("11/250/0 41/0/250 11/40/0 21/0/40", Col("SELECT [Code], [Maden], [Daen] FROM [ACC_E] Order By [Num]"))
+        Q1.Close() : Q2.Close() : L.Close()
+    End Sub
 
     ' FrmExcel: no file name and a missing sheet are refused with their messages and leave Yes
     ' off; Cancel returns Cancel and the voucher gets no lines.
