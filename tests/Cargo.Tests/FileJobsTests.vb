@@ -163,9 +163,6 @@ Public Class FileJobsTests
                               End Sub
         Handlers("FrmOpen") = Sub(X)
                                   Dim O As FrmOpen = X
-                                  ' FrmOpen is reused: the engine is set again, so that its CheckedChanged stores
-                                  ' it in this test's fresh DataBase.Mdb.
-                                  O.Option1.Checked = Not Sql : O.Option2.Checked = Sql
                                   If Sql Then O.Option1.Checked = True Else O.Option2.Checked = True
                                   O.CmdNew.PerformClick()
                                   Run(F, Fill)

@@ -33,6 +33,11 @@ Public Module TestEnv
         Next
         Directory.CreateDirectory(Path.Combine(dst, "Data"))
         Directory.CreateDirectory(Path.Combine(dst, "BackUp"))
+        ' The engine is read again from the fresh DataBase.Mdb, and the next FrmOpen is a new one
+        ' that shows it: a kept FrmOpen whose option is already set raises no CheckedChanged, so
+        ' the file would keep the other engine.
+        GetConnection()
+        Cargo.My.MyProject.Forms.FrmOpen = Nothing
         Boxes.Clear()
         Answer = DialogResult.OK
         ' A new timer each time: it ticks on the thread that runs this test.
