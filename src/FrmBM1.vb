@@ -1,6 +1,3 @@
-Imports System.Data.SqlClient
-Imports System.Data.OleDb
-Imports System.Text.RegularExpressions
 ''' <summary>
 ''' المفردات (item details): every parcel line (Ship_F) of the consignment tNumInv in tCity, from
 ''' all its packing statements, with sender and consignee. The item texts, quantity,
@@ -13,36 +10,6 @@ Public Class FrmBM1
     Dim Busy As Boolean
     Dim Changed As Boolean
 
-    Private Function Fill(ByVal T As String, ByVal S As String, ByVal ParamArray V() As Object) As DataTable
-        If DS.Tables.Contains(T) Then DS.Tables(T).Clear()
-        If DatabaseType = True Then
-            Dim A As New SqlDataAdapter(S, GSQLConnection)
-            For I As Integer = 0 To V.Length - 1 : A.SelectCommand.Parameters.AddWithValue("@P" & I, V(I)) : Next
-            A.Fill(DS, T)
-        Else
-            Dim A As New OleDbDataAdapter(Regex.Replace(S, "@P\d+", "?"), AccessConnection)
-            For I As Integer = 0 To V.Length - 1 : A.SelectCommand.Parameters.AddWithValue("@P" & I, V(I)) : Next
-            A.Fill(DS, T)
-        End If
-        Return DS.Tables(T)
-    End Function
-
-    Private Sub Run(ByVal S As String, ByVal ParamArray V() As Object)
-        Try
-            If DatabaseType = True Then
-                Dim C As New SqlCommand(S, GSQLConnection)
-                For I As Integer = 0 To V.Length - 1 : C.Parameters.AddWithValue("@P" & I, V(I)) : Next
-                C.ExecuteNonQuery()
-            Else
-                Dim C As New OleDbCommand(Regex.Replace(S, "@P\d+", "?"), AccessConnection)
-                For I As Integer = 0 To V.Length - 1 : C.Parameters.AddWithValue("@P" & I, V(I)) : Next
-                C.ExecuteNonQuery()
-            End If
-        Catch ex As Exception
-            MsgBox(ex.Message, MsgBoxStyle.OkOnly, STitle)
-        End Try
-    End Sub
-
     Private Function Cell(ByVal Rw As DataGridViewRow, ByVal C As String) As Double
         Return Val(Rw.Cells(C).Value & "")
     End Function
@@ -51,14 +18,14 @@ Public Class FrmBM1
         On Error Resume Next
         Busy = True
         DG.Rows.Clear()
-        Dim T As DataTable = Fill("Ship_E_F", "SELECT * FROM [Ship_E_F] Where [NumInv] = @P0 Order By [FromTard], [NumP]", tNumInv)
+        Dim T As DataTable = Data_Fill(DS, "Ship_E_F", "SELECT * FROM [Ship_E_F] Where [NumInv] = @P0 Order By [FromTard], [NumP]", tNumInv)
         For I As Integer = 0 To T.Rows.Count - 1
             Dim Rw As DataGridViewRow = DG.Rows(DG.Rows.Add())
             For Each C As DataGridViewColumn In DG.Columns
                 Rw.Cells(C.Index).Value = T.Rows(I)(C.Name).ToString
             Next
         Next
-        Dim A As DataTable = Fill("Ship_A", "SELECT [NumErs], [City] FROM [Ship_A] Where [Number] = @P0", tNumInv)
+        Dim A As DataTable = Data_Fill(DS, "Ship_A", "SELECT [NumErs], [City] FROM [Ship_A] Where [Number] = @P0", tNumInv)
         If A.Rows.Count > 0 Then Text = If(Is_Eng, "Items - ", "المفردات - ") & A.Rows(0)("NumErs").ToString & " / " & A.Rows(0)("City").ToString Else Text = If(Is_Eng, "Items - ", "المفردات - ") & tCity
         DS.Clear()
         Busy = False
@@ -85,7 +52,7 @@ Public Class FrmBM1
         Open_Net()
         Dim Nums As New List(Of Integer)
         For Each Rw As DataGridViewRow In DG.Rows
-            Run("UPDATE [Ship_F] SET [DescA] = @P0, [DescE] = @P1, [TypeA] = @P2, [TypeE] = @P3, [Num] = @P4, [SNum] = @P5, [Quality] = @P6, [SSize] = @P7, [SolOne] = @P8, [SolAll] = @P9 Where [Number] = @P10 And [NumP] = @P11", _
+            Data_Run("UPDATE [Ship_F] SET [DescA] = @P0, [DescE] = @P1, [TypeA] = @P2, [TypeE] = @P3, [Num] = @P4, [SNum] = @P5, [Quality] = @P6, [SSize] = @P7, [SolOne] = @P8, [SolAll] = @P9 Where [Number] = @P10 And [NumP] = @P11", _
                 Rw.Cells("DescA").Value & "", Rw.Cells("DescE").Value & "", Rw.Cells("TypeA").Value & "", Rw.Cells("TypeE").Value & "", Cell(Rw, "Num"), Cell(Rw, "Num") * Cell(Rw, "NumTrd"), _
                 Rw.Cells("Quality").Value & "", Rw.Cells("SSize").Value & "", Cell(Rw, "SolOne"), Cell(Rw, "SolAll"), Cell(Rw, "Number"), Cell(Rw, "NumP"))
             If Not Nums.Contains(Cell(Rw, "Number")) Then Nums.Add(Cell(Rw, "Number"))
@@ -93,10 +60,10 @@ Public Class FrmBM1
         ' Ship_E.Goods lists the distinct Arabic descriptions of its lines (as FrmBA6 writes it).
         For Each N As Integer In Nums
             Dim G As New List(Of String)
-            For Each R As DataRow In Fill("Goods", "SELECT [DescA] FROM [Ship_F] Where [Number] = @P0 Group By [DescA]", N).Rows
+            For Each R As DataRow In Data_Fill(DS, "Goods", "SELECT [DescA] FROM [Ship_F] Where [Number] = @P0 Group By [DescA]", N).Rows
                 If R("DescA").ToString <> "" Then G.Add(R("DescA").ToString)
             Next
-            Run("UPDATE [Ship_E] SET [Goods] = @P0 Where [Number] = @P1", Join(G.ToArray, " - "), N)
+            Data_Run("UPDATE [Ship_E] SET [Goods] = @P0 Where [Number] = @P1", Join(G.ToArray, " - "), N)
         Next
         DS.Clear()
         Close_Net()
@@ -132,7 +99,7 @@ Public Class FrmBM1
             Case "TypeA" : Rw.Cells("TypeE").Value = To_English(S)
             Case "TypeE" : Rw.Cells("TypeA").Value = To_Arabic(S)
             Case "DescA", "DescE"
-                Dim T As DataTable = Fill("Items2", "SELECT * FROM [Items2] Where [" & If(Nm = "DescA", "Item", "ItemE") & "] = @P0", S)
+                Dim T As DataTable = Data_Fill(DS, "Items2", "SELECT * FROM [Items2] Where [" & If(Nm = "DescA", "Item", "ItemE") & "] = @P0", S)
                 If T.Rows.Count > 0 Then Rw.Cells(If(Nm = "DescA", "DescE", "DescA")).Value = T.Rows(0)(If(Nm = "DescA", "ItemE", "Item")).ToString
         End Select
         If Rw.Cells("PType").Value & "" = "" Or Rw.Cells("PType").Value & "" = "كغ" Then

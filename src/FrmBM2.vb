@@ -1,6 +1,3 @@
-Imports System.Data.SqlClient
-Imports System.Data.OleDb
-Imports System.Text.RegularExpressions
 ''' <summary>
 ''' شهادة المنشأ (certificate of origin) of the consignment T_NumRec (Ship_A.Number) for invoice
 ''' model Type_Code: its lines in Ship_C (the fields of Ship_B with Notes) and the note Note4 of
@@ -12,36 +9,6 @@ Public Class FrmBM2
     Dim NumRec As Integer
     Dim Busy As Boolean
 
-    Private Function Fill(ByVal T As String, ByVal S As String, ByVal ParamArray V() As Object) As DataTable
-        If DS.Tables.Contains(T) Then DS.Tables(T).Clear()
-        If DatabaseType = True Then
-            Dim A As New SqlDataAdapter(S, GSQLConnection)
-            For I As Integer = 0 To V.Length - 1 : A.SelectCommand.Parameters.AddWithValue("@P" & I, V(I)) : Next
-            A.Fill(DS, T)
-        Else
-            Dim A As New OleDbDataAdapter(Regex.Replace(S, "@P\d+", "?"), AccessConnection)
-            For I As Integer = 0 To V.Length - 1 : A.SelectCommand.Parameters.AddWithValue("@P" & I, V(I)) : Next
-            A.Fill(DS, T)
-        End If
-        Return DS.Tables(T)
-    End Function
-
-    Private Sub Run(ByVal S As String, ByVal ParamArray V() As Object)
-        Try
-            If DatabaseType = True Then
-                Dim C As New SqlCommand(S, GSQLConnection)
-                For I As Integer = 0 To V.Length - 1 : C.Parameters.AddWithValue("@P" & I, V(I)) : Next
-                C.ExecuteNonQuery()
-            Else
-                Dim C As New OleDbCommand(Regex.Replace(S, "@P\d+", "?"), AccessConnection)
-                For I As Integer = 0 To V.Length - 1 : C.Parameters.AddWithValue("@P" & I, V(I)) : Next
-                C.ExecuteNonQuery()
-            End If
-        Catch ex As Exception
-            MsgBox(ex.Message, MsgBoxStyle.OkOnly, STitle)
-        End Try
-    End Sub
-
     Private Function Cell(ByVal Rw As DataGridViewRow, ByVal C As String) As Double
         Return Val(Rw.Cells(C).Value & "")
     End Function
@@ -51,7 +18,7 @@ Public Class FrmBM2
         On Error Resume Next
         Busy = True
         DG.Rows.Clear()
-        Dim T As DataTable = Fill(STable, "SELECT * FROM [" & STable & "] Where [Number] = @P0 And [Code] = @P1 Order By [NumP]", NumRec, Type_Code)
+        Dim T As DataTable = Data_Fill(DS, STable, "SELECT * FROM [" & STable & "] Where [Number] = @P0 And [Code] = @P1 Order By [NumP]", NumRec, Type_Code)
         For I As Integer = 0 To T.Rows.Count - 1
             Dim Rw As DataGridViewRow = DG.Rows(DG.Rows.Add())
             For Each C As DataGridViewColumn In DG.Columns
@@ -73,7 +40,7 @@ Public Class FrmBM2
 
     Private Sub Fill_Card()
         On Error Resume Next
-        Dim A As DataTable = Fill("Ship_A", "SELECT * FROM [Ship_A] Where [Number] = @P0", NumRec)
+        Dim A As DataTable = Data_Fill(DS, "Ship_A", "SELECT * FROM [Ship_A] Where [Number] = @P0", NumRec)
         If A.Rows.Count > 0 Then
             Note4.Text = A.Rows(0)("Note4").ToString
             Text = "شهادة المنشأ - نموذج " & Type_Code & " / " & A.Rows(0)("NumErs").ToString & " - " & A.Rows(0)("UserName").ToString
@@ -90,16 +57,16 @@ Public Class FrmBM2
         DG.EndEdit()
         Cursor = Cursors.WaitCursor
         Open_Net()
-        Run("DELETE FROM [Ship_C] Where [Number] = @P0 And [Code] = @P1", NumRec, Type_Code)
+        Data_Run("DELETE FROM [Ship_C] Where [Number] = @P0 And [Code] = @P1", NumRec, Type_Code)
         Dim J As Integer = 1
         For Each Rw As DataGridViewRow In DG.Rows
             If Rw.IsNewRow Or (Rw.Cells("DescA").Value & "" = "" And Rw.Cells("DescE").Value & "" = "") Then Continue For
-            Run("INSERT INTO [Ship_C] ([Number], [NumP], [Code], [DescA], [DescE], [TypeA], [TypeE], [NumTrd], [Num], [SolOne], [SolAll], [Lines], [Gomrok], [KgS], [KgAll], [Notes]) Values (@P0, @P1, @P2, @P3, @P4, @P5, @P6, @P7, @P8, @P9, @P10, @P11, @P12, @P13, @P14, @P15)", _
+            Data_Run("INSERT INTO [Ship_C] ([Number], [NumP], [Code], [DescA], [DescE], [TypeA], [TypeE], [NumTrd], [Num], [SolOne], [SolAll], [Lines], [Gomrok], [KgS], [KgAll], [Notes]) Values (@P0, @P1, @P2, @P3, @P4, @P5, @P6, @P7, @P8, @P9, @P10, @P11, @P12, @P13, @P14, @P15)", _
                 NumRec, J, Type_Code, Rw.Cells("DescA").Value & "", Rw.Cells("DescE").Value & "", Rw.Cells("TypeA").Value & "", Rw.Cells("TypeE").Value & "", Cell(Rw, "NumTrd"), Cell(Rw, "Num"), _
                 Cell(Rw, "SolOne"), Cell(Rw, "SolAll"), Rw.Cells("Lines").Value & "", Rw.Cells("Gomrok").Value & "", Cell(Rw, "KgS"), Cell(Rw, "KgAll"), Rw.Cells("Notes").Value & "")
             J += 1
         Next
-        Run("UPDATE [Ship_A] SET [Note4] = @P0 Where [Number] = @P1", Note4.Text, NumRec)
+        Data_Run("UPDATE [Ship_A] SET [Note4] = @P0 Where [Number] = @P1", Note4.Text, NumRec)
         DS.Clear()
         Close_Net()
         Cursor = Cursors.Default
@@ -128,7 +95,7 @@ Public Class FrmBM2
             Case "TypeA" : Rw.Cells("TypeE").Value = To_English(S)
             Case "TypeE" : Rw.Cells("TypeA").Value = To_Arabic(S)
             Case "DescA", "DescE"
-                Dim T As DataTable = Fill("Items2", "SELECT * FROM [Items2] Where [" & If(Nm = "DescA", "Item", "ItemE") & "] = @P0", S)
+                Dim T As DataTable = Data_Fill(DS, "Items2", "SELECT * FROM [Items2] Where [" & If(Nm = "DescA", "Item", "ItemE") & "] = @P0", S)
                 If T.Rows.Count > 0 Then Rw.Cells(If(Nm = "DescA", "DescE", "DescA")).Value = T.Rows(0)(If(Nm = "DescA", "ItemE", "Item")).ToString
         End Select
         Rw.Cells("SolAll").Value = Math.Round(Cell(Rw, "Num") * Cell(Rw, "SolOne"), Users_Digits)
@@ -168,12 +135,12 @@ Public Class FrmBM2
         If Whole <> 0 Then W(0) = NumberToArWord(Whole, True) & " كغ" : W(2) = NumberToEnWord(Whole, True) & " K.G"
         If Gr <> 0 Then W(0) &= " و" & NumberToArWord(Gr, True) & " غرام" : W(2) &= ", " & NumberToEnWord(Gr, True) & " G."
         If Val(NumTard.Text) <> 0 Then W(1) = NumberToArWord(NumTard.Text, True) & " طرد" : W(3) = NumberToEnWord(NumTard.Text, True) & " Boxs"
-        Run("DELETE FROM [Temp]")
-        Run("INSERT INTO [Temp] ([Number], [Total1], [Total2], [Money1], [Money2], [Text01], [Text02], [Text03], [Text04], [Text05], [Text06], [Text07], [Text08], [Text09], [Text10]) Values (@P0, '', '', '', '', @P1, '', @P2, '', @P3, '', @P4, '', '', '')", NumRec, W(0), W(1), W(2), W(3))
+        Data_Run("DELETE FROM [Temp]")
+        Data_Run("INSERT INTO [Temp] ([Number], [Total1], [Total2], [Money1], [Money2], [Text01], [Text02], [Text03], [Text04], [Text05], [Text06], [Text07], [Text08], [Text09], [Text10]) Values (@P0, '', '', '', '', @P1, '', @P2, '', @P3, '', @P4, '', '', '')", NumRec, W(0), W(1), W(2), W(3))
         DS.Clear()
-        Fill("Ship_A", "SELECT * FROM [Ship_A] Where [Number] = @P0", NumRec)
-        Fill("Ship_C", "SELECT * FROM [Ship_C] Where [Number] = @P0 And [Code] = @P1 Order By [NumP]", NumRec, Type_Code)
-        Fill("Temp", "SELECT * FROM [Temp] Where [Number] = @P0", NumRec)
+        Data_Fill(DS, "Ship_A", "SELECT * FROM [Ship_A] Where [Number] = @P0", NumRec)
+        Data_Fill(DS, "Ship_C", "SELECT * FROM [Ship_C] Where [Number] = @P0 And [Code] = @P1 Order By [NumP]", NumRec, Type_Code)
+        Data_Fill(DS, "Temp", "SELECT * FROM [Temp] Where [Number] = @P0", NumRec)
         ClassReport.Print_Crystal(DS, 55, True)
         DS.Clear()
     End Sub

@@ -1,6 +1,3 @@
-Imports System.Data.SqlClient
-Imports System.Data.OleDb
-Imports System.Text.RegularExpressions
 ''' <summary>
 ''' بيان التعبئة (packing data card, slot 7 of Is_Save/New_Edit): one Ship_E row with its parcel
 ''' lines in Ship_F, and its charges posted as a voucher in ACC_D/ACC_E (Code 3, NoInv "بيان
@@ -33,56 +30,18 @@ Public Class FrmBN1
     End Function
 
 #Region "Data"
-    ''' <summary>
-    ''' Fills DS table T from S. The values V are S's parameters @P0, @P1... in the order they
-    ''' appear (Access takes them as ?).
-    ''' </summary>
-    Private Function Fill(ByVal T As String, ByVal S As String, ByVal ParamArray V() As Object) As DataTable
-        If DS.Tables.Contains(T) Then DS.Tables(T).Clear()
-        If DatabaseType = True Then
-            Dim A As New SqlDataAdapter(S, GSQLConnection)
-            For I As Integer = 0 To V.Length - 1 : A.SelectCommand.Parameters.AddWithValue("@P" & I, V(I)) : Next
-            A.Fill(DS, T)
-        Else
-            Dim A As New OleDbDataAdapter(Regex.Replace(S, "@P\d+", "?"), AccessConnection)
-            For I As Integer = 0 To V.Length - 1 : A.SelectCommand.Parameters.AddWithValue("@P" & I, V(I)) : Next
-            A.Fill(DS, T)
-        End If
-        Return DS.Tables(T)
-    End Function
-
-    ''' <summary>
-    ''' Runs one write with its values as parameters, as Fill does. A failure is shown and the save
-    ''' goes on, like Data_UpDate.
-    ''' </summary>
-    Private Sub Run(ByVal S As String, ByVal ParamArray V() As Object)
-        Try
-            If DatabaseType = True Then
-                Dim C As New SqlCommand(S, GSQLConnection)
-                For I As Integer = 0 To V.Length - 1 : C.Parameters.AddWithValue("@P" & I, V(I)) : Next
-                C.ExecuteNonQuery()
-            Else
-                Dim C As New OleDbCommand(Regex.Replace(S, "@P\d+", "?"), AccessConnection)
-                For I As Integer = 0 To V.Length - 1 : C.Parameters.AddWithValue("@P" & I, V(I)) : Next
-                C.ExecuteNonQuery()
-            End If
-        Catch ex As Exception
-            MsgBox(ex.Message, MsgBoxStyle.OkOnly, STitle)
-        End Try
-    End Sub
-
     ''' <summary>UPDATE STable SET each field of F (comma list) to V, Where [Number] = N.</summary>
     Private Sub Set_Row(ByVal STable As String, ByVal F As String, ByVal V As List(Of Object), ByVal N As Integer)
         Dim S() As String = Split(F, ",")
         For I As Integer = 0 To S.Length - 1 : S(I) = "[" & S(I) & "] = @P" & I : Next
         V.Add(N)
-        Run("UPDATE [" & STable & "] SET " & Join(S, ", ") & " Where [Number] = @P" & S.Length, V.ToArray)
+        Data_Run("UPDATE [" & STable & "] SET " & Join(S, ", ") & " Where [Number] = @P" & S.Length, V.ToArray)
     End Sub
 
     Private Sub Add_Row(ByVal STable As String, ByVal F As String, ByVal V As List(Of Object))
         Dim S() As String = Split(F, ","), P(S.Length - 1) As String
         For I As Integer = 0 To S.Length - 1 : P(I) = "@P" & I : Next
-        Run("INSERT INTO [" & STable & "] ([" & Join(S, "], [") & "]) Values (" & Join(P, ", ") & ")", V.ToArray)
+        Data_Run("INSERT INTO [" & STable & "] ([" & Join(S, "], [") & "]) Values (" & Join(P, ", ") & ")", V.ToArray)
     End Sub
 
     Private Function Cell(ByVal Rw As DataGridViewRow, ByVal C As String) As Double
@@ -117,7 +76,7 @@ Public Class FrmBN1
         On Error Resume Next
         Busy = True
         Dim R As DataRow = Nothing, F() As String = Split(PartyF, ","), B() As TextBox = Party()
-        Dim T As DataTable = Fill("Ship_E", "SELECT * FROM [Ship_E] Where [Number] = @P0", NumRec)
+        Dim T As DataTable = Data_Fill(DS, "Ship_E", "SELECT * FROM [Ship_E] Where [Number] = @P0", NumRec)
         If T.Rows.Count > 0 Then R = T.Rows(0) Else NumRec = 0
         For Each C As TextBox In B : C.Text = "" : Next
         SDate.Value = Now.Date : Note.Text = "" : Text04.Text = "" : Sum02.Text = 0 : Sum03.Text = 0 : SolKg.Text = 0
@@ -164,7 +123,7 @@ Public Class FrmBN1
         End If
         ' Lines: a line whose range starts where the line above starts is an item of the same parcels.
         DG.Rows.Clear()
-        Dim L As DataTable = Fill("Ship_F", "SELECT * FROM [Ship_F] Where [Number] = @P0 Order By [NumP]", NumRec)
+        Dim L As DataTable = Data_Fill(DS, "Ship_F", "SELECT * FROM [Ship_F] Where [Number] = @P0 Order By [NumP]", NumRec)
         For I As Integer = 0 To L.Rows.Count - 1
             Dim Rw As DataGridViewRow = DG.Rows(DG.Rows.Add())
             For Each C As DataGridViewColumn In DG.Columns
@@ -236,7 +195,7 @@ Public Class FrmBN1
         Dim C() As TextBox = {Nothing, SCode1, SCode2, SCode3}, N() As TextBox = {Nothing, Name1, Name2, Name3}
         NumCode(I) = 0 : N(I).Text = ""
         If C(I).Text = "" Then Exit Sub
-        Dim T As DataTable = Fill("ACC_A", "SELECT [Number], [Name] FROM [ACC_A] Where [Code] = @P0 And [NoName] = @P1", C(I).Text, False)
+        Dim T As DataTable = Data_Fill(DS, "ACC_A", "SELECT [Number], [Name] FROM [ACC_A] Where [Code] = @P0 And [NoName] = @P1", C(I).Text, False)
         If T.Rows.Count > 0 Then NumCode(I) = Val(T.Rows(0)("Number").ToString) : N(I).Text = T.Rows(0)("Name").ToString
     End Sub
 
@@ -249,10 +208,10 @@ Public Class FrmBN1
         Dim B() As TextBox = Party(), P As Integer = K * 6, T As DataTable
         If ByCode Then
             If B(P).Text = "" Then Exit Sub
-            T = Fill("ACC_B" & K, "SELECT * FROM [ACC_B] Where [Code] = @P0 And [NoName] = @P1", B(P).Text, False)
+            T = Data_Fill(DS, "ACC_B" & K, "SELECT * FROM [ACC_B] Where [Code] = @P0 And [NoName] = @P1", B(P).Text, False)
         Else
             If B(P + 1).Text = "" Or B(P).Text <> "" Then Exit Sub
-            T = Fill("ACC_B" & K, "SELECT * FROM [ACC_B] Where [NameA] = @P0 And [NoName] = @P1", B(P + 1).Text, False)
+            T = Data_Fill(DS, "ACC_B" & K, "SELECT * FROM [ACC_B] Where [NameA] = @P0 And [NoName] = @P1", B(P + 1).Text, False)
         End If
         If T.Rows.Count = 0 Then Exit Sub
         Dim R As DataRow = T.Rows(0), Ph As New List(Of String)
@@ -271,12 +230,12 @@ Public Class FrmBN1
     Private Sub Read_Item(ByVal Rw As DataGridViewRow, ByVal Col As String)
         Dim S As String = Rw.Cells(Col).Value & "", Other As String = If(Col = "DescA", "DescE", "DescA")
         If S = "" Then Exit Sub
-        Dim T As DataTable = Fill("Items2", "SELECT * FROM [Items2] Where [" & If(Col = "DescA", "Item", "ItemE") & "] = @P0", S)
+        Dim T As DataTable = Data_Fill(DS, "Items2", "SELECT * FROM [Items2] Where [" & If(Col = "DescA", "Item", "ItemE") & "] = @P0", S)
         If T.Rows.Count = 0 Then Exit Sub
         Dim Num As Integer = Val(T.Rows(0)("Number").ToString), Price As String = T.Rows(0)("Price").ToString
         If Rw.Cells(Other).Value & "" = "" Then Rw.Cells(Other).Value = T.Rows(0)(If(Col = "DescA", "ItemE", "Item")).ToString
         If Users_Check(11) Then
-            Dim P As DataTable = Fill("Items3", "SELECT * FROM [Items3] Where [Number] = @P0 And [City] = @P1", Num, City.Text)
+            Dim P As DataTable = Data_Fill(DS, "Items3", "SELECT * FROM [Items3] Where [Number] = @P0 And [City] = @P1", Num, City.Text)
             If P.Rows.Count > 0 Then
                 Rw.Cells("SolOne").Value = P.Rows(0)("Price").ToString : Rw.Cells("PType").Value = P.Rows(0)("Type").ToString
             Else
@@ -287,7 +246,7 @@ Public Class FrmBN1
 
     ''' <summary>Ok is False when another row already has the statement number.</summary>
     Private Sub Is_Older()
-        Ok = Fill("Older", "SELECT [Number] FROM [Ship_E] Where [NumRec] = @P0 And [Number] <> @P1", SNumRec.Text, NumRec).Rows.Count = 0
+        Ok = Data_Fill(DS, "Older", "SELECT [Number] FROM [Ship_E] Where [NumRec] = @P0 And [Number] <> @P1", SNumRec.Text, NumRec).Rows.Count = 0
     End Sub
 #End Region
 
@@ -301,14 +260,14 @@ Public Class FrmBN1
     ''' </summary>
     Private Sub Post_Voucher()
         If Num_G > 0 Then
-            For Each R As DataRow In Fill("ACC_E", "SELECT * FROM [ACC_E] Where [Number] = @P0 Order By [Num]", Num_G).Rows
+            For Each R As DataRow In Data_Fill(DS, "ACC_E", "SELECT * FROM [ACC_E] Where [Number] = @P0 Order By [Num]", Num_G).Rows
                 If Val(R("Maden").ToString) <> 0 Then
                     Make_HR(-Val(R("Maden").ToString), Val(R("SolM").ToString), R("Money").ToString, True, R("Code").ToString)
                 Else
                     Make_HR(-Val(R("Daen").ToString), Val(R("SolM").ToString), R("Money").ToString, False, R("Code").ToString)
                 End If
             Next
-            Run("DELETE FROM [ACC_E] Where [Number] = @P0", Num_G)
+            Data_Run("DELETE FROM [ACC_E] Where [Number] = @P0", Num_G)
         End If
         Dim SNote As String = "بيان تعبئة رقم " & SNumRec.Text & " - " & NumErs.Text & " / " & City.Text
         Dim Acc() As TextBox = {Nothing, SCode1, SCode2, SCode3}, Nm() As TextBox = {Nothing, Name1, Name2, Name3}
@@ -323,7 +282,7 @@ Public Class FrmBN1
             L.Add({3, 0, Val(Sum03.Text), Money1.Text, RMoney1.Text, Val(SolM1.Text), "حوالة " & SNote})
         End If
         If L.Count = 0 Then
-            If Num_G > 0 Then Run("DELETE FROM [ACC_D] Where [Number] = @P0", Num_G)
+            If Num_G > 0 Then Data_Run("DELETE FROM [ACC_D] Where [Number] = @P0", Num_G)
             Num_G = 0
             Exit Sub
         End If
@@ -331,7 +290,7 @@ Public Class FrmBN1
             Dim NB As Integer, SN As String = ""
             Read_NumB_ACC_D("بيان تعبئة", NB, SN)
             Num_G = Add_Rec_Empty(12, "ACC_D")
-            Run("UPDATE [ACC_D] SET [NumB] = @P0 Where [Number] = @P1", NB, Num_G)
+            Data_Run("UPDATE [ACC_D] SET [NumB] = @P0 Where [Number] = @P1", NB, Num_G)
         End If
         Dim Tot As Double = Math.Round(Val(Sum04.Text) + Val(Sum03.Text) * Val(SolM1.Text) / Users_SolM, Users_Digits)
         Set_Row("ACC_D", "Date,NumRec,NumInv,Code,NoInv,Maden,Daen,Betwen,Money,RMoney,SolM,NumCodeD,CodeD,NameD,Note,Send,SSend,UserName,LastDate", _
@@ -359,7 +318,7 @@ Public Class FrmBN1
         End If
         Post_Voucher()
         Dim Locked As String = ""
-        Dim A As DataTable = Fill("Ship_A", "SELECT [Locked] FROM [Ship_A] Where [Number] = @P0", NumInv)
+        Dim A As DataTable = Data_Fill(DS, "Ship_A", "SELECT [Locked] FROM [Ship_A] Where [Number] = @P0", NumInv)
         If A.Rows.Count > 0 Then Locked = A.Rows(0)("Locked").ToString
         Dim BCode As Integer = If(Code1.Checked, 0, If(Code3.Checked, 2, If(Code4.Checked, 3, 1)))
         Dim S2 As Double = If(Val(SolM2.Text) = 0, 1, Val(SolM2.Text))
@@ -374,7 +333,7 @@ Public Class FrmBN1
             "KgAll,KgS,KgO,SolKg,Sum01,Sum02,Sum03,Sum04,Sum05,Sum06,Sum07,Sum08,Sum09,Sum10,Text01,Text02,Text03,Text04,Text05,Goods," & _
             "NumCode1,Code1,Name1,NumCode3,Code3,Name3,NumCode2,Code2,Name2,Note,Locked,UserName,LastDate", V, NumRec)
         ' Lines are written again; Num_G (delivery receipt) of each line is kept.
-        Run("DELETE FROM [Ship_F] Where [Number] = @P0", NumRec)
+        Data_Run("DELETE FROM [Ship_F] Where [Number] = @P0", NumRec)
         Dim J As Integer = 0, Rows As New List(Of DataGridViewRow)
         For Each Rw As DataGridViewRow In DG.Rows
             If Used(Rw) Then Rows.Add(Rw)
@@ -498,13 +457,13 @@ Public Class FrmBN1
         On Error Resume Next
         Dim W() As String = {Words(Val(KgAll.Text), "كغ", "غرام", 1000), Words(Val(NumTard.Text), "طرد", "", 1), _
             Money_Words(Val(Sum04.Text), Users_Money), Money_Words(Val(Sum03.Text), Money1.Text), Money_Words(Val(Sum09.Text), Money2.Text)}
-        Run("DELETE FROM [Temp]")
+        Data_Run("DELETE FROM [Temp]")
         Add_Row("Temp", "Number,Total1,Total2,Money1,Money2,Text01,Text02,Text03,Text04,Text05,Text06,Text07,Text08,Text09,Text10", _
             New List(Of Object)({NumRec, "", "", Money1.Text, Money2.Text, W(0), W(1), W(2), W(3), W(4), "", "", "", "", ""}))
         DS.Clear()
-        Fill("Ship_E", "SELECT * FROM [Ship_E] Where [Number] = @P0", NumRec)
-        Fill("Ship_F", "SELECT * FROM [Ship_F] Where [Number] = @P0 Order By [NumP]", NumRec)
-        Fill("Temp", "SELECT * FROM [Temp] Where [Number] = @P0", NumRec)
+        Data_Fill(DS, "Ship_E", "SELECT * FROM [Ship_E] Where [Number] = @P0", NumRec)
+        Data_Fill(DS, "Ship_F", "SELECT * FROM [Ship_F] Where [Number] = @P0 Order By [NumP]", NumRec)
+        Data_Fill(DS, "Temp", "SELECT * FROM [Temp] Where [Number] = @P0", NumRec)
         ClassReport.Print_Crystal(DS, 52, True)
         DS.Clear()
     End Sub
@@ -518,7 +477,7 @@ Public Class FrmBN1
     End Function
 
     Private Function Money_Words(ByVal N As Double, ByVal M As String) As String
-        Dim T As DataTable = Fill("ACC_Y", "SELECT * FROM [ACC_Y] Where [Money] = @P0", M)
+        Dim T As DataTable = Data_Fill(DS, "ACC_Y", "SELECT * FROM [ACC_Y] Where [Money] = @P0", M)
         If T.Rows.Count = 0 Then Return Words(N, M, "", 0)
         Return Words(N, M, T.Rows(0)("PMoney").ToString, Val(T.Rows(0)("SolO").ToString))
     End Function
@@ -556,7 +515,7 @@ Public Class FrmBN1
         Read_NumErs(NumErs, LNumInv, Text10_List, City.Text)
         Text10.Text = ""
         Stage1 = ""
-        Dim T As DataTable = Fill("ACC_W", "SELECT * FROM [ACC_W] Where [City] = @P0", City.Text)
+        Dim T As DataTable = Data_Fill(DS, "ACC_W", "SELECT * FROM [ACC_W] Where [City] = @P0", City.Text)
         If T.Rows.Count > 0 Then Stage1 = T.Rows(0)("Stage1").ToString
         Code_CheckedChanged(Nothing, Nothing)
     End Sub
@@ -565,7 +524,7 @@ Public Class FrmBN1
         On Error Resume Next
         If Busy Then Exit Sub
         If Code2.Checked Then
-            Dim T As DataTable = Fill("ACC_W", "SELECT * FROM [ACC_W] Where [City] = @P0", City.Text)
+            Dim T As DataTable = Data_Fill(DS, "ACC_W", "SELECT * FROM [ACC_W] Where [City] = @P0", City.Text)
             If T.Rows.Count > 0 Then
                 Money2.Text = T.Rows(0)("Money").ToString : RMoney2.Text = T.Rows(0)("RMoney").ToString : SolM2.Text = T.Rows(0)("SolM").ToString
             End If

@@ -28,6 +28,24 @@ Module Module1
         End Try
     End Sub
 
+    ''' <summary>
+    ''' Fills table T of DS from SQL with its values as parameters, as Data_Run takes them, after
+    ''' emptying the rows it held; returns the table.
+    ''' </summary>
+    Public Function Data_Fill(ByVal DS As DataSet, ByVal T As String, ByVal SQL As String, ByVal ParamArray Values() As Object) As DataTable
+        If DS.Tables.Contains(T) Then DS.Tables(T).Clear()
+        If DatabaseType = True Then
+            Dim A As New SqlClient.SqlDataAdapter(SQL, GSQLConnection)
+            For I As Integer = 0 To Values.Length - 1 : A.SelectCommand.Parameters.AddWithValue("@P" & I, Values(I)) : Next
+            A.Fill(DS, T)
+        Else
+            Dim A As New OleDb.OleDbDataAdapter(Text.RegularExpressions.Regex.Replace(SQL, "@P\d+", "?"), AccessConnection)
+            For I As Integer = 0 To Values.Length - 1 : A.SelectCommand.Parameters.AddWithValue("@P" & I, Values(I)) : Next
+            A.Fill(DS, T)
+        End If
+        Return DS.Tables(T)
+    End Function
+
 
     ''' <summary>
     ''' SWhere is the whole condition with its keyword, e.g. " Where [Number] = 5". Without it
