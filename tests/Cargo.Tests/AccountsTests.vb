@@ -8,33 +8,7 @@ Imports System.Reflection
 Public Class AccountsTests
 
 #Region "Helpers"
-    Private Shared ReadOnly Pending As New List(Of KeyValuePair(Of String, Action(Of Form)))
-    Private Shared WithEvents Tm As Timer
     Private Shared Main As FrmMain
-
-    ' Runs Act once on the next shown form whose class is Name (a modal dialog the program opens).
-    Private Shared Sub OnForm(ByVal Name As String, ByVal Act As Action(Of Form))
-        Pending.Add(New KeyValuePair(Of String, Action(Of Form))(Name, Act))
-    End Sub
-
-    Private Shared Sub Tm_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles Tm.Tick
-        For Each f As Form In Application.OpenForms.Cast(Of Form).ToList
-            Dim i = Pending.FindIndex(Function(p) p.Key = f.GetType.Name)
-            If i >= 0 AndAlso f.Visible AndAlso f.IsHandleCreated Then
-                Dim a = Pending(i).Value
-                Pending.RemoveAt(i)
-                f.BeginInvoke(Sub() a(f))
-            End If
-        Next
-    End Sub
-
-    Private Shared Sub Until(ByVal Cond As Func(Of Boolean), Optional ByVal ms As Integer = 15000)
-        Dim t = Date.Now.AddMilliseconds(ms)
-        Do Until Cond() OrElse Date.Now > t
-            TestEnv.Pump(50)
-        Loop
-        Assert.True(Cond(), "timed out")
-    End Sub
 
     Private Shared Function Top(Of T As Form)() As T
         Return Application.OpenForms.OfType(Of T).LastOrDefault(Function(f) f.Visible)
@@ -52,11 +26,6 @@ Public Class AccountsTests
     ' A new company database on the chosen engine, opened and logged in as its owner.
     Private Shared Sub Company(ByVal Sql As Boolean)
         TestEnv.Fresh()
-        GetConnection()
-        Pending.Clear()
-        If Tm IsNot Nothing Then Tm.Dispose()
-        Tm = New Timer With {.Interval = 60}
-        Tm.Start()
         Main = Cargo.My.MyProject.Forms.FrmMain
         Main.Show()
         Until(Function() Not CBool(GetType(FrmMain).GetField("Def_Open", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Main)))
@@ -87,20 +56,6 @@ Public Class AccountsTests
         TestEnv.AnswerWith(DialogResult.OK)
     End Sub
 
-    Private Shared Function Rows(ByVal S As String) As DataTable
-        Dim DT As New DataTable
-        Dim Cn As Common.DbConnection = If(DatabaseType, CType(GSQLConnection, Common.DbConnection), AccessConnection)
-        Dim C = Cn.CreateCommand
-        C.CommandText = S
-        DT.Load(C.ExecuteReader)
-        Return DT
-    End Function
-
-    ' S's rows as text: fields joined by "/", rows by " ".
-    Private Shared Function Col(ByVal S As String) As String
-        Return String.Join(" ", Rows(S).Rows.Cast(Of DataRow).Select(Function(R) String.Join("/", R.ItemArray)))
-    End Function
-
     ' A grid's visible columns Cols (by header) as "a/b" per row, rows joined by " ".
     Private Shared Function Grid(ByVal DG As DataGridView, ParamArray Cols() As String) As String
         Return String.Join(" ", DG.Rows.Cast(Of DataGridViewRow).Select(Function(R) Cells(R, Cols)))
@@ -113,10 +68,6 @@ Public Class AccountsTests
     ' The row of account Code.
     Private Shared Function Line(ByVal DG As DataGridView, ByVal Code As String, ParamArray Cols() As String) As String
         Return Cells(DG.Rows.Cast(Of DataGridViewRow).First(Function(R) Cells(R, {"رمز الحساب"}) = Code), Cols)
-    End Function
-
-    Private Shared Function Invoke(ByVal o As Object, ByVal Name As String, ParamArray Args() As Object) As Object
-        Return o.GetType.GetMethod(Name, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(o, Args)
     End Function
 
     Private Shared Function Num(ByVal Code As String) As Integer

@@ -51,14 +51,6 @@ Public Class ConstantsTests
         Assert.True(Shown, GetType(T).Name & " not shown")
     End Sub
 
-    Private Shared Sub Until(ByVal Cond As Func(Of Boolean))
-        Dim t = Date.Now.AddSeconds(15)
-        Do Until Cond() OrElse Date.Now > t
-            TestEnv.Pump(50)
-        Loop
-        Assert.True(Cond(), "timed out")
-    End Sub
-
     ' A new company database on the chosen engine, opened and logged in as its owner.
     Private Shared Sub Company(ByVal Sql As Boolean)
         TestEnv.Fresh()
@@ -94,14 +86,6 @@ Public Class ConstantsTests
                                                             p.OK_Button.PerformClick()
                                                         End Sub)
     End Sub
-
-    Private Shared Function Rows(ByVal S As String) As DataTable
-        Dim DT As New DataTable
-        Dim C = If(DatabaseType, CType(GSQLConnection, Common.DbConnection), AccessConnection).CreateCommand
-        C.CommandText = S
-        DT.Load(C.ExecuteReader)
-        Return DT
-    End Function
 
     Private Shared Sub Exec(ByVal S As String)
         Dim C = If(DatabaseType, CType(GSQLConnection, Common.DbConnection), AccessConnection).CreateCommand

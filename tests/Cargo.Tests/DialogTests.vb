@@ -8,53 +8,11 @@ Imports System.Reflection
 Public Class DialogTests
 
 #Region "Helpers"
-    Private Shared ReadOnly Pending As New List(Of KeyValuePair(Of String, Action(Of Form)))
-    Private Shared WithEvents Tm As Timer
     Private Shared Main As FrmMain
-
-    ' Runs Act once on the next shown form whose class is Name (a modal dialog the program opens).
-    Private Shared Sub OnForm(ByVal Name As String, ByVal Act As Action(Of Form))
-        Pending.Add(New KeyValuePair(Of String, Action(Of Form))(Name, Act))
-    End Sub
-
-    Private Shared Sub Tm_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles Tm.Tick
-        For Each f As Form In Application.OpenForms.Cast(Of Form).ToList
-            Dim i = Pending.FindIndex(Function(p) p.Key = f.GetType.Name)
-            If i >= 0 AndAlso f.Visible AndAlso f.IsHandleCreated Then
-                Dim a = Pending(i).Value
-                Pending.RemoveAt(i)
-                f.BeginInvoke(Sub() a(f))
-            End If
-        Next
-    End Sub
-
-    Private Shared Sub Until(ByVal Cond As Func(Of Boolean), Optional ByVal ms As Integer = 15000)
-        Dim t = Date.Now.AddMilliseconds(ms)
-        Do Until Cond() OrElse Date.Now > t
-            TestEnv.Pump(50)
-        Loop
-        Assert.True(Cond(), "timed out")
-    End Sub
-
-    Private Shared Function Top(Of T As Form)() As T
-        Return Application.OpenForms.OfType(Of T).LastOrDefault
-    End Function
-
-    ' Clicks a menu item or button and returns the modeless form it opens.
-    Private Shared Function Job(Of T As Form)(ByVal Item As Object) As T
-        Item.PerformClick()
-        Until(Function() Top(Of T)() IsNot Nothing)
-        TestEnv.Pump(200)
-        Return Top(Of T)()
-    End Function
 
     ' A new company database on the chosen engine, opened and logged in as its owner.
     Private Shared Sub Company(ByVal Sql As Boolean)
         TestEnv.Fresh()
-        Pending.Clear()
-        If Tm IsNot Nothing Then Tm.Dispose()
-        Tm = New Timer With {.Interval = 60}
-        Tm.Start()
         Main = Cargo.My.MyProject.Forms.FrmMain
         Main.Show()
         Until(Function() Not CBool(GetType(FrmMain).GetField("Def_Open", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Main)))
@@ -83,14 +41,6 @@ Public Class DialogTests
         Users_Check(10) = True
         TestEnv.AnswerWith(DialogResult.OK)
     End Sub
-
-    ' S's rows as text: fields joined by "/", rows by " ".
-    Private Shared Function Col(ByVal S As String) As String
-        Dim DT As New DataTable, C = If(DatabaseType, CType(GSQLConnection, Common.DbConnection), AccessConnection).CreateCommand
-        C.CommandText = S
-        DT.Load(C.ExecuteReader)
-        Return String.Join(" ", DT.Rows.Cast(Of DataRow).Select(Function(R) String.Join("/", R.ItemArray)))
-    End Function
 
     ' FrmAA1's visible headers in display order.
     Private Shared Function Heads(ByVal DG As DataGridView) As String

@@ -7,6 +7,7 @@ Imports System.Reflection
 ' answers to the program's message boxes.
 Public Module TestEnv
     Public Boxes As New List(Of String)
+    Private ReadOnly Pending As New List(Of KeyValuePair(Of String, Action(Of Form)))
     Private Answer As DialogResult = DialogResult.OK
     Private WithEvents BoxTimer As Timer
 
@@ -39,6 +40,7 @@ Public Module TestEnv
         GetConnection()
         Cargo.My.MyProject.Forms.FrmOpen = Nothing
         Boxes.Clear()
+        Pending.Clear()
         Answer = DialogResult.OK
         ' A new timer each time: it ticks on the thread that runs this test.
         If BoxTimer IsNot Nothing Then BoxTimer.Dispose()
@@ -72,7 +74,61 @@ Public Module TestEnv
             Next
             If pick IsNot Nothing Then pick.PerformClick() Else f.Close()
         Next
+        For Each f As Form In Application.OpenForms.Cast(Of Form).ToList
+            Dim i = Pending.FindIndex(Function(p) p.Key = f.GetType.Name)
+            If i >= 0 AndAlso f.Visible AndAlso f.IsHandleCreated Then
+                Dim a = Pending(i).Value
+                Pending.RemoveAt(i)
+                f.BeginInvoke(Sub() a(f))
+            End If
+        Next
     End Sub
+
+    ' Runs Act once on the next shown form whose class is Name (a modal dialog the program opens).
+    Public Sub OnForm(ByVal Name As String, ByVal Act As Action(Of Form))
+        Pending.Add(New KeyValuePair(Of String, Action(Of Form))(Name, Act))
+    End Sub
+
+    ' Pumps until Cond holds, or fails after ms.
+    Public Sub Until(ByVal Cond As Func(Of Boolean), Optional ByVal ms As Integer = 15000)
+        Dim t = Date.Now.AddMilliseconds(ms)
+        Do Until Cond() OrElse Date.Now > t
+            Pump(50)
+        Loop
+        Assert.True(Cond(), "timed out")
+    End Sub
+
+    Public Function Top(Of T As Form)() As T
+        Return Application.OpenForms.OfType(Of T).LastOrDefault
+    End Function
+
+    ' Clicks a menu item or button and returns the modeless form it opens.
+    Public Function Job(Of T As Form)(ByVal Item As Object) As T
+        Item.PerformClick()
+        Until(Function() Top(Of T)() IsNot Nothing)
+        Pump(200)
+        Return Top(Of T)()
+    End Function
+
+    ' Calls a non-public method of a form (an event handler the test raises).
+    Public Function Invoke(ByVal o As Object, ByVal Name As String, ParamArray Args() As Object) As Object
+        Return o.GetType.GetMethod(Name, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(o, Args)
+    End Function
+
+    ' The rows of S on Cn, by default the open company database.
+    Public Function Rows(ByVal S As String, Optional ByVal Cn As Common.DbConnection = Nothing) As DataTable
+        Dim DT As New DataTable
+        If Cn Is Nothing Then Cn = If(DatabaseType, CType(GSQLConnection, Common.DbConnection), AccessConnection)
+        Dim C = Cn.CreateCommand
+        C.CommandText = S
+        DT.Load(C.ExecuteReader)
+        Return DT
+    End Function
+
+    ' S's rows as text: fields joined by "/", rows by " ".
+    Public Function Col(ByVal S As String, Optional ByVal Cn As Common.DbConnection = Nothing) As String
+        Return String.Join(" ", Rows(S, Cn).Rows.Cast(Of DataRow).Select(Function(R) String.Join("/", R.ItemArray)))
+    End Function
 
     ' Lets the message loop run for a while (timers, modal dialogs).
     Public Sub Pump(Optional ByVal ms As Integer = 300)

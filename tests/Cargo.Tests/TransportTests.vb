@@ -59,22 +59,6 @@ Public Class TransportTests
         Pending.Add(New KeyValuePair(Of String, Action(Of Form))(Name, Act))
     End Sub
 
-    Private Shared Sub Until(ByVal Cond As Func(Of Boolean))
-        Dim T = Date.Now.AddSeconds(15)
-        Do Until Cond() OrElse Date.Now > T
-            TestEnv.Pump(50)
-        Loop
-        Assert.True(Cond(), "timed out")
-    End Sub
-
-    Private Shared Function Top(Of T As Form)() As T
-        Return Application.OpenForms.OfType(Of T).LastOrDefault
-    End Function
-
-    Private Shared Function Invoke(ByVal O As Object, ByVal Name As String, ParamArray Args() As Object) As Object
-        Return O.GetType.GetMethod(Name, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(O, Args)
-    End Function
-
     ' A new company database on the chosen engine, opened and logged in as its owner, with the
     ' destination دبي (first stage مستودع دمشق) and three customers: 1 (main), 11 and 12.
     Private Sub Company(ByVal Sql As Boolean)
@@ -135,15 +119,6 @@ Public Class TransportTests
             Data_Insert("Ship_B", "[Number], [NumP], [Code], [DescA], [DescE], [TypeA], [NumTrd], [Num], [KgAll], [KgS], [SolOne], [SolAll], [Lines]", N & ", " & (I + 1) & ", 1, '" & L(0) & "', '" & L(1) & "', 'كرتونة', " & L(2) & ", " & L(3) & ", " & L(4) & ", " & L(4) & ", 2, " & L(3) * 2 & ", '62'")
         Next
         Return N
-    End Function
-
-    Private Shared Function Rows(ByVal S As String) As DataTable
-        Dim DT As New DataTable
-        Dim Cn As Common.DbConnection = If(DatabaseType, CType(GSQLConnection, Common.DbConnection), AccessConnection)
-        Dim C = Cn.CreateCommand
-        C.CommandText = S
-        DT.Load(C.ExecuteReader)
-        Return DT
     End Function
 
     Private Shared Function Row(ByVal S As String) As DataRow

@@ -7,50 +7,11 @@ Imports System.Reflection
 Public Class VoucherTests
 
 #Region "Helpers"
-    Private Shared ReadOnly Pending As New List(Of KeyValuePair(Of String, Action(Of Form)))
-    Private Shared WithEvents Tm As Timer
     Private Shared Main As FrmMain
-
-    ' Runs Act once on the next shown form whose class is Name (a modal dialog the program opens).
-    Private Shared Sub OnForm(ByVal Name As String, ByVal Act As Action(Of Form))
-        Pending.Add(New KeyValuePair(Of String, Action(Of Form))(Name, Act))
-    End Sub
-
-    Private Shared Sub Tm_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles Tm.Tick
-        For Each f As Form In Application.OpenForms.Cast(Of Form).ToList
-            Dim i = Pending.FindIndex(Function(p) p.Key = f.GetType.Name)
-            If i >= 0 AndAlso f.Visible AndAlso f.IsHandleCreated Then
-                Dim a = Pending(i).Value
-                Pending.RemoveAt(i)
-                f.BeginInvoke(Sub() a(f))
-            End If
-        Next
-    End Sub
-
-    Private Shared Function Top(Of T As Form)() As T
-        Return Application.OpenForms.OfType(Of T).LastOrDefault
-    End Function
-
-    Private Shared Sub Until(ByVal Cond As Func(Of Boolean), Optional ByVal ms As Integer = 15000)
-        Dim t = Date.Now.AddMilliseconds(ms)
-        Do Until Cond() OrElse Date.Now > t
-            TestEnv.Pump(50)
-        Loop
-        Assert.True(Cond(), "timed out")
-    End Sub
-
-    Private Shared Function Invoke(ByVal o As Object, ByVal Name As String, ParamArray Args() As Object) As Object
-        Return o.GetType.GetMethod(Name, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(o, Args)
-    End Function
 
     ' A new company database on the chosen engine, opened and logged in as its owner.
     Private Shared Sub Company(ByVal Sql As Boolean)
         TestEnv.Fresh()
-        GetConnection() ' the engine choice of the fresh DataBase.Mdb, as at program start
-        Pending.Clear()
-        If Tm IsNot Nothing Then Tm.Dispose()
-        Tm = New Timer With {.Interval = 60}
-        Tm.Start()
         Main = Cargo.My.MyProject.Forms.FrmMain
         Main.Show()
         ' FrmMain's first clock tick looks for a default database; wait for it to pass.
@@ -86,15 +47,6 @@ Public Class VoucherTests
         TestEnv.AnswerWith(DialogResult.OK)
     End Sub
 
-    Private Shared Function Rows(ByVal S As String) As DataTable
-        Dim DT As New DataTable
-        Dim Cn As Common.DbConnection = If(DatabaseType, CType(GSQLConnection, Common.DbConnection), AccessConnection)
-        Dim C = Cn.CreateCommand
-        C.CommandText = S
-        DT.Load(C.ExecuteReader)
-        Return DT
-    End Function
-
     Private Shared Function Bal(ByVal Code As String) As String
         Dim R = Rows("SELECT [Maden], [Daen], [Rased], [SRased] FROM [ACC_A] Where [Code] = '" & Code & "'").Rows(0)
         Return R("Maden") & "/" & R("Daen") & "/" & R("Rased") & R("SRased")
@@ -108,18 +60,6 @@ Public Class VoucherTests
         T1.Text = Text
         Invoke(f, "Text1_KeyDown", T1, New KeyEventArgs(Keys.Enter))
     End Sub
-
-    Private Shared Function Job(Of T As Form)(ByVal Item As Object) As T
-        Item.PerformClick()
-        Until(Function() Top(Of T)() IsNot Nothing)
-        TestEnv.Pump(200)
-        Return Top(Of T)()
-    End Function
-
-    ' S's rows as text: fields joined by "/", rows by " ".
-    Private Shared Function Col(ByVal S As String) As String
-        Return String.Join(" ", Rows(S).Rows.Cast(Of DataRow).Select(Function(R) String.Join("/", R.ItemArray)))
-    End Function
 
     Private Shared Function Count(ByVal S As String) As Integer
         Return Rows(S).Rows.Count

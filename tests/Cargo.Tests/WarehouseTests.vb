@@ -9,43 +9,9 @@ Imports System.Reflection
 Public Class WarehouseTests
 
 #Region "Helpers"
-    Private Shared ReadOnly Pending As New List(Of KeyValuePair(Of String, Action(Of Form)))
-    Private Shared WithEvents Tm As Timer
     Private Shared Main As FrmMain
     ' The city's stages Stage1-5 (ACC_W).
     Private Shared ReadOnly St() As String = {"مستودع الانطلاق", "محمل", "ترانزيت", "مستودع الوصول", "مفرغ"}
-
-    ' Runs Act once on the next shown form whose class is Name (a modal dialog the program opens).
-    Private Shared Sub OnForm(ByVal Name As String, ByVal Act As Action(Of Form))
-        Pending.Add(New KeyValuePair(Of String, Action(Of Form))(Name, Act))
-    End Sub
-
-    Private Shared Sub Tm_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles Tm.Tick
-        For Each f As Form In Application.OpenForms.Cast(Of Form).ToList
-            Dim i = Pending.FindIndex(Function(p) p.Key = f.GetType.Name)
-            If i >= 0 AndAlso f.Visible AndAlso f.IsHandleCreated Then
-                Dim a = Pending(i).Value
-                Pending.RemoveAt(i)
-                f.BeginInvoke(Sub() a(f))
-            End If
-        Next
-    End Sub
-
-    Private Shared Function Top(Of T As Form)() As T
-        Return Application.OpenForms.OfType(Of T).LastOrDefault
-    End Function
-
-    Private Shared Sub Until(ByVal Cond As Func(Of Boolean), Optional ByVal ms As Integer = 15000)
-        Dim t = Date.Now.AddMilliseconds(ms)
-        Do Until Cond() OrElse Date.Now > t
-            TestEnv.Pump(50)
-        Loop
-        Assert.True(Cond(), "timed out")
-    End Sub
-
-    Private Shared Function Invoke(ByVal o As Object, ByVal Name As String, ParamArray Args() As Object) As Object
-        Return o.GetType.GetMethod(Name, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(o, Args)
-    End Function
 
     ' A new company database on the chosen engine, opened and logged in as its owner, with the
     ' city's stages, consignments 101 and 102 (Ship_A 1, 2) and three packing cards:
@@ -54,10 +20,6 @@ Public Class WarehouseTests
     ' Ship_E 3 (102, parcels 1..6: 6 tea of 2.5 kg, freight 15).
     Private Shared Sub Company(ByVal Sql As Boolean)
         TestEnv.Fresh()
-        Pending.Clear()
-        If Tm IsNot Nothing Then Tm.Dispose()
-        Tm = New Timer With {.Interval = 60}
-        Tm.Start()
         Main = Cargo.My.MyProject.Forms.FrmMain
         Main.Show()
         Until(Function() Not CBool(GetType(FrmMain).GetField("Def_Open", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Main)))
@@ -122,20 +84,6 @@ Public Class WarehouseTests
                     ", [Sum01] = " & Sum01 & ", [Sum02] = 0, [Sum03] = " & Sum03 & ", [Sum07] = " & Sum01 & ", [Sum08] = 0, [Sum09] = 0, [Goods] = '" & Lines(0).Split(" "c)(1) & "', [Note] = '', [Locked] = 'X'", " Where [Number] = " & N)
     End Sub
 
-    Private Shared Function Rows(ByVal S As String, Optional ByVal Cn As Common.DbConnection = Nothing) As DataTable
-        Dim DT As New DataTable
-        If Cn Is Nothing Then Cn = If(DatabaseType, CType(GSQLConnection, Common.DbConnection), AccessConnection)
-        Dim C = Cn.CreateCommand
-        C.CommandText = S
-        DT.Load(C.ExecuteReader)
-        Return DT
-    End Function
-
-    ' S's rows as text: fields joined by "/", rows by " ".
-    Private Shared Function Col(ByVal S As String, Optional ByVal Cn As Common.DbConnection = Nothing) As String
-        Return String.Join(" ", Rows(S, Cn).Rows.Cast(Of DataRow).Select(Function(R) String.Join("/", R.ItemArray)))
-    End Function
-
     Private Shared Function Count(ByVal S As String) As Integer
         Return Rows(S).Rows.Count
     End Function
@@ -148,13 +96,6 @@ Public Class WarehouseTests
     ' The grid's rows as text, with the given columns.
     Private Shared Function Grid(ByVal DG As DataGridView, ParamArray Cols() As Integer) As String
         Return String.Join(" ", DG.Rows.Cast(Of DataGridViewRow).Where(Function(R) R.Cells(Cols(0)).Value & "" <> "").Select(Function(R) String.Join("/", Cols.Select(Function(c) R.Cells(c).Value & ""))))
-    End Function
-
-    Private Shared Function Job(Of T As Form)(ByVal Item As Object) As T
-        Item.PerformClick()
-        Until(Function() Top(Of T)() IsNot Nothing)
-        TestEnv.Pump(200)
-        Return Top(Of T)()
     End Function
 
     ' Answers FrmRep with "PDF" and the file dialog with a file, and returns the text of the
