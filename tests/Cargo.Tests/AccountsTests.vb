@@ -25,35 +25,8 @@ Public Class AccountsTests
 
     ' A new company database on the chosen engine, opened and logged in as its owner.
     Private Shared Sub Company(ByVal Sql As Boolean)
-        TestEnv.Fresh()
-        Main = Cargo.My.MyProject.Forms.FrmMain
-        Main.Show()
-        Until(Function() Not CBool(GetType(FrmMain).GetField("Def_Open", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Main)))
-        Dim Name = "A" & Date.Now.Ticks, Opened = False
-        TestEnv.AnswerWith(DialogResult.Yes)
-        OnForm("FrmOpen", Sub(f)
-                              Dim o = DirectCast(f, FrmOpen)
-                              If Sql Then o.Option1.Checked = True Else o.Option2.Checked = True
-                              OnForm("FrmNew", Sub(n)
-                                                   Dim w = DirectCast(n, FrmNew)
-                                                   w.SName.Text = "شركة" : w.SFile.Text = Name : w.UserName.Text = "owner" : w.Pass.Text = "pw"
-                                                   w.OK_Button.PerformClick()
-                                               End Sub)
-                              o.CmdNew.PerformClick()
-                              OnForm("FrmPass", Sub(p)
-                                                    DirectCast(p, FrmPass).UserName.Text = "owner"
-                                                    DirectCast(p, FrmPass).PassWord.Text = "pw"
-                                                    DirectCast(p, FrmPass).OK_Button.PerformClick()
-                                                End Sub)
-                              o.CmdOk.PerformClick()
-                              Opened = True
-                          End Sub)
-        Main.MenuF2.PerformClick()
-        Until(Function() Opened)
-        Assert.Equal(Sql, DatabaseType)
+        Main = TestEnv.NewCompany(Sql)
         Assert.True(Main.MenuA1.Enabled)
-        Users_Check(10) = True ' multi-window mode (Constants.Check10)
-        TestEnv.AnswerWith(DialogResult.OK)
     End Sub
 
     ' A grid's visible columns Cols (by header) as "a/b" per row, rows joined by " ".

@@ -12,34 +12,7 @@ Public Class DialogTests
 
     ' A new company database on the chosen engine, opened and logged in as its owner.
     Private Shared Sub Company(ByVal Sql As Boolean)
-        TestEnv.Fresh()
-        Main = Cargo.My.MyProject.Forms.FrmMain
-        Main.Show()
-        Until(Function() Not CBool(GetType(FrmMain).GetField("Def_Open", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Main)))
-        Directory.CreateDirectory(Path.Combine(Application.StartupPath, "Data"))
-        Dim Name = "D" & Date.Now.Ticks, Opened = False
-        TestEnv.AnswerWith(DialogResult.Yes)
-        OnForm("FrmOpen", Sub(f)
-                              Dim o = DirectCast(f, FrmOpen)
-                              If Sql Then o.Option1.Checked = True Else o.Option2.Checked = True
-                              OnForm("FrmNew", Sub(n)
-                                                   Dim w = DirectCast(n, FrmNew)
-                                                   w.SName.Text = "شركة" : w.SFile.Text = Name : w.UserName.Text = "owner" : w.Pass.Text = "pw"
-                                                   w.OK_Button.PerformClick()
-                                               End Sub)
-                              o.CmdNew.PerformClick()
-                              OnForm("FrmPass", Sub(p)
-                                                    DirectCast(p, FrmPass).PassWord.Text = "pw"
-                                                    DirectCast(p, FrmPass).OK_Button.PerformClick()
-                                                End Sub)
-                              o.CmdOk.PerformClick()
-                              Opened = True
-                          End Sub)
-        Main.MenuF2.PerformClick()
-        Until(Function() Opened)
-        Assert.Equal(Sql, DatabaseType)
-        Users_Check(10) = True
-        TestEnv.AnswerWith(DialogResult.OK)
+        Main = TestEnv.NewCompany(Sql)
     End Sub
 
     ' FrmAA1's visible headers in display order.

@@ -110,6 +110,42 @@ Public Module TestEnv
         Return Top(Of T)()
     End Function
 
+    ' A new company database on the chosen engine made through File › Open › إنشاء, opened and
+    ' logged into as its owner, in multi-window mode (Constants.Check10); returns FrmMain.
+    Public Function NewCompany(ByVal Sql As Boolean) As FrmMain
+        Fresh()
+        Dim Main = Cargo.My.MyProject.Forms.FrmMain
+        Main.Show()
+        ' FrmMain's first clock tick looks for a default database; wait for it to pass.
+        Until(Function() Not CBool(GetType(FrmMain).GetField("Def_Open", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Main)))
+        Dim Name = "C" & Date.Now.Ticks, Opened = False
+        AnswerWith(DialogResult.Yes)
+        OnForm("FrmOpen", Sub(f)
+                              Dim o = DirectCast(f, FrmOpen)
+                              If Sql Then o.Option1.Checked = True Else o.Option2.Checked = True
+                              OnForm("FrmNew", Sub(n)
+                                                   Dim w = DirectCast(n, FrmNew)
+                                                   w.SName.Text = "شركة" : w.SFile.Text = Name
+                                                   w.UserName.Text = "owner" : w.Pass.Text = "pw"
+                                                   w.OK_Button.PerformClick()
+                                               End Sub)
+                              o.CmdNew.PerformClick()
+                              OnForm("FrmPass", Sub(p)
+                                                    Dim w = DirectCast(p, FrmPass)
+                                                    w.UserName.Text = "owner" : w.PassWord.Text = "pw"
+                                                    w.OK_Button.PerformClick()
+                                                End Sub)
+                              o.CmdOk.PerformClick()
+                              Opened = True
+                          End Sub)
+        Main.MenuF2.PerformClick()
+        Until(Function() Opened)
+        Assert.Equal(Sql, DatabaseType)
+        Users_Check(10) = True
+        AnswerWith(DialogResult.OK)
+        Return Main
+    End Function
+
     ' Calls a non-public method of a form (an event handler the test raises).
     Public Function Invoke(ByVal o As Object, ByVal Name As String, ParamArray Args() As Object) As Object
         Return o.GetType.GetMethod(Name, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(o, Args)

@@ -11,40 +11,9 @@ Public Class VoucherTests
 
     ' A new company database on the chosen engine, opened and logged in as its owner.
     Private Shared Sub Company(ByVal Sql As Boolean)
-        TestEnv.Fresh()
-        Main = Cargo.My.MyProject.Forms.FrmMain
-        Main.Show()
-        ' FrmMain's first clock tick looks for a default database; wait for it to pass.
-        Until(Function() Not CBool(GetType(FrmMain).GetField("Def_Open", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Main)))
-        Directory.CreateDirectory(Path.Combine(Application.StartupPath, "Data"))
-        Dim Name = "V" & Date.Now.Ticks
-        Dim Opened = False
-        TestEnv.AnswerWith(DialogResult.Yes)
-        OnForm("FrmOpen", Sub(f)
-                              Dim o = DirectCast(f, FrmOpen)
-                              If Sql Then o.Option1.Checked = True Else o.Option2.Checked = True
-                              OnForm("FrmNew", Sub(n)
-                                                   Dim w = DirectCast(n, FrmNew)
-                                                   w.SName.Text = "شركة" : w.SFile.Text = Name
-                                                   w.UserName.Text = "owner" : w.Pass.Text = "pw"
-                                                   w.OK_Button.PerformClick()
-                                               End Sub)
-                              o.CmdNew.PerformClick()
-                              OnForm("FrmPass", Sub(p)
-                                                    Dim w = DirectCast(p, FrmPass)
-                                                    w.UserName.Text = "owner" : w.PassWord.Text = "pw"
-                                                    w.OK_Button.PerformClick()
-                                                End Sub)
-                              o.CmdOk.PerformClick()
-                              Opened = True
-                          End Sub)
-        Main.MenuF2.PerformClick()
-        Until(Function() Opened)
-        Assert.Equal(Sql, DatabaseType)
+        Main = TestEnv.NewCompany(Sql)
         Assert.Equal("owner", Users_UserName)
         Assert.True(Main.MenuQ1.Enabled)
-        Users_Check(10) = True ' multi-window mode (Constants.Check10)
-        TestEnv.AnswerWith(DialogResult.OK)
     End Sub
 
     Private Shared Function Bal(ByVal Code As String) As String

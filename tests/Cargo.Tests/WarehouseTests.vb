@@ -19,39 +19,7 @@ Public Class WarehouseTests
     ' Ship_E 2 (101, parcels 6..9: 4 bags of 8 kg, freight 20, transfer 100),
     ' Ship_E 3 (102, parcels 1..6: 6 tea of 2.5 kg, freight 15).
     Private Shared Sub Company(ByVal Sql As Boolean)
-        TestEnv.Fresh()
-        Main = Cargo.My.MyProject.Forms.FrmMain
-        Main.Show()
-        Until(Function() Not CBool(GetType(FrmMain).GetField("Def_Open", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Main)))
-        Directory.CreateDirectory(Path.Combine(Application.StartupPath, "Data"))
-        Dim Name = "W" & Date.Now.Ticks
-        Dim Opened = False
-        TestEnv.AnswerWith(DialogResult.Yes)
-        OnForm("FrmOpen", Sub(f)
-                              Dim o = DirectCast(f, FrmOpen)
-                              ' FrmOpen outlives ShowDialog and keeps its choice from the last test, while
-                              ' the fresh DataBase.Mdb says Access: change the choice so it is stored.
-                              If Sql Then o.Option2.Checked = True : o.Option1.Checked = True Else o.Option1.Checked = True : o.Option2.Checked = True
-                              OnForm("FrmNew", Sub(n)
-                                                   Dim w = DirectCast(n, FrmNew)
-                                                   w.SName.Text = "شركة" : w.SFile.Text = Name
-                                                   w.UserName.Text = "owner" : w.Pass.Text = "pw"
-                                                   w.OK_Button.PerformClick()
-                                               End Sub)
-                              o.CmdNew.PerformClick()
-                              OnForm("FrmPass", Sub(p)
-                                                    Dim w = DirectCast(p, FrmPass)
-                                                    w.UserName.Text = "owner" : w.PassWord.Text = "pw"
-                                                    w.OK_Button.PerformClick()
-                                                End Sub)
-                              o.CmdOk.PerformClick()
-                              Opened = True
-                          End Sub)
-        Main.MenuF2.PerformClick()
-        Until(Function() Opened)
-        Assert.Equal(Sql, DatabaseType)
-        Users_Check(10) = True
-        TestEnv.AnswerWith(DialogResult.OK)
+        Main = TestEnv.NewCompany(Sql)
 
         ' The SQL Server catalog gets no cities from the template (FrmNew copies ACC_A, ACC_Y,
         ' Constants, List): add the user's city as FrmCN6 does.
