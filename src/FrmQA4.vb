@@ -490,6 +490,7 @@ Public Class FrmQA4
             "[NumRec] = '" & Sql_Text(gStr1) & "', " & _
             "[Maden] = " & Maden & ", " & _
             "[Daen] = " & Daen & ", " & _
+            "[Money] = '" & Sql_Text(Users_Money) & "', [RMoney] = '" & Sql_Text(Users_RmzMoney) & "', [SolM] = 1, " & _
             "[Send] = " & Change_To_String(Users_Check(12)) & ", " & _
             "[SSend] = '" & RM & "'", _
             " Where [Number] = " & NumRec)

@@ -88,7 +88,6 @@ Partial Public Class FrmQN2
         On Error Resume Next
         If MR = True Then
             SolM.Text = Users_SolM
-            NumCodeD = 0
             CodeD.Text = Users_Code1
             NameD.Text = Users_Name1
             SMoney.Text = Users_Money

@@ -25,7 +25,7 @@ Public Module Wmi
             Get
                 For Each F As String In {"/sys/class/dmi/id/board_serial", "/etc/machine-id"}
                     Try
-                        Dim S As String = Trim(System.IO.File.ReadAllText(F))
+                        Dim S As String = System.IO.File.ReadAllText(F).Trim()
                         If S <> "" Then Return S
                     Catch ex As Exception
                     End Try

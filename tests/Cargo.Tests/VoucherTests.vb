@@ -238,10 +238,18 @@ Public Class VoucherTests
         QN.Close()
         QN = Job(Of FrmQN2)(J.CmdMaster)
         Assert.Equal("90", QN.Maden.Text)
+        ' A second voucher after جديد keeps the cash account it shows.
+        TestEnv.AnswerWith(DialogResult.No)
+        QN.CmdNew.PerformClick()
+        TypeCell(QN, QN.DG, 1, 0, "30") : TypeCell(QN, QN.DG, 2, 0, "41")
+        TypeCell(QN, QN.DG, 0, 1, "10") : TypeCell(QN, QN.DG, 2, 1, "31")
+        TestEnv.AnswerWith(DialogResult.Yes)
+        QN.CmdSave.PerformClick()
+        Assert.Equal("100/60/40مدين", Bal("11"))
         QN.Close() : J.Close()
 
         QA.P06.PerformClick()
-        QA.DG.Rows(0).Selected = True
+        QA.DG.SelectAll()
         QA.P03.PerformClick()
         Assert.Equal(0, Count("SELECT * FROM [ACC_D]") + Count("SELECT * FROM [ACC_E]"))
         For Each C In {"11", "21", "31"}
@@ -326,6 +334,7 @@ Public Class VoucherTests
         Assert.Equal("200/200", Col("SELECT [Maden], [Daen] FROM [ACC_D] Where [Number] = 2"))
         Dim L = Job(Of FrmQA1)(Main.MenuQ1)
         Assert.Equal(2, L.DG.RowCount)
+        Assert.Equal("مجموع مدين : 300", L.TMaden.Text)
         L.Close() : QA.Close()
     End Sub
 
