@@ -486,6 +486,7 @@ Public Class FrmQA4
 
             ' Header totals are the converted sums kept by Add_Rec. Each pair adds the same amount
             ' to both, so Maden equals Daen when every pair wrote both lines.
+            ' They are already converted, so the header's currency takes rate 1.
             Data_UpDate("ACC_D", "[Code] = 0, [NoInv] = 'سند قيد', [Date] = '" & Format(Now.Date, S_Date) & "', [NumB] = " & i & ", " & _
             "[NumRec] = '" & Sql_Text(gStr1) & "', " & _
             "[Maden] = " & Maden & ", " & _
