@@ -194,10 +194,7 @@ Public Class AccountsTests
         Assert.Equal("1/670 11/370 2/420 21/420 4/500 41/500", Grid(L.DG, "رمز الحساب", "الرصيد"))
         Assert.Equal("عدد الحسابات : 6/الأرصدة المدينة : 370/الأرصدة الدائنة : 920", L.TQty.Text & "/" & L.Maden.Text & "/" & L.Daen.Text)
         Dim X = Path.Combine(Application.StartupPath, "Data", "A" & Date.Now.Ticks & ".xlsx")
-        OnForm("DialogForm", Sub(f)
-                                 Main.SaveFileDialog1.FileName = X
-                                 f.DialogResult = DialogResult.OK
-                             End Sub)
+        SaveAs(X)
         L.P09.PerformClick()
         Assert.Contains("تمت عملية التصدير بنجاح", TestEnv.Boxes.Last)
         Assert.Contains("21" & vbTab & "الحوالات" & vbTab & "فرعي", File.ReadAllText(X))
@@ -225,17 +222,7 @@ Public Class AccountsTests
         Assert.Equal(#12/31/2024#, CDate(Rows("SELECT [Date] FROM [ACC_A] Where [Code] = '11'").Rows(0)(0)))
         Assert.Equal("3", Col("SELECT [Number] FROM [ACC_D] Where [Velverio] = " & Change_To_String(True)))
         Assert.Equal("5/2", Col("SELECT [Number], [Num] FROM [ACC_E] Where [Velverio] = " & Change_To_String(True)))
-        Dim Pdf = Path.Combine(Application.StartupPath, "Data", "R" & Date.Now.Ticks & ".pdf")
-        OnForm("FrmRep", Sub(f)
-                             DirectCast(f, FrmRep).Option3.Checked = True
-                             OnForm("DialogForm", Sub(d)
-                                                      Main.SaveFileDialog1.FileName = Pdf
-                                                      d.DialogResult = DialogResult.OK
-                                                  End Sub)
-                             DirectCast(f, FrmRep).OK_Button.PerformClick()
-                         End Sub)
-        R.P12.PerformClick()
-        Dim T = File.ReadAllText(Pdf)
+        Dim T = Report(Sub() R.P12.PerformClick())
         Assert.Contains("Report9.rpt", T)
         Assert.Contains("الحساب : 11 - الصندوق", T)
         Assert.Contains("سند قيد" & vbTab & "0" & vbTab, T)

@@ -210,18 +210,7 @@ Public Class DialogTests
         TestEnv.Pump(300)
         Assert.Equal("False", Col("SELECT [Check39] FROM [Constants]"))
         Assert.Null(Top(Of FrmReport)())
-        Dim Pdf = Path.Combine(Application.StartupPath, "Data", "R" & Date.Now.Ticks & ".pdf")
-        OnForm("FrmRep", Sub(r)
-                             DirectCast(r, FrmRep).Option3.Checked = True
-                             OnForm("DialogForm", Sub(d)
-                                                      Main.SaveFileDialog1.FileName = Pdf
-                                                      d.DialogResult = DialogResult.OK
-                                                  End Sub)
-                             DirectCast(r, FrmRep).OK_Button.PerformClick()
-                         End Sub)
-        A.P10.PerformClick()
-        Assert.Contains("تم تصدير التقرير بنجاح", TestEnv.Boxes.Last)
-        Assert.Contains("الصندوق", File.ReadAllText(Pdf))
+        Assert.Contains("الصندوق", Report(Sub() A.P10.PerformClick()))
         Assert.Null(Top(Of FrmReport)())
         A.Close()
         Users_Check(28) = False : Users_Check(29) = True

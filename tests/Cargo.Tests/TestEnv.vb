@@ -89,6 +89,28 @@ Public Module TestEnv
         Pending.Add(New KeyValuePair(Of String, Action(Of Form))(Name, Act))
     End Sub
 
+    ' Answers the next file dialog (FrmMain.SaveFileDialog1 / OpenFileDialog1) with FileName.
+    Public Sub SaveAs(ByVal FileName As String)
+        OnForm("DialogForm", Sub(f)
+                                 Cargo.My.MyProject.Forms.FrmMain.SaveFileDialog1.FileName = FileName
+                                 f.DialogResult = DialogResult.OK
+                             End Sub)
+    End Sub
+
+    ' Answers FrmRep with "PDF" and the file dialog with a new file, runs Print, and returns the
+    ' text of the exported report (its tables).
+    Public Function Report(ByVal Print As Action) As String
+        Dim F = Path.Combine(Application.StartupPath, "Data", "R" & Date.Now.Ticks & ".pdf")
+        OnForm("FrmRep", Sub(r)
+                             DirectCast(r, FrmRep).Option3.Checked = True
+                             SaveAs(F)
+                             DirectCast(r, FrmRep).OK_Button.PerformClick()
+                         End Sub)
+        Print()
+        Assert.Contains("تم تصدير التقرير بنجاح", TestEnv.Boxes.Last)
+        Return File.ReadAllText(F)
+    End Function
+
     ' Pumps until Cond holds, or fails after ms.
     Public Sub Until(ByVal Cond As Func(Of Boolean), Optional ByVal ms As Integer = 15000)
         Dim t = Date.Now.AddMilliseconds(ms)

@@ -41,27 +41,6 @@ Public Class VoucherTests
 
     Private Shared ReadOnly Zero As String = "0/0/0"
 
-    ' Answers the next file dialog (FrmMain.SaveFileDialog1 / OpenFileDialog1) with FileName.
-    Private Shared Sub SaveAs(ByVal FileName As String)
-        OnForm("DialogForm", Sub(f)
-                                     Main.SaveFileDialog1.FileName = FileName
-                                     f.DialogResult = DialogResult.OK
-                                 End Sub)
-    End Sub
-
-    ' Answers FrmRep with "PDF" and returns the text of the exported report (its tables).
-    Private Shared Function Report(ByVal Print As Action) As String
-        Dim F = Path.Combine(Application.StartupPath, "Data", "R" & Date.Now.Ticks & ".pdf")
-        OnForm("FrmRep", Sub(r)
-                             DirectCast(r, FrmRep).Option3.Checked = True
-                             SaveAs(F)
-                             DirectCast(r, FrmRep).OK_Button.PerformClick()
-                         End Sub)
-        Print()
-        Assert.Contains("تم تصدير التقرير بنجاح", TestEnv.Boxes.Last)
-        Return File.ReadAllText(F)
-    End Function
-
 #End Region
 
     ' Q1: a journal voucher through MenuQ1 › FrmQA1 › FrmQN1: refused while unbalanced, posted,

@@ -66,23 +66,6 @@ Public Class WarehouseTests
         Return String.Join(" ", DG.Rows.Cast(Of DataGridViewRow).Where(Function(R) R.Cells(Cols(0)).Value & "" <> "").Select(Function(R) String.Join("/", Cols.Select(Function(c) R.Cells(c).Value & ""))))
     End Function
 
-    ' Answers FrmRep with "PDF" and the file dialog with a file, and returns the text of the
-    ' exported report (its tables).
-    Private Shared Function Report(ByVal Print As Action) As String
-        Dim F = Path.Combine(Application.StartupPath, "Data", "R" & Date.Now.Ticks & ".pdf")
-        OnForm("FrmRep", Sub(r)
-                             DirectCast(r, FrmRep).Option3.Checked = True
-                             OnForm("DialogForm", Sub(d)
-                                                      Main.SaveFileDialog1.FileName = F
-                                                      d.DialogResult = DialogResult.OK
-                                                  End Sub)
-                             DirectCast(r, FrmRep).OK_Button.PerformClick()
-                         End Sub)
-        Print()
-        Assert.Contains("تم تصدير التقرير بنجاح", TestEnv.Boxes.Last)
-        Return File.ReadAllText(F)
-    End Function
-
     ' Types Text into a cell of a parcel grid (FrmEN2, FrmEA3-5) as its overlay editor does: F2 on
     ' the cell, the text, Enter. Row -1 is the grid's last (blank) row.
     Private Shared Sub TypeCell(ByVal f As Form, ByVal Col As Integer, ByVal Row As Integer, ByVal Text As String)
