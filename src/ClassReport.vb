@@ -29,13 +29,15 @@ Public Class ClassReport
                 End If
             Else
                 ReportCon.Open()
-                ' The empty condition updates every row of Constants in the report database.
-                Data_Report_UpDate("Constants", "[Check39] = " + Change_To_String(FrmRep.Preview_Header), "")
+                Try
+                    ' The empty condition updates every row of Constants in the report database.
+                    Data_Report_UpDate("Constants", "[Check39] = " + Change_To_String(FrmRep.Preview_Header), "")
 
-                dataAdapter = New OleDbDataAdapter("SELECT * FROM [Constants]", ReportCon)
-                dataAdapter.Fill(DataSet1, "Constants")
-
-                ReportCon.Close()
+                    dataAdapter = New OleDbDataAdapter("SELECT * FROM [Constants]", ReportCon)
+                    dataAdapter.Fill(DataSet1, "Constants")
+                Finally
+                    ReportCon.Close()
+                End Try
             End If
 
             Dim FrmReport As New FrmReport
@@ -50,6 +52,8 @@ Public Class ClassReport
 
             If FrmRep.Print_To_Printer = True Then
                 FrmReport.CrystalReportViewer1.PrintReport()
+                myReportDocument.Close()
+                myReportDocument.Dispose()
 
             ElseIf FrmRep.Save_To_PDF = True Then
 
@@ -75,13 +79,17 @@ Public Class ClassReport
                     myReportDocument.Export()
                     MsgBox("تم تصدير التقرير بنجاح", MsgBoxStyle.Exclamation, STitle)
                 End If
+                myReportDocument.Close()
+                myReportDocument.Dispose()
             Else
                 FrmReport.Show()
             End If
 
-        Catch ex As Exception
-            ' Any failure in this block, not only a missing report file, shows this message.
+        Catch ex As LoadSaveReportException
+            ' A report file that cannot be loaded shows this message.
             MsgBox("ملف التقرير غير موجود", MsgBoxStyle.Exclamation, STitle)
+        Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Exclamation, STitle)
         Finally
         End Try
     End Sub

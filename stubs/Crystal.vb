@@ -27,7 +27,13 @@ End Namespace
 
 Namespace Global.CrystalDecisions.CrystalReports.Engine
 
+    ' What Load throws for a report file that cannot be read; the stand-in reads none.
+    Public Class LoadSaveReportException
+        Inherits Exception
+    End Class
+
     Public Class ReportDocument
+        Implements IDisposable
         Public Property FileName As String
         Friend Data As DataSet
         Public ReadOnly Property ExportOptions As New CrystalDecisions.Shared.ExportOptions
@@ -55,6 +61,15 @@ Namespace Global.CrystalDecisions.CrystalReports.Engine
                 Next
             End If
             System.IO.File.WriteAllText(DataEngine.Engine.ResolvePath(Dest.DiskFileName), Text.ToString, System.Text.Encoding.UTF8)
+        End Sub
+
+        ' Releases the report's copy of the data.
+        Public Sub Close()
+            Data = Nothing
+        End Sub
+
+        Public Sub Dispose() Implements IDisposable.Dispose
+            Close()
         End Sub
     End Class
 End Namespace
