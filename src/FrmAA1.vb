@@ -181,23 +181,23 @@ Public Class FrmAA1
                 GSQLCmd.CommandText = "Select Sum([Rased]) AS SMaden From [ACC_A]" & SWhere & TSFilter & " And [SRased] = 'مدين' And [SNoName] = 'فرعي'"
                 GDR = GSQLCmd.ExecuteReader
                 GDR.Read()
-                Maden.Text = "الأرصدة المدينة : " & Math.Round(GDR.Item("SMaden"), Users_Digits)
+                Maden.Text = "الأرصدة المدينة : " & Math.Round(If(IsDBNull(GDR.Item("SMaden")), 0, GDR.Item("SMaden")), Users_Digits)
                 GDR.Close()
                 GSQLCmd.CommandText = "Select Sum([Rased]) AS SDaen From [ACC_A]" & SWhere & TSFilter & " And [SRased] = 'دائن' And [SNoName] = 'فرعي'"
                 GDR = GSQLCmd.ExecuteReader
                 GDR.Read()
-                Daen.Text = "الأرصدة الدائنة : " & Math.Round(GDR.Item("SDaen"), Users_Digits)
+                Daen.Text = "الأرصدة الدائنة : " & Math.Round(If(IsDBNull(GDR.Item("SDaen")), 0, GDR.Item("SDaen")), Users_Digits)
                 GDR.Close()
             Else
                 AccessCmd.CommandText = "Select Sum([Rased]) AS SMaden From [ACC_A]" & SWhere & TSFilter & " And [SRased] = 'مدين' And [SNoName] = 'فرعي'"
                 AccessDR = AccessCmd.ExecuteReader
                 AccessDR.Read()
-                Maden.Text = "الأرصدة المدينة : " & Math.Round(AccessDR.Item("SMaden"), Users_Digits)
+                Maden.Text = "الأرصدة المدينة : " & Math.Round(If(IsDBNull(AccessDR.Item("SMaden")), 0, AccessDR.Item("SMaden")), Users_Digits)
                 AccessDR.Close()
                 AccessCmd.CommandText = "Select Sum([Rased]) AS SDaen From [ACC_A]" & SWhere & TSFilter & " And [SRased] = 'دائن' And [SNoName] = 'فرعي'"
                 AccessDR = AccessCmd.ExecuteReader
                 AccessDR.Read()
-                Daen.Text = "الأرصدة الدائنة : " & Math.Round(AccessDR.Item("SDaen"), Users_Digits)
+                Daen.Text = "الأرصدة الدائنة : " & Math.Round(If(IsDBNull(AccessDR.Item("SDaen")), 0, AccessDR.Item("SDaen")), Users_Digits)
                 AccessDR.Close()
             End If
         Else
@@ -338,23 +338,23 @@ Public Class FrmAA1
                     GSQLCmd.CommandText = "Select Sum([Rased]) AS SMaden From [ACC_A]" & SWhere & TSFilter & " And [SRased] = 'مدين' And [SNoName] = 'فرعي'"
                     GDR = GSQLCmd.ExecuteReader
                     GDR.Read()
-                    Maden.Text = "الأرصدة المدينة : " & Math.Round(GDR.Item("SMaden"), Users_Digits)
+                    Maden.Text = "الأرصدة المدينة : " & Math.Round(If(IsDBNull(GDR.Item("SMaden")), 0, GDR.Item("SMaden")), Users_Digits)
                     GDR.Close()
                     GSQLCmd.CommandText = "Select Sum([Rased]) AS SDaen From [ACC_A]" & SWhere & TSFilter & " And [SRased] = 'دائن' And [SNoName] = 'فرعي'"
                     GDR = GSQLCmd.ExecuteReader
                     GDR.Read()
-                    Daen.Text = "الأرصدة الدائنة : " & Math.Round(GDR.Item("SDaen"), Users_Digits)
+                    Daen.Text = "الأرصدة الدائنة : " & Math.Round(If(IsDBNull(GDR.Item("SDaen")), 0, GDR.Item("SDaen")), Users_Digits)
                     GDR.Close()
                 Else
                     AccessCmd.CommandText = "Select Sum([Rased]) AS SMaden From [ACC_A]" & SWhere & TSFilter & " And [SRased] = 'مدين' And [SNoName] = 'فرعي'"
                     AccessDR = AccessCmd.ExecuteReader
                     AccessDR.Read()
-                    Maden.Text = "الأرصدة المدينة : " & Math.Round(AccessDR.Item("SMaden"), Users_Digits)
+                    Maden.Text = "الأرصدة المدينة : " & Math.Round(If(IsDBNull(AccessDR.Item("SMaden")), 0, AccessDR.Item("SMaden")), Users_Digits)
                     AccessDR.Close()
                     AccessCmd.CommandText = "Select Sum([Rased]) AS SDaen From [ACC_A]" & SWhere & TSFilter & " And [SRased] = 'دائن' And [SNoName] = 'فرعي'"
                     AccessDR = AccessCmd.ExecuteReader
                     AccessDR.Read()
-                    Daen.Text = "الأرصدة الدائنة : " & Math.Round(AccessDR.Item("SDaen"), Users_Digits)
+                    Daen.Text = "الأرصدة الدائنة : " & Math.Round(If(IsDBNull(AccessDR.Item("SDaen")), 0, AccessDR.Item("SDaen")), Users_Digits)
                     AccessDR.Close()
                 End If
             Else
@@ -546,7 +546,7 @@ Public Class FrmAA1
         Dim FrmAN As New FrmAN1
         tCodeR = "" : New_Edit(0) = True : T_NumRec = 0
         If MdlConnection.DatabaseType Then
-            GSQLCmd.CommandText = "SELECT * FROM [ACC_A] Where [Code] = '" & Val(Tree1.SelectedNode.Text) & "'"
+            GSQLCmd.CommandText = "SELECT * FROM [ACC_A] Where [Code] = '" & If(Tree1.SelectedNode Is Nothing, "", CStr(Val(Tree1.SelectedNode.Text))) & "'"
             GDR = GSQLCmd.ExecuteReader
             GDR.Read()
             If GDR.HasRows Then
@@ -559,7 +559,7 @@ Public Class FrmAA1
             GDR.Close()
             Is_Save(0) = False
         Else
-            AccessCmd.CommandText = "SELECT * FROM [ACC_A] Where [Code] = '" & Val(Tree1.SelectedNode.Text) & "'"
+            AccessCmd.CommandText = "SELECT * FROM [ACC_A] Where [Code] = '" & If(Tree1.SelectedNode Is Nothing, "", CStr(Val(Tree1.SelectedNode.Text))) & "'"
             AccessDR = AccessCmd.ExecuteReader
             AccessDR.Read()
             If AccessDR.HasRows Then
@@ -582,9 +582,9 @@ Public Class FrmAA1
 
     Private Sub EditAC_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles EditAC.Click
         On Error Resume Next
-        If DG.RowCount = 0 Then Exit Sub
+        If DG.RowCount = 0 OrElse Tree1.SelectedNode Is Nothing Then Exit Sub
         Dim FrmAN As New FrmAN1
-        tCodeR = "" : New_Edit(0) = P04.Enabled
+        tCodeR = "" : New_Edit(0) = P04.Enabled : T_NumRec = 0
         If MdlConnection.DatabaseType Then
             GSQLCmd.CommandText = "SELECT * FROM [ACC_A] Where [Code] = '" & Val(Tree1.SelectedNode.Text) & "'"
             GDR = GSQLCmd.ExecuteReader
@@ -600,6 +600,7 @@ Public Class FrmAA1
             AccessDR.Close()
             Is_Save(0) = False
         End If
+        If T_NumRec = 0 Then Exit Sub
         If Users_Check(10) Then
             FrmAN.Show(Me)
         Else
@@ -663,6 +664,7 @@ Public Class FrmAA1
     End Sub
 
     Private Sub MoveAC_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MoveAC.Click
+        If Tree1.SelectedNode Is Nothing Then Exit Sub
         Dim FrmAND As New FrmAA2
         If MdlConnection.DatabaseType Then
             GSQLCmd.CommandText = "SELECT * FROM [ACC_A] Where [Code] = '" & Val(Tree1.SelectedNode.Text) & "'"
