@@ -290,14 +290,16 @@ Public Class FrmAA2
         ' DT1 reads every entry of the account with no date filter, in the same order as DT2. The
         ' opening balance is taken from this list.
         If DatabaseType = True Then
-            GSQLCmd = New SqlClient.SqlCommand("Select * From ACC_D_E WHERE ([CodeD] = @Code OR E_Code = @Code)" & _
+            GSQLCmd = New SqlClient.SqlCommand("Select * From ACC_D_E WHERE (([CodeD] = @Code" & _
+            S1 & ") OR (E_Code = @Code" & S2 & "))" & _
             S3 & " Order By [E_Date], [NumB], [Number], [Num]", GSQLConnection)
             GSQLCmd.Parameters.AddWithValue("@Code", SCode.Text)
             GDR = GSQLCmd.ExecuteReader
             DT1.Load(GDR)
             GDR.Close()
         Else
-            AccessCmd = New OleDb.OleDbCommand("Select * From ACC_D_E WHERE ([CodeD] = ? OR E_Code = ?)" & _
+            AccessCmd = New OleDb.OleDbCommand("Select * From ACC_D_E WHERE (([CodeD] = ?" & _
+            S1 & ") OR (E_Code = ?" & S2 & "))" & _
             S3 & " Order By [E_Date], [NumB], [Number], [Num]", AccessConnection)
             AccessCmd.Parameters.AddWithValue("@CodeD", SCode.Text)
             AccessCmd.Parameters.AddWithValue("@E_Code", SCode.Text)
@@ -465,6 +467,7 @@ Public Class FrmAA2
                     DT2.Clear()
                     TDataRc.Close()
                     F = F + 1
+                    Old_DB = ""
 
                     If DatabaseType = True Then
                         OldGSQLCmd.Parameters.Clear()
@@ -484,9 +487,9 @@ Public Class FrmAA2
 
                 Else
                     Old_DB = ""
-                    ' A failed connection lowers F, so F ends above zero only when more archives
-                    ' were read than connections failed.
-                    F = F - 1
+                    ' A failed connection before any archive was read lowers F, so F ends above
+                    ' zero only when at least one archive was read.
+                    If F = 0 Then F = F - 1
                 End If
                 OldGSQLConnection.Close()
                 OldAccessConnection.Close()
@@ -653,6 +656,7 @@ Public Class FrmAA2
             If R = 1 Or R = 6 Then
                 SCode.Text = Frm.DG.Item(1, Frm.DG.CurrentRow.Index).Value
             End If
+            Frm.Dispose()
         End If
     End Sub
 
