@@ -9,6 +9,7 @@ Public Class FrmAA51
 
     Private CN As Integer
     Private Ok As Boolean
+    Private MezanFailed As Boolean
     Private S1, S2 As String
 
     Private DT1 As New DataTable
@@ -152,7 +153,8 @@ Public Class FrmAA51
     End Sub
     ' Some Code For Mezan
     Private Sub Mezan()
-        On Error Resume Next
+        On Error GoTo MezanErr
+        MezanFailed = False
         Dim I As Integer
         S1 = ""
         S2 = ""
@@ -320,6 +322,18 @@ Public Class FrmAA51
         Me.Cursor = Cursors.Default
         dbTemp.Close()
         MyBase.Text = "الحسابات الجامدة ..."
+        Exit Sub
+MezanErr:
+        MezanFailed = True
+        MsgBox(Err.Description, MsgBoxStyle.Critical)
+        Resume MezanClean
+MezanClean:
+        On Error Resume Next
+        DT1.Clear()
+        TDataRc.Close()
+        dbTemp.Close()
+        Me.Cursor = Cursors.Default
+        MyBase.Text = "الحسابات الجامدة ..."
     End Sub
 
     ''' <summary>
@@ -377,7 +391,10 @@ Public Class FrmAA51
     Private Sub CmdOk_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmdOk.Click
         Dim F As New FrmAN51()
         ' Some Code For Mezan
+        CmdOk.Enabled = False
         Mezan()
+        CmdOk.Enabled = True
+        If MezanFailed Then Exit Sub
         ' Sura The Current Money 
         tCodeR = SMoney.Text
         ' Sure The NotesDate for Moving
