@@ -106,6 +106,8 @@ Public Class FrmAA52
                             CType(TDataRc, ADODB._Recordset).Update()
                             '============================================
                             tCode = CType(TDataRc, ADODB._Recordset).Fields("CodeR").Value
+                        Else
+                            Exit Do
                         End If
                         System.Windows.Forms.Application.DoEvents()
                         CN += 1
@@ -139,7 +141,7 @@ Public Class FrmAA52
     End Sub
     '============================================ Mezan
     Private Sub Mezan()
-        On Error Resume Next
+        On Error GoTo Mezan_Err
         S1 = "" : S2 = "" : CN = 0
 
         Me.Cursor = Cursors.WaitCursor
@@ -513,6 +515,11 @@ Public Class FrmAA52
         Me.Cursor = Cursors.Default
         dbTemp.Close()
         Me.Text = "الحسابات الأكثر حركة ..."
+        Exit Sub
+Mezan_Err:
+        Me.Cursor = Cursors.Default
+        Me.Text = "الحسابات الأكثر حركة ..."
+        Throw Err.GetException()
     End Sub
     '============================================ Add_List1
     Private Sub Add_List1()
@@ -567,7 +574,12 @@ Public Class FrmAA52
     Private Sub CmdOk_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmdOk.Click
         Dim tFrmR As New FrmAN52
 
-        Mezan()
+        Try
+            Mezan()
+        Catch ex As Exception
+            MsgBox(ex.Message)
+            Exit Sub
+        End Try
 
         tCodeR = SMoney.Text
         F_Date = FDate.Value
@@ -593,6 +605,7 @@ Public Class FrmAA52
             If Rslt = DialogResult.OK Or Rslt = DialogResult.Yes Then
                 Code1.Text = FrmSearch.DG.Item(1, FrmSearch.DG.CurrentRow.Index).Value
             End If
+            FrmSearch.Dispose()
         End If
     End Sub
     '============================================ Code2_KeyDown
@@ -605,6 +618,7 @@ Public Class FrmAA52
             If Rslt = DialogResult.OK Or Rslt = DialogResult.Yes Then
                 Code2.Text = FrmSearch.DG.Item(1, FrmSearch.DG.CurrentRow.Index).Value
             End If
+            FrmSearch.Dispose()
         End If
     End Sub
     '============================================ SMoney_SelectedIndexChanged
