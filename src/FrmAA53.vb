@@ -21,7 +21,6 @@ Public Class FrmAA53
         On Error Resume Next
         Dim I As Integer
         Dim XXcc As Integer
-        Dim XXdd As Integer
         For I = 0 To DT1.Rows.Count - 1
             Ok = True
             ' MM selects one of the twelve month columns. It comes from Month(E_Date) only, so the
@@ -52,6 +51,8 @@ Public Class FrmAA53
                     For XXcc = 1 To 12
                         TDataRc.Fields("Maden" & XXcc).Value = 0
                         TDataRc.Fields("Daen" & XXcc).Value = 0
+                        TDataRc.Fields("RMaden" & XXcc).Value = 0
+                        TDataRc.Fields("RDaen" & XXcc).Value = 0
                     Next
                     ' For the extra mixed entry added in Load, each account keeps its own currency
                     ' and rate. Otherwise every account is stamped with the selected currency and
@@ -89,10 +90,8 @@ Public Class FrmAA53
                 End If
                 TDataRc.Fields("RMaden").Value = 0
                 TDataRc.Fields("RDaen").Value = 0
-                For XXdd = 1 To 12
-                    TDataRc.Fields("RMaden" & XXdd).Value = 0
-                    TDataRc.Fields("RDaen" & XXdd).Value = 0
-                Next
+                TDataRc.Fields("RMaden" & MM).Value = 0
+                TDataRc.Fields("RDaen" & MM).Value = 0
                 ' The net balance sits on one side only: Maden 500 and Daen 200 give RMaden 300
                 ' and RDaen 0. Equal totals leave both at 0.
                 If TDataRc.Fields("Maden").Value > TDataRc.Fields("Daen").Value Then
@@ -138,10 +137,8 @@ Public Class FrmAA53
                             End If
                             TDataRc.Fields("RMaden").Value = 0
                             TDataRc.Fields("RDaen").Value = 0
-                            For XXdd = 1 To 12
-                                TDataRc.Fields("RMaden" & XXdd).Value = 0
-                                TDataRc.Fields("RDaen" & XXdd).Value = 0
-                            Next
+                            TDataRc.Fields("RMaden" & MM).Value = 0
+                            TDataRc.Fields("RDaen" & MM).Value = 0
                             If TDataRc.Fields("Maden").Value > TDataRc.Fields("Daen").Value Then
                                 TDataRc.Fields("RMaden").Value = Math.Round(TDataRc.Fields("Maden").Value - TDataRc.Fields("Daen").Value, Users_Digits)
                             ElseIf TDataRc.Fields("Maden").Value < TDataRc.Fields("Daen").Value Then
@@ -156,6 +153,8 @@ Public Class FrmAA53
                             ' Moving tCode to the parent's CodeR is what advances the walk up the
                             ' tree.
                             tCode = TDataRc.Fields("CodeR").Value
+                        Else
+                            tCode = ""
                         End If
                         Application.DoEvents()
                         ' CN counts every record touched, ancestors included, and only feeds the
@@ -445,7 +444,9 @@ Public Class FrmAA53
     ''' </summary>
     Private Sub CmdOk_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmdOk.Click
         Dim FrmN As New FrmAN53
+        CmdOk.Enabled = False
         Mezan()
+        CmdOk.Enabled = True
         tCodeR = SMoney.Text
         F_Date = FDate.Value
         T_Date = TDate.Value
