@@ -58,6 +58,7 @@ Public Class FrmAL1
         If CheckBox1.Checked = True And DatabaseType = True Then S1 = S1 & " And [SP] = 'True'"
         If CheckBox1.Checked = True And DatabaseType = False Then S1 = S1 & " And [SP] = True"
         If CheckBox2.Checked = True Then S1 = S1 & " And [Rased] <> 0"
+        On Error GoTo ErrQ
 
         If DatabaseType = True Then
             GSQLCmd = New SqlClient.SqlCommand("SELECT [Number], [Code], [Name], [SNoName], [Rased], [RMoney], [SRased], [KindR], [Select] FROM ACC_A Where [Code] Like @Code And [Name] Like @Name And [Kind] Like @Kind And [KindR] Like @KindR" & S1 & TSFilter & " Order By [Code]", GSQLConnection)
@@ -84,6 +85,7 @@ Public Class FrmAL1
             AccessCmd.Parameters.Clear()
             S_Enabled()
         End If
+        On Error Resume Next
 
         DG.Columns(1).HeaderText = "رمز الحساب" : DG.Columns(2).HeaderText = "إسم الحساب" : DG.Columns(3).HeaderText = "نوعه"
         DG.Columns(4).HeaderText = "الرصيد" : DG.Columns(5).HeaderText = "العملة" : DG.Columns(6).HeaderText = "نوعه"
@@ -95,6 +97,13 @@ Public Class FrmAL1
 
         If DG.RowCount > 0 Then TQty.Text = "عدد الحسابات : " & DG.Rows.Count Else TQty.Text = "عدد الحسابات : 0"
 
+        Me.Cursor = Cursors.Default
+        Exit Sub
+ErrQ:
+        MsgBox(Err.Description, MsgBoxStyle.Critical)
+        If GDR IsNot Nothing AndAlso Not GDR.IsClosed Then GDR.Close()
+        If AccessDR IsNot Nothing AndAlso Not AccessDR.IsClosed Then AccessDR.Close()
+        If DatabaseType Then GSQLCmd.Parameters.Clear() Else AccessCmd.Parameters.Clear()
         Me.Cursor = Cursors.Default
     End Sub
     Private Sub DG_CellFormatting(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellFormattingEventArgs) Handles DG.CellFormatting
