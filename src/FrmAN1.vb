@@ -307,6 +307,7 @@ Public Class FrmAN1
             ' non-zero NumRec also enables CmdMove via Majed.
             If NumRec = 0 Then
                 NumRec = Add_Rec_Empty(10, "ACC_A")
+                If NumRec = 0 Then Close_Net() : Ok = False : Exit Sub
             End If
 
             ' Children are matched by the old code in LCode, so this must run before LCode is
@@ -419,10 +420,15 @@ Public Class FrmAN1
             ' LCode now holds the saved code, so the next save compares against it.
             SCode.Focus() : LCode = SCode.Text
         Else
-            ' On a duplicate, a fresh code is generated from tCodeR and the user must save again.
+            ' On a duplicate, a fresh code is generated under the entered parent, or under tCodeR
+            ' when no parent is entered, and the user must save again.
             ' Ok False stops CmdNew and CmdExit.
             MsgBox("رمز الحساب المدخل موجود مسبقاً ، سيتم تغييره أوتوماتيكياً ، قم بالحفظ من جديد", 48, STitle)
-            SCode.Text = Read_SCode(tCodeR, "", "", "", True, "ACC_A")
+            If CodeR.Text <> "" Then
+                SCode.Text = Read_SCode(CodeR.Text, "", "", "", True, "ACC_A")
+            Else
+                SCode.Text = Read_SCode(tCodeR, "", "", "", True, "ACC_A")
+            End If
             SCode.Focus() : Ok = False : Exit Sub
         End If
         Majed()
