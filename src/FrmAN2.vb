@@ -100,6 +100,7 @@ Public Class FrmAN2
         Else : Rased.Text = "الرصيد : 0" : Maden.Text = "مجموع مدين : 0" : Daen.Text = "مجموع دائن : 0"
         End If
         TempCon.Close() : Me.Cursor = Cursors.Default
+        If Err.Number <> 0 Then MsgBox(Err.Description, MsgBoxStyle.Critical, STitle)
     End Sub
 
     Private Sub FrmAN2_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
