@@ -41,17 +41,20 @@ Public Class FrmAN3
     Private Sub Flex_Ref()
         On Error Resume Next
         Me.Cursor = Cursors.WaitCursor : DataSet1.Clear() : TempCon.Open()
-        DG.DataBindings.Clear() : DG.DataMember = "" : DG.ClearSelection() : DG.DataSource = Nothing
+        DG.DataBindings.Clear() : DG.DataMember = "" : DG.ClearSelection() : DG.DataSource = Nothing : Err.Clear()
         DataRc = New OleDb.OleDbDataAdapter("SELECT [Number], " _
             & STable & " FROM [" & TableName & "] Where [Number] > 0" _
             & TSFilter & " Order By [Code]", TempCon) : DataRc.Fill(DataSet1, TableName)
+        If Err.Number <> 0 Then MsgBox(Err.Description, MsgBoxStyle.Critical) : Err.Clear()
         DG.DataSource = DataSet1 : DG.DataMember = TableName : S_Enabled()
         Flex_Size_Caption(DG, Field_List, Caption2_List, Width_List)
         If DG.RowCount > 0 Then
+            Err.Clear()
             DataRc = New OleDb.OleDbDataAdapter("Select Sum([Maden] * [SolM]) " _
                 & "AS SMaden, Sum([Daen] * [SolM]) AS SDaen, Sum([RMaden] * [SolM]) " _
                 & "AS SRMaden, Sum([RDaen] * [SolM]) AS SRDaen FROM [" & TableName _
                 & "] Where [NoName] = False" & TSFilter, TempCon) : DataRc.Fill(DataSet2, TableName)
+            If Err.Number <> 0 Then MsgBox(Err.Description, MsgBoxStyle.Critical) : Err.Clear()
             Maden.Text = "مجموع مدين : " & Math.Round(Val(DataSet2.Tables(TableName).Rows(0).Item("SMaden").ToString), Users_Digits)
             Daen.Text = "مجموع دائن : " & Math.Round(Val(DataSet2.Tables(TableName).Rows(0).Item("SDaen").ToString), Users_Digits)
             RMaden.Text = "رصيد مدين : " & Math.Round(Val(DataSet2.Tables(TableName).Rows(0).Item("SRMaden").ToString), Users_Digits)
