@@ -165,7 +165,8 @@ Public Class FrmAN4
         End If
     End Sub
     Private Sub P03_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles P03.Click
-        On Error Resume Next
+        Dim SDataName As String = DataName
+        On Error GoTo P03_Error
         PassGo = True
         If PassGo = True Then
             If DatabaseType = True Then
@@ -572,6 +573,20 @@ Public Class FrmAN4
             Me.Cursor = Cursors.Default : ToolText.Text = "" : Bar1.Visible = False
             MessageBox.Show("تمت عملية تدوير القيود بنجاح", STitle, MessageBoxButtons.OK, MessageBoxIcon.Information)
         End If
+        Exit Sub
+P03_Error:
+        Me.Cursor = Cursors.Default : ToolText.Text = "" : Bar1.Visible = False : Betwen.Visible = True
+        DataName = SDataName
+        If DatabaseType = True Then
+            GSQLConnection.Close()
+            GSQLConnection.ConnectionString = SrvrConnectionString + "Initial Catalog=" + DataName + ";"
+            GSQLConnection.Open()
+        Else
+            AccessConnection.Close()
+            AccessConnection = New OleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Jet OLEDB:DataBase Password=YOUR_DB_PASSWORD;Data Source=" + DataName + ";")
+            AccessConnection.Open() : AccessCmd.Connection = AccessConnection
+        End If
+        MsgBox(Err.Description, MsgBoxStyle.Critical, STitle)
     End Sub
     Private Sub P06_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles P06.Click
         Header = NameKh & " - خلال الفترة من " & F_Date & " ولغاية " & T_Date
