@@ -179,6 +179,8 @@ L_P04:
         Else
             FA1.ShowDialog(Me)
         End If
+
+        If Is_Save(0) Then Call Flex_Ref()
     End Sub
 
     Private Sub P06_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles P06.Click
