@@ -90,7 +90,9 @@ Public Class FrmAN53
 
         DataRc = New OleDb.OleDbDataAdapter("SELECT [Number], " & STable & " FROM [" & TableName & "] Where [Number] > 0" & TSFilter & " Order By [Code]", TempCon)
 
+        Err.Clear()
         DataRc.Fill(DataSet1, TableName)
+        If Err.Number <> 0 Then MsgBox(Err.Description) : Err.Clear()
         DG.DataSource = DataSet1
         DG.DataMember = TableName
 
@@ -99,7 +101,9 @@ Public Class FrmAN53
 
         If DG.RowCount > 0 Then
             DataRc = New OleDb.OleDbDataAdapter("Select Sum([Maden] * [SolM]) AS SMaden, Sum([Daen] * [SolM]) AS SDaen, Sum([RMaden] * [SolM]) AS SRMaden, Sum([RDaen] * [SolM]) AS SRDaen FROM [" & TableName & "] Where [NoName] = False" & TSFilter, TempCon)
+            Err.Clear()
             DataRc.Fill(DataSet2, TableName)
+            If Err.Number <> 0 Then MsgBox(Err.Description) : Err.Clear() : Maden.Text = "" : Daen.Text = "" : RMaden.Text = "" : RDaen.Text = ""
 
             Maden.Text = "مجموع مدين : " & Math.Round(Val(DataSet2.Tables(TableName).Rows(0).Item("SMaden").ToString), Users_Digits)
             Daen.Text = "مجموع دائن : " & Math.Round(Val(DataSet2.Tables(TableName).Rows(0).Item("SDaen").ToString), Users_Digits)
@@ -181,6 +185,8 @@ Public Class FrmAN53
         Else
             _Form.ShowDialog(Me)
         End If
+
+        If Is_Save(0) = True Then Call Flex_Ref()
 
     End Sub
 
