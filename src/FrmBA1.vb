@@ -128,7 +128,7 @@ Public Class FrmBA1
         If PassGo Then TSFilter = SFilter : Call Flex_Ref()
     End Sub
     Private Sub P03_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles P03.Click
-        On Error Resume Next
+        On Error GoTo ErrH
         If Users_Check(1) Then T_NumRec = MsgBox("هل أنت متأكد من الحذف ؟", MsgBoxStyle.YesNo + MsgBoxStyle.Critical, STitle) Else T_NumRec = 6
         If T_NumRec = 6 Then
             Cursor = Cursors.WaitCursor : Call Open_Net()
@@ -139,7 +139,7 @@ Public Class FrmBA1
                 Else
                     AAdapt = New OleDbDataAdapter("SELECT * FROM [Ship_E] Where [Number] = " & T_NumRec, AccessConnection) : AAdapt.Fill(DS, "Ship_E")
                 End If
-                tNumInv = DS.Tables("Ship_E").Rows(0)("Num_G").ToString
+                tNumInv = Val(DS.Tables("Ship_E").Rows(0)("Num_G").ToString)
                 If DatabaseType Then
                     Adapt = New SqlDataAdapter("SELECT * FROM [ACC_E] Where [Number] = " & tNumInv & " Order By [Num]", GSQLConnection) : Adapt.Fill(DS, "ACC_E")
                 Else
@@ -158,6 +158,10 @@ Public Class FrmBA1
             Cursor = Cursors.Default : Call Close_Net()
             If DG.RowCount > 0 Then TQty.Text = "عدد بيانات التعبئة : " & DG.Rows.Count Else TQty.Text = "عدد بيانات التعبئة : 0"
         End If
+        Exit Sub
+ErrH:
+        DS.Clear() : Cursor = Cursors.Default : Call Close_Net()
+        MsgBox(Err.Description, MsgBoxStyle.Critical, STitle)
     End Sub
     Private Sub P04_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles P04.Click, DG.MouseDoubleClick
         On Error Resume Next
@@ -195,7 +199,7 @@ Public Class FrmBA1
         Cursor = Cursors.Default
     End Sub
     Private Sub P10_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles P10.Click
-        On Error Resume Next
+        On Error GoTo ErrH
         If MsgBox("إنتبه ! أنت على وشك ترقيم لا يمكنك الرجوع عنه ، فهل أنت متأكد من الترقيم ؟", MsgBoxStyle.YesNo + MsgBoxStyle.Question, STitle) = vbYes Then
             Cursor = Cursors.WaitCursor : Call Open_Net()
             Dim NumTard1 As Long = 1, NumTard2 As Long = 1
@@ -223,6 +227,11 @@ Public Class FrmBA1
             Next
             DS.Clear() : Cursor = Cursors.Default : Call Close_Net() : Call Flex_Ref()
         End If
+        Exit Sub
+ErrH:
+        DS.Clear() : Cursor = Cursors.Default : Call Close_Net()
+        MsgBox(Err.Description, MsgBoxStyle.Critical, STitle)
+        Call Flex_Ref()
     End Sub
     Private Sub P11_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles P11.Click
         On Error Resume Next
