@@ -98,12 +98,14 @@ Public Class FrmBA2
         DG.ClearSelection()
         DG.DataSource = Nothing
         DT.Clear()
+        Err.Clear()
         If DatabaseType Then
             GSQLCmd = New SqlCommand("SELECT [Number], " & STable & " FROM Ship_A" & SWhere & TSFilter & " Order By [NumErs], [Date]", GSQLConnection)
             GDR = GSQLCmd.ExecuteReader
             DT.Load(GDR)
             DG.DataSource = DT
             GDR.Close()
+            If Err.Number <> 0 Then MsgBox(Err.Description, MsgBoxStyle.Exclamation, STitle)
             Call S_Enabled()
 
         Else
@@ -112,6 +114,7 @@ Public Class FrmBA2
             DT.Load(AccessDR)
             DG.DataSource = DT
             AccessDR.Close()
+            If Err.Number <> 0 Then MsgBox(Err.Description, MsgBoxStyle.Exclamation, STitle)
             Call S_Enabled()
         End If
         Call Flex_Size_Caption(DG, Field_List, Caption2_List, Width_List)
@@ -168,6 +171,7 @@ Public Class FrmBA2
             Dim MyROW As DataGridViewRow
             For Each MyROW In DG.SelectedRows
                 PassGo = True
+                Err.Clear()
                 If PassGo Then
                     If DatabaseType Then
                         GSQLCmd.CommandText = "SELECT * FROM Ship_E Where [NumInv] = " & DG.Item(0, MyROW.Index).Value
@@ -182,6 +186,7 @@ Public Class FrmBA2
                         If AccessDR.HasRows Then PassGo = False : MsgBox("لا تستطيع حذف الإرسالية لارتباطها مع بيانات تعبئة تابعة لها", MsgBoxStyle.Exclamation, STitle)
                         AccessDR.Close()
                     End If
+                    If Err.Number <> 0 Then PassGo = False : MsgBox(Err.Description, MsgBoxStyle.Exclamation, STitle)
                 End If
 
                 If PassGo Then
