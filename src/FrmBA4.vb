@@ -231,8 +231,31 @@ Public Class FrmBA4
                     AccessCmd.Parameters.Clear()
                 End If
                 If PassGo Then
-                    Data_Delete("ACC_B", " Where [Number] = " & DG.Item(0, Row.Index).Value)
-                    DG.Rows.RemoveAt(Row.Index)
+                    If DatabaseType Then
+                        GSQLCmd.CommandText = "SELECT * FROM ACC_E Where [CCode] = @CCode"
+                        GSQLCmd.Parameters.Clear()
+                        GSQLCmd.Parameters.AddWithValue("@CCode", DG.Item(1, Row.Index).Value.ToString)
+                        GDR = GSQLCmd.ExecuteReader
+                        GDR.Read()
+                        If GDR.HasRows Then PassGo = False
+                        GDR.Close()
+                        GSQLCmd.Parameters.Clear()
+                    Else
+                        AccessCmd.CommandText = "SELECT * FROM ACC_E Where [CCode] = ?"
+                        AccessCmd.Parameters.Clear()
+                        AccessCmd.Parameters.AddWithValue("@CCode", DG.Item(1, Row.Index).Value.ToString)
+                        AccessDR = AccessCmd.ExecuteReader
+                        AccessDR.Read()
+                        If AccessDR.HasRows Then PassGo = False
+                        AccessDR.Close()
+                        AccessCmd.Parameters.Clear()
+                    End If
+                    If PassGo Then
+                        Data_Delete("ACC_B", " Where [Number] = " & DG.Item(0, Row.Index).Value)
+                        DG.Rows.RemoveAt(Row.Index)
+                    Else
+                        MsgBox("لا تستطيع حذف زبون مرتبط بعمليات حسابية", MsgBoxStyle.Exclamation, STitle)
+                    End If
                 Else
                     MsgBox("لا تستطيع حذف الزبون لوجود زبائن تابعة له", MsgBoxStyle.Exclamation, STitle)
 
@@ -353,7 +376,11 @@ Public Class FrmBA4
         End If
     End Sub
     Private Sub Tree1_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Tree1.MouseDown
-        If e.Button = Windows.Forms.MouseButtons.Right Then PopMnu.Show(MousePosition.X, MousePosition.Y)
+        If e.Button = Windows.Forms.MouseButtons.Right Then
+            Dim HitNode As TreeNode = Tree1.GetNodeAt(e.X, e.Y)
+            If HitNode IsNot Nothing Then Tree1.SelectedNode = HitNode
+            PopMnu.Show(MousePosition.X, MousePosition.Y)
+        End If
     End Sub
     Private Sub NewAC_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles NewAC.Click
         On Error Resume Next
@@ -381,7 +408,7 @@ Public Class FrmBA4
     End Sub
     Private Sub EditAC_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles EditAC.Click
         On Error Resume Next
-        If DG.RowCount = 0 Then Exit Sub
+        If DG.RowCount = 0 Or Tree1.SelectedNode Is Nothing Then Exit Sub
         Dim Fa As New FrmBN4
         tCodeR = ""
         New_Edit(1) = P04.Enabled
