@@ -36,6 +36,8 @@ Public Class FrmBA5
 
         DT.Clear()
 
+        Err.Clear()
+
         If DatabaseType Then
 
             ' Each filter is wrapped in % on both sides, so an empty box matches every row and any
@@ -49,6 +51,8 @@ Public Class FrmBA5
             GDR = GSQLCmd.ExecuteReader
 
             DT.Load(GDR)
+
+            If Err.Number <> 0 Then MsgBox(Err.Description, vbCritical, STitle)
 
             DG.DataSource = DT
 
@@ -70,6 +74,8 @@ Public Class FrmBA5
             AccessDR = AccessCmd.ExecuteReader
 
             DT.Load(AccessDR)
+
+            If Err.Number <> 0 Then MsgBox(Err.Description, vbCritical, STitle)
 
             DG.DataSource = DT
 
