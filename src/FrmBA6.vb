@@ -55,7 +55,7 @@ Public Class FrmBA6
         TNumInv.Text = ""
     End Sub
     Sub SumNumbers()
-        On Error Resume Next
+        On Error GoTo 0
         Dim Num1 As Integer
         Dim KgOnes As Double
         Dim ij As Integer
@@ -147,7 +147,7 @@ Public Class FrmBA6
     End Sub
 
     Private Sub CmdOk_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmdOk.Click
-        On Error Resume Next
+        On Error GoTo CopyErr
         Dim MyT1 As Integer
         Dim MyT2 As Integer
         Dim MyT3 As Integer
@@ -242,8 +242,8 @@ Public Class FrmBA6
                 Next ij1
 
                 DS.Tables("Ship_F").Clear()
-                TDataRc.MoveLast()
                 If TDataRc.RecordCount > 0 Then
+                    TDataRc.MoveLast()
                     SumNumbers()
                     TDataRc.MoveFirst()
                     Read_NumRec_Ship_E(TNumRec, "", MyT5, TNumInv.Text)
@@ -334,5 +334,13 @@ Public Class FrmBA6
             Me.Cursor = Cursors.Default
             Close_Net()
         End If
+        Exit Sub
+CopyErr:
+        If TDataRc.State = 1 Then TDataRc.Close()
+        If dbTemp.State = 1 Then dbTemp.Close()
+        DS.Clear()
+        Me.Cursor = Cursors.Default
+        Close_Net()
+        MsgBox(Err.Description, MsgBoxStyle.Critical, STitle)
     End Sub
 End Class
