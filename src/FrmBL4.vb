@@ -55,27 +55,32 @@ Public Class FrmBL4
         DG.ClearSelection()
         DG.DataSource = Nothing
         DT.Clear()
+        Dim QErr As String = ""
+        Err.Clear()
         If DatabaseType Then
             GSQLCmd = New SqlCommand("SELECT [Number], [Code], [NameA], [SNoName], [Phone1], [Phone2], [Phone3], [AddrA] FROM ACC_B Where [Code] Like @Code And [NameA] Like @NameA" & TSFilter & " Order By [Code]", GSQLConnection)
             GSQLCmd.Parameters.AddWithValue("@Code", "%" & SCode.Text & "%")
             GSQLCmd.Parameters.AddWithValue("@NameA", "%" & SName.Text & "%")
             GDR = GSQLCmd.ExecuteReader
-            DT.Load(GDR)
+            If Err.Number = 0 Then DT.Load(GDR)
             DG.DataSource = DT
             GDR.Close()
             GSQLCmd.Parameters.Clear()
+            If Err.Number <> 0 Then QErr = Err.Description
             S_Enabled()
         Else
             AccessCmd = New OleDbCommand("SELECT [Number], [Code], [NameA], [SNoName], [Phone1], [Phone2], [Phone3], [AddrA] FROM ACC_B Where [Code] Like ? And [NameA] Like ?" & TSFilter & " Order By [Code]", AccessConnection)
             AccessCmd.Parameters.AddWithValue("?", "%" & SCode.Text & "%")
             AccessCmd.Parameters.AddWithValue("?", "%" & SName.Text & "%")
             AccessDR = AccessCmd.ExecuteReader
-            DT.Load(AccessDR)
+            If Err.Number = 0 Then DT.Load(AccessDR)
             DG.DataSource = DT
             AccessDR.Close()
             AccessCmd.Parameters.Clear()
+            If Err.Number <> 0 Then QErr = Err.Description
             S_Enabled()
         End If
+        If QErr <> "" Then DT.Clear()
 
         DG.Columns(1).HeaderText = "رمز الزبون"
         DG.Columns(2).HeaderText = "إسم الزبون"
@@ -100,6 +105,7 @@ Public Class FrmBL4
             TQty.Text = "عدد الزبون : 0"
         End If
         Me.Cursor = Cursors.Default
+        If QErr <> "" Then MsgBox(QErr, MsgBoxStyle.Critical)
     End Sub
     Private Sub DG_CellFormatting(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellFormattingEventArgs) Handles DG.CellFormatting
         DG.DefaultCellStyle.BackColor = Color.LightGreen
