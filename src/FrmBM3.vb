@@ -196,6 +196,8 @@ Public Class FrmBM3
                         Else
                             .Item(4, Row).Value = DS.Tables("Items2").Rows(0)("ItemE").ToString
                         End If
+                    Else
+                        .Item(4, Row).Value = ""
                     End If
                 Else
                     If DatabaseType = True Then
@@ -222,6 +224,8 @@ Public Class FrmBM3
                         Else
                             .Item(4, Row).Value = DS.Tables("Items1").Rows(0)("DescE").ToString
                         End If
+                    Else
+                        .Item(4, Row).Value = ""
                     End If
                 End If
                 DS.Clear()
@@ -326,20 +330,21 @@ Public Class FrmBM3
 
                 End With
             End If
+            FRM.Dispose()
         End If
     End Sub
     Private Sub pEditGrid(ByVal KeyCode As Char, ByVal Col As Integer, ByVal Row As Integer)
         On Error Resume Next
 
         If Asc(KeyCode) <> 13 And Asc(KeyCode) <> 27 Then
-            If Asc(KeyCode) = 113 Then  ' F2
+            If Asc(KeyCode) = 0 Then  ' F2
                 Activation_Item(2)
                 Text1.Text = DG.Item(Col, Row).Value
                 SendKeys.Send("{End}")
             Else
                 Activation_Item(2)
                 Text1.Text = ""
-                SendKeys.Send(KeyCode)
+                SendKeys.Send(If("+^%~(){}[]".IndexOf(KeyCode) >= 0, "{" & KeyCode & "}", CStr(KeyCode)))
                 SendKeys.Send("{End}")
             End If
         End If
@@ -387,20 +392,20 @@ Public Class FrmBM3
         Me.Cursor = Cursors.WaitCursor
 
         Call Data_Delete("Ship_D", " Where [Number] = " & NumRec & " And [Code] = " & Type_Code)
-        Call Data_UpDate("Ship_A", "[Txt01] = '" & Txt01.Text & "', [Txt02] = '" & Txt02.Text & _
-                                  "', [Txt03] = '" & Txt03.Text & "', [Txt04] = '" & Txt04.Text & _
-                                  "', [Txt05] = '" & Txt05.Text & "', [Txt06] = '" & Txt06.Text & "', [Txt07] = '" & Txt07.Text & _
-                                  "', [Txt09] = '" & Txt09.Text & "', [NumTard] = " & Val(NumTard.Text) & _
-                                  ", [KgAll] = " & Val(KgAll.Text) & ", [Note4] = '" & Note4.Text & "'", " Where [Number] = " & NumRec)
+        Call Data_UpDate("Ship_A", "[Txt01] = '" & SqlStr(Txt01.Text) & "', [Txt02] = '" & SqlStr(Txt02.Text) & _
+                                  "', [Txt03] = '" & SqlStr(Txt03.Text) & "', [Txt04] = '" & SqlStr(Txt04.Text) & _
+                                  "', [Txt05] = '" & SqlStr(Txt05.Text) & "', [Txt06] = '" & SqlStr(Txt06.Text) & "', [Txt07] = '" & SqlStr(Txt07.Text) & _
+                                  "', [Txt09] = '" & SqlStr(Txt09.Text) & "', [NumTard] = " & Val(NumTard.Text) & _
+                                  ", [KgAll] = " & Val(KgAll.Text) & ", [Note4] = '" & SqlStr(Note4.Text) & "'", " Where [Number] = " & NumRec)
 
         Dim i As Integer
         With DG
             For i = 0 To .RowCount - 1
                 If .Item(0, i).Value <> "" Or .Item(4, i).Value <> "" Then
                     If Is_Eng Then
-                        Call Data_Insert("Ship_D", "[Number], [NumP], [Code], [DescA], [DescE], [NumTrd], [KgAll], [Note]", NumRec & ", " & j & ", " & Type_Code & ", '" & .Item(4, i).Value & "', '" & .Item(0, i).Value & "', " & Val(.Item(1, i).Value) & ", " & Val(.Item(2, i).Value) & ", '" & .Item(3, i).Value & "'")
+                        Call Data_Insert("Ship_D", "[Number], [NumP], [Code], [DescA], [DescE], [NumTrd], [KgAll], [Note]", NumRec & ", " & j & ", " & Type_Code & ", '" & SqlStr(.Item(4, i).Value) & "', '" & SqlStr(.Item(0, i).Value) & "', " & Val(.Item(1, i).Value) & ", " & Val(.Item(2, i).Value) & ", '" & SqlStr(.Item(3, i).Value) & "'")
                     Else
-                        Call Data_Insert("Ship_D", "[Number], [NumP], [Code], [DescA], [DescE], [NumTrd], [KgAll], [Note]", NumRec & ", " & j & ", " & Type_Code & ", '" & .Item(0, i).Value & "', '" & .Item(4, i).Value & "', " & Val(.Item(1, i).Value) & ", " & Val(.Item(2, i).Value) & ", '" & .Item(3, i).Value & "'")
+                        Call Data_Insert("Ship_D", "[Number], [NumP], [Code], [DescA], [DescE], [NumTrd], [KgAll], [Note]", NumRec & ", " & j & ", " & Type_Code & ", '" & SqlStr(.Item(0, i).Value) & "', '" & SqlStr(.Item(4, i).Value) & "', " & Val(.Item(1, i).Value) & ", " & Val(.Item(2, i).Value) & ", '" & SqlStr(.Item(3, i).Value) & "'")
                     End If
                     j = j + 1
                 End If
@@ -410,6 +415,9 @@ Public Class FrmBM3
         Close_Net()
         Me.Cursor = Cursors.Default
     End Sub
+    Private Function SqlStr(ByVal V As Object) As String
+        Return Convert.ToString(V).Replace("'", "''")
+    End Function
     Private Sub S_Save()
         SS_Save()
         Txt01.Focus()
@@ -697,6 +705,7 @@ Public Class FrmBM3
                     End If
                     Ok = CBool(InStr(CStr(DG.Rows.Item(J).Cells(i).FormattedValue), SFind))
                     If Ok = True Then
+                        DG.CurrentCell = DG.Rows.Item(J).Cells(i)
                         DG.Rows.Item(J).Cells(i).Selected = True
                         DG.Focus()
                         Exit Sub
@@ -723,7 +732,10 @@ Public Class FrmBM3
     End Sub
 
     Private Sub Txt05_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Txt05.TextChanged
-        If Val(Txt05.Text) = 0 Then Exit Sub
+        If Val(Txt05.Text) = 0 Then
+            STxt05.Text = ""
+            Exit Sub
+        End If
 
         STxt05.Text = NumberToArWord(Txt05.Text, True) & " جنيه مصري"
     End Sub
@@ -775,7 +787,7 @@ Public Class FrmBM3
 
         If DG.RowCount > 0 Then
             If e.KeyCode = Keys.F2 Then
-                Call pEditGrid(Chr(e.KeyCode), DG.CurrentCell.ColumnIndex, DG.CurrentCell.RowIndex)
+                Call pEditGrid(Chr(0), DG.CurrentCell.ColumnIndex, DG.CurrentCell.RowIndex)
             ElseIf e.KeyCode = Keys.F3 And DG.CurrentCell.RowIndex > 0 Then
                 DG.Item(DG.CurrentCell.ColumnIndex, DG.CurrentRow.Index).Value = DG.Item(DG.CurrentCell.ColumnIndex, DG.CurrentRow.Index - 1).Value
             ElseIf e.KeyCode = Keys.F4 And DG.CurrentCell.ColumnIndex = 0 Then
