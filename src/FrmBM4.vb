@@ -20,6 +20,12 @@ Public Class FrmBM4
             AAdapt.Fill(DS, "Ship_A")
             AAdapt.Dispose()
         End If
+        If Err.Number <> 0 Then
+            MsgBox(Err.Description, MsgBoxStyle.Critical, STitle)
+            CmdSave.Enabled = False
+            DS.Clear()
+            Exit Sub
+        End If
         If DS.Tables("Ship_A").Rows.Count > 0 Then
             Stage1.Text = DS.Tables("Ship_A").Rows(0)("Stage1").ToString()
             Stage2.Text = DS.Tables("Ship_A").Rows(0)("Stage2").ToString()
