@@ -12,12 +12,14 @@ Partial Public Class FrmBN2
         On Error Resume Next
         Stage1 = ""
         SMoney.Text = Users_Money3
+        RMoney.Text = Users_RmzMoney3
         SolM.Text = Users_SolM3
         SLocked.Checked = False
         SDate.Value = Now.Date
         Customer.Text = ""
         City.Text = tCity
         SSLocked = ""
+        Text10.SelectedIndex = -1
         Txt08.Text = ""
         Txt10.Text = ""
         SolAll.Text = 0
