@@ -9,7 +9,7 @@ Partial Public Class FrmBN2
     Private Sub CmdCopy_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmdCopy.Click
         On Error Resume Next
         If DG.RowCount = 0 Then Exit Sub
-        CardG_Maden = Val(DG.Item(0, DG.CurrentRow.Index).Value)
+        CardG_Total = Val(DG.Item(0, DG.CurrentRow.Index).Value)
         CardG_Name = DG.Item(1, DG.CurrentRow.Index).Value
         CardG_Money = DG.Item(2, DG.CurrentRow.Index).Value
         CardG_RMoney = DG.Item(3, DG.CurrentRow.Index).Value
@@ -28,7 +28,7 @@ Partial Public Class FrmBN2
     Private Sub CmdCut_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmdCut.Click
         On Error Resume Next
         If DG.RowCount = 0 Then Exit Sub
-        CardG_Maden = Val(DG.Item(0, DG.CurrentRow.Index).Value)
+        CardG_Total = Val(DG.Item(0, DG.CurrentRow.Index).Value)
         CardG_Name = DG.Item(1, DG.CurrentRow.Index).Value
         CardG_Money = DG.Item(2, DG.CurrentRow.Index).Value
         CardG_RMoney = DG.Item(3, DG.CurrentRow.Index).Value
@@ -65,7 +65,7 @@ Partial Public Class FrmBN2
         On Error Resume Next
         If DG.RowCount = 0 Then Exit Sub
         ' Paste overwrites the current row and does not insert a new one.
-        DG.Item(0, DG.CurrentRow.Index).Value = CardG_Maden
+        DG.Item(0, DG.CurrentRow.Index).Value = CardG_Total
         DG.Item(1, DG.CurrentRow.Index).Value = CardG_Name
         DG.Item(2, DG.CurrentRow.Index).Value = CardG_Money
         DG.Item(3, DG.CurrentRow.Index).Value = CardG_RMoney
