@@ -321,6 +321,7 @@ Partial Public Class FrmBN2
                     ' position counts as found.
                     Ok = InStr(DG.Rows(K).Cells(K2).FormattedValue, SFind)
                     If Ok Then
+                        DG.CurrentCell = DG.Rows(K).Cells(K2)
                         DG.Rows(K).Cells(K2).Selected = True
                         DG.Focus()
                         Exit Sub
