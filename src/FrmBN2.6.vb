@@ -139,7 +139,7 @@ Partial Public Class FrmBN2
             ElseIf e.KeyCode = Keys.F5 Then
                 ' The row is kept in the CardG_ variables rather than in the grid, so F7 can paste
                 ' it into any row later. Val turns non-numeric text in those columns into 0.
-                CardG_Maden = Val(DG(0, DG.CurrentRow.Index).Value)
+                CardG_Total = Val(DG(0, DG.CurrentRow.Index).Value)
                 CardG_Name = DG(1, DG.CurrentRow.Index).Value
                 CardG_Money = DG(2, DG.CurrentRow.Index).Value
                 CardG_RMoney = DG(3, DG.CurrentRow.Index).Value
@@ -154,7 +154,7 @@ Partial Public Class FrmBN2
                 CardG_Desc = DG(12, DG.CurrentRow.Index).Value
                 CardG_Type = DG(13, DG.CurrentRow.Index).Value
             ElseIf e.KeyCode = Keys.F6 Then
-                CardG_Maden = Val(DG(0, DG.CurrentRow.Index).Value)
+                CardG_Total = Val(DG(0, DG.CurrentRow.Index).Value)
                 CardG_Name = DG(1, DG.CurrentRow.Index).Value
                 CardG_Money = DG(2, DG.CurrentRow.Index).Value
                 CardG_RMoney = DG(3, DG.CurrentRow.Index).Value
@@ -191,7 +191,7 @@ Partial Public Class FrmBN2
             ElseIf e.KeyCode = Keys.F7 Then
                 ' Every column of the current row is overwritten, even if nothing has been copied
                 ' yet.
-                DG(0, DG.CurrentRow.Index).Value = CardG_Maden
+                DG(0, DG.CurrentRow.Index).Value = CardG_Total
                 DG(1, DG.CurrentRow.Index).Value = CardG_Name
                 DG(2, DG.CurrentRow.Index).Value = CardG_Money
                 DG(3, DG.CurrentRow.Index).Value = CardG_RMoney
