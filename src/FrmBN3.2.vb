@@ -246,7 +246,7 @@ Partial Public Class FrmBN3
         "[Text02] = '" & Change_To_Char(Text02.Checked) & "', [Text03] = '" & Change_To_Char(Text03.Checked) & "', [Text04] = '" & Sql_Text(Text04.Text) & "', [Goods] = '" & Sql_Text(Goods.Text) & "', [Note] = '" & Sql_Text(Note.Text) & "', " & _
         "[UserName] = '" & Sql_Text(Users_UserName) & "', [LastDate] = '" & Format(Now.Date, S_Date) & "'", " Where [Number] = " & NumRec)
 
-        Text = "بيان التعبئة /  " & Users_UserName & " - " & NumB
+        Text = "إشعار استلام البضائع / " & Users_UserName & " - " & NumB
         Close_Net()
         Cursor = Cursors.Default
     End Sub
