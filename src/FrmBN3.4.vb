@@ -24,6 +24,7 @@ Partial Public Class FrmBN3
             If i = Windows.Forms.DialogResult.OK Or i = Windows.Forms.DialogResult.Abort Then
                 T_Code.Text = FrmBNL.DG.Item(1, FrmBNL.DG.CurrentRow.Index).Value
             End If
+            FrmBNL.Dispose()
         End If
 
     End Sub
@@ -41,6 +42,7 @@ Partial Public Class FrmBN3
                 ' the name.
                 T_Code.Text = FrmBNL.DG.Item(1, FrmBNL.DG.CurrentRow.Index).Value
             End If
+            FrmBNL.Dispose()
         End If
     End Sub
     Private Sub TPhone_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TPhone.KeyDown
@@ -61,6 +63,7 @@ Partial Public Class FrmBN3
             If i = Windows.Forms.DialogResult.OK Or i = Windows.Forms.DialogResult.Abort Then
                 O_Code.Text = FrmBNL.DG.Item(1, FrmBNL.DG.CurrentRow.Index).Value
             End If
+            FrmBNL.Dispose()
         End If
 
     End Sub
@@ -76,6 +79,7 @@ Partial Public Class FrmBN3
             If i = Windows.Forms.DialogResult.OK Or i = Windows.Forms.DialogResult.Abort Then
                 O_Code.Text = FrmBNL.DG.Item(1, FrmBNL.DG.CurrentRow.Index).Value
             End If
+            FrmBNL.Dispose()
         End If
     End Sub
     Private Sub OPhone_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles OPhone.KeyDown
