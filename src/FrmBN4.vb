@@ -208,11 +208,13 @@ Public Class FrmBN4
 
         If Ok = True Then
 
+            Err.Clear()
             Open_Net()
 
             ' NumRec 0 marks a new card. A row is created first and then filled by the update
             ' below, which is keyed on its Number.
             If NumRec = 0 Then NumRec = Add_Rec_Empty(19, "ACC_B")
+            If NumRec = 0 Then Close_Net() : Ok = False : Exit Sub
             ' The sub-customers are re-pointed to the new code and name before the own row
             ' changes. This only runs when a main customer with children is saved, and LCode still
             ' holds the code as it was loaded.
@@ -233,6 +235,12 @@ Public Class FrmBN4
                             & "[AddrA] = " & Sql_Text(AddrA.Text) & ", [AddrE] = " & Sql_Text(AddrE.Text) & ", " _
                             & "[UserName] = " & Sql_Text(Users_UserName) & ", [LastDate] = '" & Format(Now.Date, S_Date) & "'",
                             " Where [Number] = " & NumRec)
+
+            If Err.Number <> 0 Then
+                MsgBox(Err.Description, MsgBoxStyle.Critical, STitle)
+                Close_Net() : Ok = False
+                Exit Sub
+            End If
 
             Is_Save(1) = True
 
@@ -260,7 +268,7 @@ Public Class FrmBN4
             ' On a duplicate the card gets a freshly generated code and is left unsaved. Ok False
             ' stops CmdNew and CmdExit from going on.
             MsgBox("رمز الزبون المدخل موجود مسبقاً ، سيتم تغييره أوتوماتيكياً ، قم بالحفظ من جديد", MsgBoxStyle.Exclamation, STitle)
-            SCode.Text = Read_SCode(tCodeR, "", "", "", True, "ACC_B")
+            SCode.Text = Read_SCode(If(CodeR.Text <> "", CodeR.Text, tCodeR), "", "", "", True, "ACC_B")
             SCode.Focus() : Ok = False
         End If
 
