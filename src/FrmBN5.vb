@@ -32,6 +32,10 @@ Public Class FrmBN5
     ''' click is handled.
     ''' </summary>
     Dim bDoNotEdit As Boolean = False
+    ''' <summary>
+    ''' True only while a grid's F2 key is being handled, since F2 and a typed q share one code.
+    ''' </summary>
+    Dim bF2Key As Boolean = False
     Dim AAdapt As New OleDb.OleDbDataAdapter
     ''' <summary>
     ''' Index 1 sizes DG1 and 2 sizes DG2; any other value does nothing. The hidden Column1 of DG1
@@ -149,7 +153,7 @@ Public Class FrmBN5
                         AAdapt.SelectCommand.Parameters.AddWithValue("@City", TextValue)
                         AAdapt.Fill(DS, "ACC_W")
                     End If
-                    If DS.Tables("Card1").Rows.Count > 0 Then .Item(0, Row).Value = DS.Tables("ACC_W").Rows(0).Item("City").ToString()
+                    If DS.Tables("ACC_W").Rows.Count > 0 Then .Item(0, Row).Value = DS.Tables("ACC_W").Rows(0).Item("City").ToString()
                     DS.Clear()
                 End If
             End With
@@ -275,20 +279,20 @@ Public Class FrmBN5
         On Error Resume Next
         If Index = 1 Then
             If Asc(KeyCode) <> Keys.Enter And Asc(KeyCode) <> Keys.Escape Then
-                If Asc(KeyCode) = Keys.F2 Then
+                If bF2Key Then
                     Activation_Item(1, 2)
                     Text1.Text = DG1.Item(Col, Row).Value
                     SendKeys.Send("{End}")
                 Else
                     Activation_Item(1, 2)
                     Text1.Text = ""
-                    SendKeys.Send(KeyCode)
+                    SendKeys.Send(SendKeyText(KeyCode))
                     SendKeys.Send("{End}")
                 End If
             End If
         ElseIf Index = 2 Then
             If Asc(KeyCode) <> Keys.Enter And Asc(KeyCode) <> Keys.Escape Then
-                If Asc(KeyCode) = Keys.F2 Then
+                If bF2Key Then
                     If Col = 0 Then
                         ' Refills the City list from ACC_W each time before the combo is shown.
                         Read_Text(City, "ACC_W", "City")
@@ -304,11 +308,11 @@ Public Class FrmBN5
                         Read_Text(City, "ACC_W", "City")
                         Activation_Item(2, 1)
                         City.Text = ""
-                        SendKeys.Send(KeyCode)
+                        SendKeys.Send(SendKeyText(KeyCode))
                     Else
                         Activation_Item(2, 2)
                         Text2.Text = ""
-                        SendKeys.Send(KeyCode)
+                        SendKeys.Send(SendKeyText(KeyCode))
                         SendKeys.Send("{End}")
                     End If
                 End If
@@ -356,6 +360,13 @@ Public Class FrmBN5
         Return Replace(CStr(Value) & "", "'", "''")
     End Function
     ''' <summary>
+    ''' Wraps a SendKeys command character in braces so it is sent as the character itself.
+    ''' </summary>
+    Private Function SendKeyText(ByVal KeyCode As Char) As String
+        If "+^%~(){}[]".IndexOf(KeyCode) >= 0 Then Return "{" & KeyCode & "}"
+        Return KeyCode
+    End Function
+    ''' <summary>
     ''' Existing sub-rows are deleted and all of them are written again from the grids. [Num] is
     ''' renumbered from 1 in grid order, and DG1 rows with an empty Item or DG2 rows with an empty
     ''' City are skipped. Rows removed with F8 therefore disappear only here.
@@ -369,6 +380,7 @@ Public Class FrmBN5
             Data_Delete("Items2", " Where [Number] = " & NumRec)
             Data_Delete("Items3", " Where [Number] = " & NumRec)
         End If
+        On Error GoTo SaveError
         ' A new card gets its Items1 row before the update and inserts below, which need its
         ' Number.
         If NumRec = 0 Then NumRec = Add_Rec_Empty(3, "Items1")
@@ -403,11 +415,18 @@ Public Class FrmBN5
                 End If
             Next
         End With
+        On Error Resume Next
         Close_Net()
         ' Reloading shows the stored order, with the skipped empty rows gone.
         Ref(1)
         Ref(2)
         Cursor = Cursors.Default
+        Exit Sub
+SaveError:
+        Ok = False
+        Cursor = Cursors.Default
+        MsgBox(Err.Description, 0 + vbExclamation, STitle)
+        Close_Net()
     End Sub
     ''' <summary>
     ''' Desc is required. Without it nothing is saved and Ok is cleared for the caller.
@@ -419,8 +438,9 @@ Public Class FrmBN5
             Desc.Focus()
             Ok = False
         Else
+            Ok = True
             SS_Save()
-            Is_Save(8) = True
+            If Ok Then Is_Save(8) = True
             SCode.Focus()
         End If
     End Sub
@@ -593,7 +613,9 @@ Public Class FrmBN5
         On Error Resume Next
         If DG1.RowCount > 0 Then
             If e.KeyCode = Keys.F2 Then
+                bF2Key = True
                 pEditGrid(1, Chr(e.KeyCode), DG1.CurrentCell.ColumnIndex, DG1.CurrentCell.RowIndex)
+                bF2Key = False
             ElseIf e.KeyCode = Keys.F3 And DG1.CurrentCell.RowIndex > 0 Then
                 DG1.Item(DG1.CurrentCell.ColumnIndex, DG1.CurrentRow.Index).Value =
                     DG1.Item(DG1.CurrentCell.ColumnIndex, DG1.CurrentRow.Index - 1).Value
@@ -647,7 +669,9 @@ Public Class FrmBN5
         On Error Resume Next
         If DG2.RowCount > 0 Then
             If e.KeyCode = Keys.F2 Then
+                bF2Key = True
                 pEditGrid(2, Chr(e.KeyCode), DG2.CurrentCell.ColumnIndex, DG2.CurrentCell.RowIndex)
+                bF2Key = False
             ElseIf e.KeyCode = Keys.F3 And DG2.CurrentCell.RowIndex > 0 Then
                 DG2.Item(DG2.CurrentCell.ColumnIndex, DG2.CurrentRow.Index).Value =
                     DG2.Item(DG2.CurrentCell.ColumnIndex, DG2.CurrentRow.Index - 1).Value
