@@ -79,6 +79,7 @@ Public Class FrmCN1
         If DatabaseType = True Then
             GSQLCmd.CommandText = "SELECT * FROM [Constants] Where [Number] = " & List_Id.Items(CType(List_Id.SelectedIndex, Integer))
             GDR = GSQLCmd.ExecuteReader
+            Try
             ' Read's result is not checked. If no Constants row has this number, the Item calls
             ' below throw, and a DBNull column makes CType throw too.
             GDR.Read()
@@ -133,10 +134,13 @@ Public Class FrmCN1
             Check28.Checked = CType(GDR.Item("Check28"), Boolean)
             Check29.Checked = CType(GDR.Item("Check29"), Boolean)
             Check31.Checked = CType(GDR.Item("Check31"), Boolean)
-            GDR.Close()
+            Finally
+                GDR.Close()
+            End Try
         Else
             AccessCmd.CommandText = "SELECT * FROM [Constants] Where [Number] = " & List_Id.Items(CType(List_Id.SelectedIndex, Integer))
             AccessDR = AccessCmd.ExecuteReader
+            Try
             AccessDR.Read()
             NumRec = CType(AccessDR.Item("Number"), Long)
             Money.Text = CType(AccessDR.Item("Money"), String)
@@ -183,7 +187,9 @@ Public Class FrmCN1
             Check28.Checked = CType(AccessDR.Item("Check28"), Boolean)
             Check29.Checked = CType(AccessDR.Item("Check29"), Boolean)
             Check31.Checked = CType(AccessDR.Item("Check31"), Boolean)
-            AccessDR.Close()
+            Finally
+                AccessDR.Close()
+            End Try
         End If
     End Sub
     Private Sub CmdEdit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmdEdit.Click
@@ -292,7 +298,7 @@ Public Class FrmCN1
                 AAdapt = New OleDbDataAdapter("SELECT * FROM [ACC_A] Where [Code] = '" & SqlText(Code1.Text) & "'" & _
                     SSP(0), AccessConnection)
                 AAdapt.Fill(DS, "ACC_A")
-                Adapt.Dispose()
+                AAdapt.Dispose()
             End If
 
             If DS.Tables("ACC_A").Rows.Count > 0 Then
@@ -322,7 +328,7 @@ Public Class FrmCN1
                 AAdapt = New OleDbDataAdapter("SELECT * FROM [ACC_A] Where [Code] = '" & SqlText(Code2.Text) & "'" & _
                    SSP(0), AccessConnection)
                 AAdapt.Fill(DS, "ACC_A")
-                Adapt.Dispose()
+                AAdapt.Dispose()
             End If
 
             If DS.Tables("ACC_A").Rows.Count > 0 Then
@@ -348,7 +354,7 @@ Public Class FrmCN1
                 AAdapt = New OleDbDataAdapter("SELECT * FROM [ACC_A] Where [Code] = '" & SqlText(Code3.Text) & "'" & _
                    SSP(0), AccessConnection)
                 AAdapt.Fill(DS, "ACC_A")
-                Adapt.Dispose()
+                AAdapt.Dispose()
             End If
 
             If DS.Tables("ACC_A").Rows.Count > 0 Then
@@ -374,7 +380,7 @@ Public Class FrmCN1
                 AAdapt = New OleDbDataAdapter("SELECT * FROM [ACC_A] Where [Code] = '" & SqlText(Code4.Text) & "'" & _
                    SSP(0), AccessConnection)
                 AAdapt.Fill(DS, "ACC_A")
-                Adapt.Dispose()
+                AAdapt.Dispose()
             End If
 
             If DS.Tables("ACC_A").Rows.Count > 0 Then
