@@ -1080,6 +1080,7 @@ Public Class FrmCN2
             GSQLCmd.CommandText = "SELECT * " & _
                               "FROM [Users] Where [Number] = " & List_Id.Items(List_Id.SelectedIndex)
             GDR = GSQLCmd.ExecuteReader
+            Try
             GDR.Read()
             NumRec = GDR("Number")
             PassW = GDR("PassWord")
@@ -1093,11 +1094,14 @@ Public Class FrmCN2
             For Loop1 = 1 To 169
                 CheckList(Loop1) = GDR(Trim(Str(Loop1)))
             Next
-            GDR.Close()
+            Finally
+                GDR.Close()
+            End Try
         Else
             AccessCmd.CommandText = "SELECT * " & _
                             "FROM [Users] Where [Number] = " & List_Id.Items(List_Id.SelectedIndex)
             AccessDR = AccessCmd.ExecuteReader
+            Try
             AccessDR.Read()
             NumRec = AccessDR("Number")
             PassW = AccessDR("PassWord")
@@ -1112,7 +1116,9 @@ Public Class FrmCN2
                 CheckList(Loop1) = AccessDR(Trim(Str(Loop1)))
             Next
 
-            AccessDR.Close()
+            Finally
+                AccessDR.Close()
+            End Try
         End If
 
         If OldPass.Text = PassW Then
