@@ -1,6 +1,6 @@
 Public Class FrmCN5
     ''' <summary>
-    ''' NumRec 0 means an unsaved card. S_Save sets Ok to False only when the note is empty, which
+    ''' NumRec 0 means an unsaved card. S_Save sets Ok to False when the note is empty or the save fails, which
     ''' stops New and Exit from moving on.
     ''' </summary>
     Dim NumRec As Long = 0, Ok As Boolean = False
@@ -52,11 +52,17 @@ Public Class FrmCN5
             ' A blank row is made first and its number kept, so a second save updates that row
             ' instead of adding another.
             If NumRec = 0 Then NumRec = Add_Rec_Empty(18, "ACC_X")
+            If NumRec = 0 Then Close_Net() : Ok = False : Exit Sub
             ' Single quotes are doubled because the values go straight into SQL literals.
-            Call Data_UpDate("ACC_X", "[Note] = '" & Note.Text.Replace("'", "''") & "', " & _
+            If Err.Number = 0 Then Call Data_UpDate("ACC_X", "[Note] = '" & Note.Text.Replace("'", "''") & "', " & _
                     "[UserName] = '" & Users_UserName.Replace("'", "''") & "', " & _
                     "[LastDate] = '" & Format(Now.Date, S_Date) & "'", " Where [Number] = " & NumRec)
-            Is_Save(6) = True
+            If Err.Number <> 0 Then
+                MsgBox(Err.Description, MsgBoxStyle.Critical, STitle)
+                Ok = False
+            Else
+                Is_Save(6) = True
+            End If
             Close_Net()
             Note.Focus()
         End If
