@@ -46,9 +46,16 @@ Public Class FrmCN7
             ' saves update that same row.
             If NumRec = 0 Then
                 NumRec = Add_Rec_Empty(9, "ACC_Z")
+                If NumRec = 0 Then Close_Net() : Ok = False : Exit Sub
             End If
             '
-            Call Data_UpDate("ACC_Z", "[Ras] = '" & Replace(Ras.Text, "'", "''") & "', [UserName] = '" & Replace(Users_UserName, "'", "''") & "', [LastDate] = '" & Format(Now.Date, S_Date) & "'", " Where [Number] = " & NumRec)
+            If Err.Number = 0 Then Call Data_UpDate("ACC_Z", "[Ras] = '" & Replace(Ras.Text, "'", "''") & "', [UserName] = '" & Replace(Users_UserName, "'", "''") & "', [LastDate] = '" & Format(Now.Date, S_Date) & "'", " Where [Number] = " & NumRec)
+            If Err.Number <> 0 Then
+                MsgBox(Err.Description, MsgBoxStyle.Critical, STitle)
+                Call Close_Net()
+                Ok = False
+                Exit Sub
+            End If
             Is_Save(4) = True
             Call Close_Net()
             Ras.Focus()
