@@ -315,8 +315,8 @@ Public Class FrmEA1
             Me.SumDesc.Text = "عدد الأصناف : 0"
             Me.SumName.Text = "عدد الزبائن : 0"
             Me.SumTard.Text = "عدد الطرود : 0"
-            Me.BKgAll.Text = "الحوالات المتبقية : 0"
-            Me.BTard.Text = "الأجور المتبقية : 0"
+            Me.BKgAll.Text = "الوزن المتبقي : 0"
+            Me.BTard.Text = "الطرود المتبقية : 0"
         End If
         Me.Cursor = Cursors.Default
     End Sub
