@@ -99,6 +99,7 @@ Public Class FrmEA2
             DT.Load(GDR)
             DG.DataSource = DT
             GDR.Close()
+            If Err.Number <> 0 Then MsgBox(Err.Description, MsgBoxStyle.Critical, STitle)
             S_Enabled()
         Else
             AccessCmd = New OleDb.OleDbCommand("SELECT [Number], " & STable & " FROM Ship_G" & SWhere & TSFilter & " Order By [Date], [NumB]", AccessConnection)
@@ -106,6 +107,7 @@ Public Class FrmEA2
             DT.Load(AccessDR)
             DG.DataSource = DT
             AccessDR.Close()
+            If Err.Number <> 0 Then MsgBox(Err.Description, MsgBoxStyle.Critical, STitle)
             S_Enabled()
         End If
         Flex_Size_Caption(DG, Field_List, Caption2_List, Width_List)
