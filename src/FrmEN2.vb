@@ -4,7 +4,7 @@ Imports System.data.OleDb
 Public Class FrmEN2
     Dim Ok As Boolean, DS As New DataSet, Adapt As New SqlDataAdapter, LastCol As Integer, LastRow As Integer
     Dim NumRec As Integer, NumB As Integer, i As Integer, j As Integer
-    Dim bDoNotEdit As Boolean, AAdapt As New OleDbDataAdapter
+    Dim bDoNotEdit As Boolean, AAdapt As New OleDbDataAdapter, bF2Key As Boolean
     Private Sub DG_Size()
         On Error Resume Next
         With DG
@@ -181,7 +181,7 @@ Public Class FrmEN2
         If Asc(KeyCode) <> 13 And Asc(KeyCode) <> 27 Then
             ' 113 is Keys.F2, which DG_KeyDown passes in as Chr(e.KeyCode). F2 edits the current
             ' value, and any other key starts an empty edit with that key typed in.
-            If Asc(KeyCode) = 113 Then
+            If Asc(KeyCode) = 113 And bF2Key Then
                 Call Activation_Item()
                 Text1.Text = DG.Item(Col, Row).Value
                 SendKeys.Send("{End}")
@@ -512,7 +512,7 @@ Public Class FrmEN2
         With DG
             If .RowCount > 0 Then
                 If e.KeyCode = Keys.F2 Then
-                    Call pEditGrid(Chr(e.KeyCode), .CurrentCell.ColumnIndex, .CurrentCell.RowIndex)
+                    bF2Key = True : Call pEditGrid(Chr(e.KeyCode), .CurrentCell.ColumnIndex, .CurrentCell.RowIndex) : bF2Key = False
                 ElseIf e.KeyCode = Keys.F8 Then
                     ' Only removes the row from the grid. The database line is released at the
                     ' next save.
