@@ -590,9 +590,9 @@ Public Class FrmFilter
                 ElseIf Types_List.Items(i) = "B" And DatabaseType = True Then
                     ' SQL Server gets 'True' or 'False' as a string. Access gets the bare True or
                     ' False literal.
-                    SVal = "'" & CBool(Value_List.Items(i)) & "'"
+                    SVal = "'" & ToBool(Value_List.Items(i)) & "'"
                 ElseIf Types_List.Items(i) = "B" And DatabaseType = False Then
-                    SVal = CBool(Value_List.Items(i))
+                    SVal = ToBool(Value_List.Items(i))
                 ElseIf Equality_List.Items(i) = "يتضمن Like" Then
                     SVal = "'%" & Replace(Value_List.Items(i) & "", "'", "''") & "%'"
                 Else
@@ -630,6 +630,19 @@ Public Class FrmFilter
     Private Sub Cancel_Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Cancel_Button.Click
         MyBase.Close()
     End Sub
+
+    ''' <summary>
+    ''' Converts a stored Boolean field value. A blank or non-Boolean value counts as False.
+    ''' </summary>
+    Private Function ToBool(ByVal v As Object) As Boolean
+        Try
+            Return CBool(v)
+        Catch ex As InvalidCastException
+            Return False
+        Catch ex As FormatException
+            Return False
+        End Try
+    End Function
 
     ''' <summary>
     ''' N fields accept only backspace (8), minus (45), point (46) and digits 48 to 57. Other fields
