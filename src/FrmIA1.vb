@@ -43,6 +43,7 @@ Public Class FrmIA1
         ' whatever Print1 holds.
         On Error Resume Next
         Me.Cursor = Cursors.WaitCursor
+        Me.Enabled = False
         Open_Net()
         ' The INSERT below only appends, so Print1 has to be emptied first or earlier rows would
         ' print as well.
@@ -74,18 +75,22 @@ Public Class FrmIA1
             ' from the same rows as the totals.
             For i = 0 To DS.Tables("Print1").Rows.Count - 1
                 If DatabaseType Then
-                    Adapt = New SqlDataAdapter("SELECT * From Ship_E Where [FNameA] = @FNameA And [NumErs] = @NumErs And [FromTard] <> 0 Order By [FromTard]", GSQLConnection)
+                    Adapt = New SqlDataAdapter("SELECT * From Ship_E Where [FNameA] = @FNameA And [NumErs] = @NumErs And [NumInv] = @NumInv And [City] = @City And [FromTard] <> 0 Order By [FromTard]", GSQLConnection)
                     Adapt.SelectCommand.Parameters.AddWithValue("@FNameA", DS.Tables("Print1").Rows(i).Item("FNameA").ToString)
                     Adapt.SelectCommand.Parameters.AddWithValue("@NumErs", DS.Tables("Print1").Rows(i).Item("NumErs").ToString)
+                    Adapt.SelectCommand.Parameters.AddWithValue("@NumInv", Val(NumInv.Text))
+                    Adapt.SelectCommand.Parameters.AddWithValue("@City", DS.Tables("Print1").Rows(i).Item("City").ToString)
                     Adapt.Fill(DS, "Ship_E")
                     ' gStr is reset for each client so ranges do not carry over.
                     gStr = ""
                 Else
                     ' OleDb parameters bind by position, not by name. They must be added in the
                     ' same order as the ? marks.
-                    AAdapt = New OleDbDataAdapter("SELECT * From Ship_E Where [FNameA] = ? And [NumErs] = ? And [FromTard] <> 0 Order By [FromTard]", AccessConnection)
+                    AAdapt = New OleDbDataAdapter("SELECT * From Ship_E Where [FNameA] = ? And [NumErs] = ? And [NumInv] = ? And [City] = ? And [FromTard] <> 0 Order By [FromTard]", AccessConnection)
                     AAdapt.SelectCommand.Parameters.AddWithValue("@FNameA", DS.Tables("Print1").Rows(i).Item("FNameA").ToString)
                     AAdapt.SelectCommand.Parameters.AddWithValue("@NumErs", DS.Tables("Print1").Rows(i).Item("NumErs").ToString)
+                    AAdapt.SelectCommand.Parameters.AddWithValue("@NumInv", Val(NumInv.Text))
+                    AAdapt.SelectCommand.Parameters.AddWithValue("@City", DS.Tables("Print1").Rows(i).Item("City").ToString)
                     AAdapt.Fill(DS, "Ship_E")
                     gStr = ""
                 End If
@@ -147,15 +152,19 @@ Public Class FrmIA1
             End If
             For z = 0 To DS.Tables("Print1").Rows.Count - 1
                 If DatabaseType Then
-                    Adapt = New SqlDataAdapter("SELECT * From Ship_E Where [TNameA] = @TNameA And [NumErs] = @NumErs And [FromTard] <> 0 Order By [FromTard]", GSQLConnection)
+                    Adapt = New SqlDataAdapter("SELECT * From Ship_E Where [TNameA] = @TNameA And [NumErs] = @NumErs And [NumInv] = @NumInv And [City] = @City And [FromTard] <> 0 Order By [FromTard]", GSQLConnection)
                     Adapt.SelectCommand.Parameters.AddWithValue("@TNameA", DS.Tables("Print1").Rows(z).Item("FNameA").ToString)
                     Adapt.SelectCommand.Parameters.AddWithValue("@NumErs", DS.Tables("Print1").Rows(z).Item("NumErs").ToString)
+                    Adapt.SelectCommand.Parameters.AddWithValue("@NumInv", Val(NumInv.Text))
+                    Adapt.SelectCommand.Parameters.AddWithValue("@City", DS.Tables("Print1").Rows(z).Item("City").ToString)
                     Adapt.Fill(DS, "Ship_E")
                     gStr = ""
                 Else
-                    AAdapt = New OleDbDataAdapter("SELECT * From Ship_E Where [TNameA] = ? And [NumErs] = ? And [FromTard] <> 0 Order By [FromTard]", AccessConnection)
+                    AAdapt = New OleDbDataAdapter("SELECT * From Ship_E Where [TNameA] = ? And [NumErs] = ? And [NumInv] = ? And [City] = ? And [FromTard] <> 0 Order By [FromTard]", AccessConnection)
                     AAdapt.SelectCommand.Parameters.AddWithValue("@TNameA", DS.Tables("Print1").Rows(z).Item("FNameA").ToString)
                     AAdapt.SelectCommand.Parameters.AddWithValue("@NumErs", DS.Tables("Print1").Rows(z).Item("NumErs").ToString)
+                    AAdapt.SelectCommand.Parameters.AddWithValue("@NumInv", Val(NumInv.Text))
+                    AAdapt.SelectCommand.Parameters.AddWithValue("@City", DS.Tables("Print1").Rows(z).Item("City").ToString)
                     AAdapt.Fill(DS, "Ship_E")
                     gStr = ""
                 End If
@@ -199,5 +208,6 @@ Public Class FrmIA1
         ClassReport.Print_Crystal(DS, 61, True)
         ' Leaves DS empty for the next run.
         DS.Clear()
+        Me.Enabled = True
     End Sub
 End Class
