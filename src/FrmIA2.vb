@@ -6,6 +6,7 @@ Public Class FrmIA2
     Dim Adapt As New SqlClient.SqlDataAdapter
     Dim AAdapt As New OleDb.OleDbDataAdapter
     Dim TDataRc As ADODB.Recordset = New ADODB.RecordsetClass
+    Dim CmdOkBusy As Boolean
 
     Private Sub FrmIA2_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         Read_Text(City, "ACC_W", "City")
@@ -32,8 +33,10 @@ Public Class FrmIA2
     End Sub
 
     Private Sub CmdOk_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmdOk.Click
-        ' Errors do not stop this routine; each statement that fails is skipped.
-        On Error Resume Next
+        ' A failing statement stops this routine and the error is reported.
+        If CmdOkBusy Then Exit Sub
+        CmdOkBusy = True
+        On Error GoTo ErrHandler
         Dim I As Integer
         Dim DescA As String
         Dim TypeA As String
@@ -176,5 +179,17 @@ Public Class FrmIA2
         ClassReport.Print_Crystal(DataTempSet, 62, False)
         ' DataTempSet is filled by appending as well, so it is cleared once printing is done.
         DataTempSet.Clear()
+        CmdOkBusy = False
+        Exit Sub
+ErrHandler:
+        Me.Cursor = Cursors.Default
+        DS.Clear()
+        DataTempSet.Clear()
+        MsgBox(Err.Description, MsgBoxStyle.Critical)
+        If TDataRc.State = 1 Then TDataRc.Close()
+        If dbTemp.State = 1 Then dbTemp.Close()
+        If TempCon.State = ConnectionState.Open Then TempCon.Close()
+        Close_Net()
+        CmdOkBusy = False
     End Sub
 End Class
