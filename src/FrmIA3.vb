@@ -429,10 +429,17 @@ Public Class FrmIA3
     Is_Save(7) = False
 
     If Users_Check(10) = True Then
+      AddHandler F.FormClosed, AddressOf FrmBN1_Closed
       F.Show(Me)
     Else
       F.ShowDialog(Me)
     End If
+    If Is_Save(7) = True Then
+      Call Flex_Ref()
+    End If
+  End Sub
+
+  Private Sub FrmBN1_Closed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs)
     If Is_Save(7) = True Then
       Call Flex_Ref()
     End If
@@ -678,6 +685,7 @@ Public Class FrmIA3
 
       T_NumRec = Val(DG1.Item(0, DG1.CurrentRow.Index).Value)
       If Users_Check(10) = True Then
+        AddHandler F.FormClosed, AddressOf FrmBN1_Closed
         F.Show(Me)
       Else
         F.ShowDialog(Me)
@@ -698,6 +706,7 @@ Public Class FrmIA3
 
       T_NumRec = Val(DG2.Item(1, DG2.CurrentRow.Index).Value)
       If Users_Check(10) = True Then
+        AddHandler F.FormClosed, AddressOf FrmBN1_Closed
         F.Show(Me)
       Else
         F.ShowDialog(Me)
