@@ -17,7 +17,7 @@ Partial Public Class FrmImp2
             FrmMain.SaveFileDialog1.ValidateNames = False
             FrmMain.SaveFileDialog1.ShowDialog()
             If FrmMain.SaveFileDialog1.FileName = "" Then Exit Sub
-            If Mid(FrmMain.SaveFileDialog1.FileName, Len(FrmMain.SaveFileDialog1.FileName) - 3, 4) <> ".MDB" Then
+            If UCase(Mid(FrmMain.SaveFileDialog1.FileName, Len(FrmMain.SaveFileDialog1.FileName) - 3, 4)) <> ".MDB" Then
                 FrmMain.SaveFileDialog1.FileName = FrmMain.SaveFileDialog1.FileName & ".MDB"
             End If
             If System.IO.File.Exists(FrmMain.SaveFileDialog1.FileName) = True Then System.IO.File.Delete(FrmMain.SaveFileDialog1.FileName)
@@ -418,7 +418,7 @@ Partial Public Class FrmImp2
                         TDataRc1.Fields("NumCode1").Value = DS.Tables("ACC_A").Rows(0).Item("Number").ToString
                         TDataRc1.Update()
                     Else
-                        If Open_Rec(dbTemp, TDataRc, "Select * From ACC_A Where [Code] = '" & TDataRc1.Fields("Code1").Value & "'") > 0 Then
+                        If Open_Rec(dbTemp, TDataRc, "Select * From ACC_A Where [Code] = '" & Sql_Text(TDataRc1.Fields("Code1").Value) & "'") > 0 Then
                             tNumInv = Add_Rec_Empty(10, "ACC_A")
                             Add_To_Data(tNumInv, "ACC_A")
                             TDataRc1.Fields("NumCode1").Value = tNumInv
@@ -445,7 +445,7 @@ Partial Public Class FrmImp2
                         TDataRc1.Fields("NumCode2").Value = DS.Tables("ACC_A").Rows(0).Item("Number").ToString
                         TDataRc1.Update()
                     Else
-                        If Open_Rec(dbTemp, TDataRc, "Select * From ACC_A Where [Code] = '" & TDataRc1.Fields("Code2").Value & "'") > 0 Then
+                        If Open_Rec(dbTemp, TDataRc, "Select * From ACC_A Where [Code] = '" & Sql_Text(TDataRc1.Fields("Code2").Value) & "'") > 0 Then
                             tNumInv = Add_Rec_Empty(10, "ACC_A")
                             Add_To_Data(tNumInv, "ACC_A")
                             TDataRc1.Fields("NumCode2").Value = tNumInv
@@ -496,7 +496,7 @@ Partial Public Class FrmImp2
                 DS.Tables("Ship_A").Clear()
                 J = 0
                 Label1.Text = "جاري استيراد جداول بيانات التعبئة"
-                If Open_Rec(dbTemp, TDataRc2, "Select * From Ship_E Where [NumErs] = '" & TDataRc1.Fields("NumErs").Value & "' Order By [NumB]") > 0 Then
+                If Open_Rec(dbTemp, TDataRc2, "Select * From Ship_E Where [NumErs] = '" & Sql_Text(TDataRc1.Fields("NumErs").Value) & "' Order By [NumB]") > 0 Then
                     Do While TDataRc2.EOF = False
                         Bar1.Maximum = TDataRc2.RecordCount
                         Bar1.Value = J + 1
@@ -524,7 +524,7 @@ Partial Public Class FrmImp2
                                 AAdapt.Fill(DS, "ACC_B")
                             End If
                             If DS.Tables("ACC_B").Rows.Count = 0 Then
-                                If Open_Rec(dbTemp, TDataRc, "Select * From ACC_B Where [Code] = '" & TDataRc2.Fields("FCode").Value & "'") > 0 Then
+                                If Open_Rec(dbTemp, TDataRc, "Select * From ACC_B Where [Code] = '" & Sql_Text(TDataRc2.Fields("FCode").Value) & "'") > 0 Then
                                     tNumInv = Add_Rec_Empty(19, "ACC_B")
                                     Add_To_Data(tNumInv, "ACC_B")
                                 End If
@@ -543,7 +543,7 @@ Partial Public Class FrmImp2
                                 AAdapt.Fill(DS, "ACC_B")
                             End If
                             If DS.Tables("ACC_B").Rows.Count = 0 Then
-                                If Open_Rec(dbTemp, TDataRc, "Select * From ACC_B Where [Code] = '" & TDataRc2.Fields("TCode").Value & "'") > 0 Then
+                                If Open_Rec(dbTemp, TDataRc, "Select * From ACC_B Where [Code] = '" & Sql_Text(TDataRc2.Fields("TCode").Value) & "'") > 0 Then
                                     tNumInv = Add_Rec_Empty(19, "ACC_B")
                                     Add_To_Data(tNumInv, "ACC_B")
                                 End If
@@ -562,7 +562,7 @@ Partial Public Class FrmImp2
                                 AAdapt.Fill(DS, "ACC_B")
                             End If
                             If DS.Tables("ACC_B").Rows.Count = 0 Then
-                                If Open_Rec(dbTemp, TDataRc, "Select * From ACC_B Where [Code] = '" & TDataRc2.Fields("OCode").Value & "'") > 0 Then
+                                If Open_Rec(dbTemp, TDataRc, "Select * From ACC_B Where [Code] = '" & Sql_Text(TDataRc2.Fields("OCode").Value) & "'") > 0 Then
                                     tNumInv = Add_Rec_Empty(19, "ACC_B")
                                     Add_To_Data(tNumInv, "ACC_B")
                                 End If
@@ -584,7 +584,7 @@ Partial Public Class FrmImp2
                                 TDataRc2.Fields("NumCode1").Value = DS.Tables("ACC_A").Rows(0).Item("Number").ToString
                                 TDataRc2.Update()
                             Else
-                                If Open_Rec(dbTemp, TDataRc, "Select * From ACC_A Where [Code] = '" & TDataRc2.Fields("Code1").Value & "'") > 0 Then
+                                If Open_Rec(dbTemp, TDataRc, "Select * From ACC_A Where [Code] = '" & Sql_Text(TDataRc2.Fields("Code1").Value) & "'") > 0 Then
                                     tNumInv = Add_Rec_Empty(10, "ACC_A")
                                     Add_To_Data(tNumInv, "ACC_A")
                                     TDataRc2.Fields("NumCode1").Value = tNumInv
@@ -611,7 +611,7 @@ Partial Public Class FrmImp2
                                 TDataRc2.Fields("NumCode2").Value = DS.Tables("ACC_A").Rows(0).Item("Number").ToString
                                 TDataRc2.Update()
                             Else
-                                If Open_Rec(dbTemp, TDataRc, "Select * From ACC_A Where [Code] = '" & TDataRc2.Fields("Code2").Value & "'") > 0 Then
+                                If Open_Rec(dbTemp, TDataRc, "Select * From ACC_A Where [Code] = '" & Sql_Text(TDataRc2.Fields("Code2").Value) & "'") > 0 Then
                                     tNumInv = Add_Rec_Empty(10, "ACC_A")
                                     Add_To_Data(tNumInv, "ACC_A")
                                     TDataRc2.Fields("NumCode2").Value = tNumInv
@@ -638,7 +638,7 @@ Partial Public Class FrmImp2
                                 TDataRc2.Fields("NumCode3").Value = DS.Tables("ACC_A").Rows(0).Item("Number").ToString
                                 TDataRc2.Update()
                             Else
-                                If Open_Rec(dbTemp, TDataRc, "Select * From ACC_A Where [Code] = '" & TDataRc2.Fields("Code3").Value & "'") > 0 Then
+                                If Open_Rec(dbTemp, TDataRc, "Select * From ACC_A Where [Code] = '" & Sql_Text(TDataRc2.Fields("Code3").Value) & "'") > 0 Then
                                     tNumInv = Add_Rec_Empty(10, "ACC_A")
                                     Add_To_Data(tNumInv, "ACC_A")
                                     TDataRc2.Fields("NumCode3").Value = tNumInv
@@ -691,7 +691,7 @@ Partial Public Class FrmImp2
                                         TDataRc3.Fields("NumCode").Value = DS.Tables("ACC_A").Rows(0).Item("Number").ToString
                                         TDataRc3.Update()
                                     Else
-                                        If Open_Rec(dbTemp, TDataRc, "Select * From ACC_A Where [Code] = '" & TDataRc3.Fields("Code").Value & "'") > 0 Then
+                                        If Open_Rec(dbTemp, TDataRc, "Select * From ACC_A Where [Code] = '" & Sql_Text(TDataRc3.Fields("Code").Value) & "'") > 0 Then
                                             tNumInv = Add_Rec_Empty(10, "ACC_A")
                                             Add_To_Data(tNumInv, "ACC_A")
                                             TDataRc3.Fields("NumCode").Value = tNumInv
