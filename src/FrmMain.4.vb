@@ -83,6 +83,7 @@ Partial Public Class FrmMain
                 My.Computer.FileSystem.RenameFile(Application.StartupPath & "\Temp\Compact_db1.mdb", "Temp.mdb")
             Catch ex
                 MessageBox.Show(ex.Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                If DatabaseType = False AndAlso AccessConnection.State = 0 Then GeneralConnection(DataName, False)
             End Try
             ' This line sits outside the Try, and the Catch handles every exception, so the wait
             ' cursor is always reset.
