@@ -127,7 +127,14 @@ Public Class FrmNDoc
                 Acc = CreateObject("JRO.JetEngine")
                 ' Copies the current Access data file to the new path. AccessConnection is closed
                 ' first because Jet cannot compact a file this app still holds open.
+                Err.Clear()
                 Acc.CompactDatabase("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & DataName, "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Folder.Text & SFile.Text & ".DAT")
+                If Err.Number <> 0 Then
+                    MsgBox(Err.Description, MsgBoxStyle.Critical + MsgBoxStyle.SystemModal, STitle)
+                    Me.Cursor = Cursors.Default
+                    GeneralConnection(DataName)
+                    Exit Sub
+                End If
                 PassGo = False
                 ' GeneralConnection sets PassGo; the loop repeats until the new file connects.
                 Do Until PassGo = True
@@ -155,7 +162,14 @@ Public Class FrmNDoc
                 ' The cleared file is compacted to a temp file, the original is deleted, and it is
                 ' compacted back under its own name. This reclaims the space left by the deleted
                 ' rows.
+                Err.Clear()
                 Acc.CompactDatabase("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Folder.Text & SFile.Text & ".DAT", "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Application.StartupPath & "\Compact_db1.mdb")
+                If Err.Number <> 0 Then
+                    MsgBox(Err.Description, MsgBoxStyle.Critical + MsgBoxStyle.SystemModal, STitle)
+                    Me.Cursor = Cursors.Default
+                    GeneralConnection(DataName)
+                    Exit Sub
+                End If
                 IO.File.Delete(Folder.Text & SFile.Text & ".DAT")
                 Acc.CompactDatabase("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Application.StartupPath & "\Compact_db1.mdb", "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Folder.Text & SFile.Text & ".DAT")
                 IO.File.Delete(Application.StartupPath & "\Compact_db1.mdb")
