@@ -87,7 +87,7 @@ Public Class FrmNew
     End Sub
 
     Private Sub OK_Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OK_Button.Click
-        On Error Resume Next
+        On Error GoTo ErrHandler
         Dim NewPass As Boolean = False
         If MsgBox("هل أنت متأكد من الإنشاء ؟", MsgBoxStyle.Question + MsgBoxStyle.YesNo, STitle) = MsgBoxResult.Yes Then
             Cursor = Cursors.WaitCursor
@@ -248,6 +248,10 @@ Public Class FrmNew
             DataName = ""
             Me.Close()
         End If
+        Exit Sub
+ErrHandler:
+        Me.Cursor = Cursors.Default
+        MsgBox(Err.Description, MsgBoxStyle.Critical, STitle)
     End Sub
 
     Private Sub SName_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SName.TextChanged
