@@ -167,11 +167,12 @@ Public Class FrmOpen
         If DatabaseType = True Then
             If FrmLServer.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
                 DataName = UCase(FrmLServer.List1.Text)
+                Err.Clear()
                 PassGo = Open_DatabaseAccess(Cn, (Application.StartupPath & "\DataBase.Mdb"))
                 Cmd.Connection = Cn
                 Cmd.CommandText = "UPDATE [Files] SET FileName = '" & Replace(DataName, "'", "''") & "' Where [Id] = " & DG.Item(0, DG.CurrentRow.Index).Value
-                Cmd.ExecuteNonQuery() : CLose_DataBaseAccess(Cn)
-                DG.Item(2, DG.CurrentRow.Index).Value = DataName
+                Cmd.ExecuteNonQuery() : PassGo = PassGo And Err.Number = 0 : CLose_DataBaseAccess(Cn)
+                If PassGo Then DG.Item(2, DG.CurrentRow.Index).Value = DataName
             End If
         Else
             FrmMain.OpenFileDialog1.Filter = "Database Access Files (*.DAT) | *.DAT"
@@ -184,11 +185,12 @@ Public Class FrmOpen
             ' nothing is written.
             If FrmMain.OpenFileDialog1.SafeFileName <> "" Then
                 DataName = UCase(FrmMain.OpenFileDialog1.FileName)
+                Err.Clear()
                 PassGo = Open_DatabaseAccess(Cn, (Application.StartupPath & "\DataBase.Mdb"))
                 Cmd.Connection = Cn
                 Cmd.CommandText = "UPDATE [Files] SET FileName = '" & Replace(DataName, "'", "''") & "' Where [Id] = " & DG.Item(0, DG.CurrentRow.Index).Value
-                Cmd.ExecuteNonQuery() : CLose_DataBaseAccess(Cn)
-                DG.Item(2, DG.CurrentRow.Index).Value = DataName
+                Cmd.ExecuteNonQuery() : PassGo = PassGo And Err.Number = 0 : CLose_DataBaseAccess(Cn)
+                If PassGo Then DG.Item(2, DG.CurrentRow.Index).Value = DataName
             End If
         End If
         ' DataName was only borrowed here. Clearing it keeps a closing form from reporting a
