@@ -198,7 +198,9 @@ Public Class FrmQA1
                 AAdapt.Fill(DS, "ACC_D")
             End If
             For Work_Number = 0 To DS.Tables("ACC_D").Rows.Count - 1
+                Err.Clear()
                 Data_UpDate("ACC_D", "[NumB] = " & Work_Number + 1, " Where [Number] = " & DS.Tables("ACC_D").Rows(Work_Number).Item("Number").ToString)
+                If Err.Number <> 0 Then MsgBox(Err.Description, vbCritical, STitle) : Exit For
                 Application.DoEvents()
             Next
             Me.Cursor = Cursors.Default
@@ -228,6 +230,7 @@ Public Class FrmQA1
                 ' Only posted vouchers, shown as "مرحل" in column 8, have balances to reverse
                 ' before deletion.
                 If DG.Item(8, Work_Row.Index).Value = "مرحل" Then
+                    Err.Clear()
                     If DatabaseType = True Then
                         Adapt = New SqlDataAdapter("SELECT * FROM [ACC_E] Where [Number] = " & DG.Item(0, Work_Row.Index).Value, GSQLConnection)
                         Adapt.Fill(DS, "ACC_E")
@@ -245,10 +248,12 @@ Public Class FrmQA1
                             Make_HR(-Val(DS.Tables("ACC_E").Rows(Work_Number).Item("Daen").ToString), Val(DS.Tables("ACC_E").Rows(Work_Number).Item("SolM").ToString), DS.Tables("ACC_E").Rows(Work_Number).Item("Money").ToString, False, DS.Tables("ACC_E").Rows(Work_Number).Item("Code").ToString)
                         End If
                         Application.DoEvents()
+                        If Err.Number <> 0 Then Exit For
                     Next
                     ' Clearing after each voucher keeps ACC_E holding only the next voucher's
                     ' entries.
                     DS.Clear()
+                    If Err.Number <> 0 Then MsgBox(Err.Description, vbCritical, STitle) : Exit For
                 End If
                 ' The header row and its entries are deleted together, by the same [Number].
                 Data_Delete("ACC_D", " Where [Number] = " & DG.Item(0, Work_Row.Index).Value)
