@@ -253,11 +253,13 @@ Public Class FrmQA3
 
         If T_NumRec = 6 Then
             Dim DR As DataGridViewRow
+            Dim Loaded As Boolean
 
             Cursor = Cursors.WaitCursor
             Open_Net()
 
             For Each DR In DG.SelectedRows
+                Err.Clear()
                 If DatabaseType Then
                     Adapt = New SqlClient.SqlDataAdapter("SELECT * FROM [ACC_D] Where [Number] = " & DG.Item(0, DR.Index).Value, GSQLConnection)
                     Adapt.Fill(DS, "ACC_D")
@@ -266,7 +268,9 @@ Public Class FrmQA3
                     AAdapt.Fill(DS, "ACC_D")
                 End If
 
-                If DS.Tables("ACC_D").Rows(0).Item("SSend").ToString = "مرحل" Then
+                Loaded = (Err.Number = 0)
+
+                If Loaded AndAlso DS.Tables("ACC_D").Rows(0).Item("SSend").ToString = "مرحل" Then
                     Dim I As Integer
 
                     If DatabaseType Then
@@ -277,7 +281,9 @@ Public Class FrmQA3
                         AAdapt.Fill(DS, "ACC_E")
                     End If
 
-                    For I = 0 To DS.Tables("ACC_E").Rows.Count - 1
+                    If Err.Number <> 0 Then Loaded = False
+
+                    For I = 0 To If(Loaded, DS.Tables("ACC_E").Rows.Count - 1, -1)
                         If Val(DS.Tables("ACC_E").Rows(I).Item("Maden").ToString) <> 0 Then
                             Make_HR(-Val(DS.Tables("ACC_E").Rows(I).Item("Maden").ToString), Val(DS.Tables("ACC_E").Rows(I).Item("SolM").ToString), DS.Tables("ACC_E").Rows(I).Item("Money").ToString, True, DS.Tables("ACC_E").Rows(I).Item("Code").ToString)
                             Make_HR(-Val(DS.Tables("ACC_E").Rows(I).Item("Maden").ToString), Val(DS.Tables("ACC_E").Rows(I).Item("SolM").ToString), DS.Tables("ACC_E").Rows(I).Item("Money").ToString, False, DS.Tables("ACC_D").Rows(0).Item("CodeD").ToString)
@@ -285,16 +291,20 @@ Public Class FrmQA3
                             Make_HR(-Val(DS.Tables("ACC_E").Rows(I).Item("Daen").ToString), Val(DS.Tables("ACC_E").Rows(I).Item("SolM").ToString), DS.Tables("ACC_E").Rows(I).Item("Money").ToString, False, DS.Tables("ACC_E").Rows(I).Item("Code").ToString)
                             Make_HR(-Val(DS.Tables("ACC_E").Rows(I).Item("Daen").ToString), Val(DS.Tables("ACC_E").Rows(I).Item("SolM").ToString), DS.Tables("ACC_E").Rows(I).Item("Money").ToString, True, DS.Tables("ACC_D").Rows(0).Item("CodeD").ToString)
                         End If
+                        If Err.Number <> 0 Then Exit For
                         System.Windows.Forms.Application.DoEvents()
                     Next
+                    If Err.Number <> 0 Then Loaded = False : MsgBox(Err.Description, vbCritical, STitle)
                 End If
 
-                Data_Delete("ACC_D", " Where [Number] = " & DG.Item(0, DR.Index).Value)
-                Data_Delete("ACC_E", " Where [Number] = " & DG.Item(0, DR.Index).Value)
+                If Loaded Then
+                    Data_Delete("ACC_D", " Where [Number] = " & DG.Item(0, DR.Index).Value)
+                    Data_Delete("ACC_E", " Where [Number] = " & DG.Item(0, DR.Index).Value)
+                End If
 
                 DS.Clear()
 
-                DG.Rows.RemoveAt(DR.Index)
+                If Loaded Then DG.Rows.RemoveAt(DR.Index)
 
                 System.Windows.Forms.Application.DoEvents()
             Next
@@ -435,10 +445,10 @@ Public Class FrmQA3
             Open_Net()
 
             If DatabaseType Then
-                Adapt = New SqlClient.SqlDataAdapter("SELECT * FROM [ACC_D] Where [Code] = 2 And [NoInv] = '" & NoInv.Text & "' Order By [Date], [Number]", GSQLConnection)
+                Adapt = New SqlClient.SqlDataAdapter("SELECT * FROM [ACC_D] Where [Code] = 2 And [NoInv] = '" & Replace(NoInv.Text, "'", "''") & "' Order By [Date], [Number]", GSQLConnection)
                 Adapt.Fill(DS, "ACC_D")
             Else
-                AAdapt = New OleDb.OleDbDataAdapter("SELECT * FROM [ACC_D] Where [Code] = 2 And [NoInv] = '" & NoInv.Text & "' Order By [Date], [Number]", AccessConnection)
+                AAdapt = New OleDb.OleDbDataAdapter("SELECT * FROM [ACC_D] Where [Code] = 2 And [NoInv] = '" & Replace(NoInv.Text, "'", "''") & "' Order By [Date], [Number]", AccessConnection)
                 AAdapt.Fill(DS, "ACC_D")
             End If
 
