@@ -482,6 +482,7 @@ Partial Class FrmQN1
                     End If : DS.Clear() : SumNumbers(False)
                 Next
             End If
+            FrmALU.Dispose()
         End If
     End Sub
 #End Region
