@@ -43,7 +43,13 @@ Partial Public Class FrmQN1
             End If
 
             If Ok Then
+                Err.Clear()
                 SS_Save(Is_Ref)
+                If Err.Number <> 0 Then
+                    MsgBox(Err.Description, vbExclamation + vbOKOnly, STitle)
+                    Ok = False
+                    Exit Sub
+                End If
                 Majed()
 
                 Is_Save(10) = True
@@ -283,7 +289,7 @@ Partial Public Class FrmQN1
             ' Imported rows go after the current row, or from row 0 when the grid is empty.
             If DG.RowCount = 0 Then i = 0 Else i = DG.CurrentRow.Index
 
-            For R = 0 To MyDg.DG.RowCount
+            For R = 0 To MyDg.DG.RowCount - 1
                 If DG.RowCount = 0 Then DG.Rows.Insert(0) Else : i = i + 1 : DG.Rows.Insert(i)
                 j = 0
                 ' Source columns are mapped in order onto visible grid columns only, and values
@@ -457,6 +463,8 @@ Partial Public Class FrmQN1
 
         ElseIf e.KeyCode = Keys.F11 And SFind <> "" Then
             Dim K As Integer, C As Integer, R As Integer
+
+            If DG.CurrentCell Is Nothing Then Exit Sub
 
             K = DG.CurrentCell.ColumnIndex + 1
 
