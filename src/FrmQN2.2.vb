@@ -224,8 +224,8 @@ Partial Public Class FrmQN2
                         .Item(2, Row).Value = DS.Tables("ACC_A").Rows.Item(0).Item("Code").ToString
                         .Item(3, Row).Value = DS.Tables("ACC_A").Rows.Item(0).Item("Name").ToString
                         ' Currency, rate and RMoney are filled only for accounts whose currency
-                        ' differs from the voucher currency. Otherwise columns 5 to 7 keep what
-                        ' they held.
+                        ' differs from the voucher currency. Otherwise columns 5 to 7 are
+                        ' cleared.
                         If DS.Tables("ACC_A").Rows.Item(0).Item("Money").ToString <> SMoney.Text Then
                             If DatabaseType Then
                                 Adapt = New SqlDataAdapter("SELECT * FROM [ACC_Y] Where [Money] = @Money", GSQLConnection)
@@ -241,6 +241,10 @@ Partial Public Class FrmQN2
                                 .Item(6, Row).Value = DS.Tables("ACC_Y").Rows.Item(0).Item("SolM").ToString
                                 .Item(7, Row).Value = DS.Tables("ACC_Y").Rows.Item(0).Item("RMoney").ToString
                             End If
+                        Else
+                            .Item(5, Row).Value = ""
+                            .Item(6, Row).Value = ""
+                            .Item(7, Row).Value = ""
                         End If
                         Call SumNumbers(False)
                     End If
@@ -283,6 +287,10 @@ Partial Public Class FrmQN2
                                 .Item(6, Row).Value = DS.Tables("ACC_Y").Rows.Item(0).Item("SolM").ToString
                                 .Item(7, Row).Value = DS.Tables("ACC_Y").Rows.Item(0).Item("RMoney").ToString
                             End If
+                        Else
+                            .Item(5, Row).Value = ""
+                            .Item(6, Row).Value = ""
+                            .Item(7, Row).Value = ""
                         End If
                         Call SumNumbers(False)
                     End If
@@ -573,6 +581,7 @@ Partial Public Class FrmQN2
                     Call SumNumbers(False)
                 Next
             End If
+            Frm.Dispose()
         End If
     End Sub
 End Class
