@@ -11,6 +11,15 @@ Partial Public Class FrmQN2
     End Function
 
     ''' <summary>
+    ''' Wraps a character that SendKeys reads as a modifier or grouping in braces so it is sent
+    ''' as itself.
+    ''' </summary>
+    Private Function Send_Key(ByVal KeyCode As Char) As String
+        If "+^%~(){}[]".IndexOf(KeyCode) >= 0 Then Return "{" & KeyCode & "}"
+        Return KeyCode
+    End Function
+
+    ''' <summary>
     ''' Opens the in-cell editor for a grid cell. Column 4 uses the note list, column 5 the currency
     ''' list, column 8 the date picker, and any other column a plain text box. Keys 13 and 27 open
     ''' nothing.
@@ -54,13 +63,13 @@ Partial Public Class FrmQN2
                     Read_Text(ACombo1, "ACC_X", "Note")
                     Activation_Item(1)
                     ACombo1.Text = ""
-                    SendKeys.Send(KeyCode)
+                    SendKeys.Send(Send_Key(KeyCode))
                 Else
                     If Col = 5 Then
                         Read_SMoney(ACombo1)
                         Activation_Item(1)
                         ACombo1.Text = ""
-                        SendKeys.Send(KeyCode)
+                        SendKeys.Send(Send_Key(KeyCode))
                     Else
                         If Col = 8 Then
                             Activation_Item(3)
@@ -72,7 +81,7 @@ Partial Public Class FrmQN2
                         Else
                             Activation_Item(2)
                             Text1.Text = ""
-                            SendKeys.Send(KeyCode)
+                            SendKeys.Send(Send_Key(KeyCode))
                             SendKeys.Send("{End}")
                         End If
                     End If
