@@ -237,7 +237,7 @@ Partial Public Class FrmQN2
             Else
                 i = DG.CurrentRow.Index
             End If
-            For t = 0 To Frm.DG.RowCount
+            For t = 0 To Frm.DG.RowCount - 1
                 If DG.RowCount = 0 Then
                     DG.Rows.Insert(0)
                 Else
@@ -371,6 +371,7 @@ Partial Public Class FrmQN2
             CmdSave.Focus() : SendKeys.Send("{Enter}")
         ElseIf e.KeyCode = Keys.F11 And SFind <> "" Then
             ' F11 repeats the last search text without asking, using the same scan as CmdFind.
+            If DG.CurrentCell Is Nothing Then Exit Sub
             Ci = DG.CurrentCell.ColumnIndex + 1
             For Ri = DG.CurrentRow.Index To DG.RowCount - 1
                 For Ci = Ci To DG.ColumnCount - 1
