@@ -341,6 +341,8 @@ Partial Public Class FrmQN2
     Private Sub DG_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles DG.MouseDown
         ' With no rows there is no current row to read, so nothing happens. A row with an empty
         ' code gets no menu.
+        Dim hti As System.Windows.Forms.DataGridView.HitTestInfo = DG.HitTest(e.X, e.Y)
+        If e.Button = Windows.Forms.MouseButtons.Right And hti.RowIndex >= 0 And hti.ColumnIndex >= 0 Then DG.CurrentCell = DG(hti.ColumnIndex, hti.RowIndex)
         If DG.RowCount = 0 Then
         ElseIf DG(2, DG.CurrentRow.Index).Value = "" Then
             Exit Sub
@@ -420,6 +422,7 @@ Partial Public Class FrmQN2
             myFormAN.Show(Me)
         Else
             myFormAN.ShowDialog(Me)
+            myFormAN.Dispose()
         End If
 
     End Sub
@@ -431,6 +434,7 @@ Partial Public Class FrmQN2
             myFormAA.Show(Me)
         Else
             myFormAA.ShowDialog(Me)
+            myFormAA.Dispose()
         End If
 
     End Sub
