@@ -213,10 +213,10 @@ Public Class FrmQN3
         If NoInv.Text = "إيصال قبض" Then
             ' A receipt puts the amount in the header's Maden with Betwen = +amount. It also goes
             ' in the line's Daen for the counter account.
-            Data_UpDate("ACC_D", "[NoInv] = 'إيصال قبض', [NumB] = " & NumB.Text & ", [Code] = 2, [Date] = '" & Format(SDate.Value, S_Date) & "', [NumRec] = '" & Sql_Text(SNumRec.Text) & "', [Maden] = " & Val(Amount.Text) & ", [Daen] = 0, [Betwen] = " & Val(Amount.Text) & ", [Money] = '" & Sql_Text(SMoney.Text) & "', [RMoney] = '" & Sql_Text(RMoney.Text) & "', [SolM] = " & Val(SolM.Text) & ", [CodeD] = '" & Sql_Text(CodeD.Text) & "', [NameD] = '" & Sql_Text(NameD.Text) & "', [NumCodeD] = " & NumCodeD & ", [Note] = '" & Sql_Text(Note.Text) & "', [SP] = " & Change_To_String(SP.Checked) & ", [Audit] = " & Change_To_String(Audit.Checked) & ", [Send] = " & Change_To_String(Send) & ", [SSend] = '" & MSend & "', [UserName] = '" & Sql_Text(Users_UserName) & "', [LastDate] = '" & Format(Now.Date, S_Date) & "'", " Where [Number] = " & NumRec)
+            Data_UpDate("ACC_D", "[NoInv] = 'إيصال قبض', [NumB] = " & Val(NumB.Text) & ", [Code] = 2, [Date] = '" & Format(SDate.Value, S_Date) & "', [NumRec] = '" & Sql_Text(SNumRec.Text) & "', [Maden] = " & Val(Amount.Text) & ", [Daen] = 0, [Betwen] = " & Val(Amount.Text) & ", [Money] = '" & Sql_Text(SMoney.Text) & "', [RMoney] = '" & Sql_Text(RMoney.Text) & "', [SolM] = " & Val(SolM.Text) & ", [CodeD] = '" & Sql_Text(CodeD.Text) & "', [NameD] = '" & Sql_Text(NameD.Text) & "', [NumCodeD] = " & NumCodeD & ", [Note] = '" & Sql_Text(Note.Text) & "', [SP] = " & Change_To_String(SP.Checked) & ", [Audit] = " & Change_To_String(Audit.Checked) & ", [Send] = " & Change_To_String(Send) & ", [SSend] = '" & MSend & "', [UserName] = '" & Sql_Text(Users_UserName) & "', [LastDate] = '" & Format(Now.Date, S_Date) & "'", " Where [Number] = " & NumRec)
             Data_Insert("ACC_E", "[Number], [Num], [Money], [RMoney], [SolM], [NumCode], [Code], [Name], [Maden], [Daen], [Note], [Abeer], [Date]", NumRec & ", 1, '" & Sql_Text(SMoney.Text) & "', '" & Sql_Text(RMoney.Text) & "', " & Val(SolM.Text) & ", " & NumCode & ", '" & Sql_Text(SCode.Text) & "', '" & Sql_Text(SName.Text) & "', 0, " & Val(Amount.Text) & ", '" & Sql_Text(Note.Text) & "', " & Change_To_String(False) & ", '" & Format(SDate.Value, S_Date) & "'")
         ElseIf NoInv.Text = "إيصال دفع" Then
-            Data_UpDate("ACC_D", "[NoInv] = 'إيصال دفع', [NumB] = " & NumB.Text & ", [Code] = 2, [Date] = '" & Format(SDate.Value, S_Date) & "', [NumRec] = '" & Sql_Text(SNumRec.Text) & "', [Daen] = " & Val(Amount.Text) & ", [Maden] = 0, [Betwen] = " & -Val(Amount.Text) & ", [Money] = '" & Sql_Text(SMoney.Text) & "', [RMoney] = '" & Sql_Text(RMoney.Text) & "', [SolM] = " & Val(SolM.Text) & ", [CodeD] = '" & Sql_Text(CodeD.Text) & "', [NameD] = '" & Sql_Text(NameD.Text) & "', [NumCodeD] = " & NumCodeD & ", [Note] = '" & Sql_Text(Note.Text) & "', [SP] = " & Change_To_String(SP.Checked) & ", [Audit] = " & Change_To_String(Audit.Checked) & ", [Send] = " & Change_To_String(Send) & ", [SSend] = '" & MSend & "', [UserName] = '" & Sql_Text(Users_UserName) & "', [LastDate] = '" & Format(Now.Date, S_Date) & "'", " Where [Number] = " & NumRec)
+            Data_UpDate("ACC_D", "[NoInv] = 'إيصال دفع', [NumB] = " & Val(NumB.Text) & ", [Code] = 2, [Date] = '" & Format(SDate.Value, S_Date) & "', [NumRec] = '" & Sql_Text(SNumRec.Text) & "', [Daen] = " & Val(Amount.Text) & ", [Maden] = 0, [Betwen] = " & -Val(Amount.Text) & ", [Money] = '" & Sql_Text(SMoney.Text) & "', [RMoney] = '" & Sql_Text(RMoney.Text) & "', [SolM] = " & Val(SolM.Text) & ", [CodeD] = '" & Sql_Text(CodeD.Text) & "', [NameD] = '" & Sql_Text(NameD.Text) & "', [NumCodeD] = " & NumCodeD & ", [Note] = '" & Sql_Text(Note.Text) & "', [SP] = " & Change_To_String(SP.Checked) & ", [Audit] = " & Change_To_String(Audit.Checked) & ", [Send] = " & Change_To_String(Send) & ", [SSend] = '" & MSend & "', [UserName] = '" & Sql_Text(Users_UserName) & "', [LastDate] = '" & Format(Now.Date, S_Date) & "'", " Where [Number] = " & NumRec)
             ' The column list names Daen before Maden. With the same value order as the receipt
             ' branch, this stores 0 in Daen and the amount in Maden. A payment of 100 gives header
             ' Daen 100, Betwen -100 and line Maden 100.
@@ -510,10 +510,11 @@ Public Class FrmQN3
         RMoney.Text = LRMoney.Text
     End Sub
     ''' <summary>
-    ''' Val of an empty box is 0, so clearing SolM puts 1 back. The rate never stays 0 or blank.
+    ''' Val of an empty box is 0, so clearing SolM puts 1 back once it loses focus. The rate never
+    ''' stays 0 or blank.
     ''' </summary>
-    Private Sub SolM_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles SolM.TextChanged
-        If Val(SolM.Text) = 0 Then SolM.Text = 1
+    Private Sub SolM_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles SolM.TextChanged, SolM.LostFocus
+        If Val(SolM.Text) = 0 And Not SolM.Focused Then SolM.Text = 1
     End Sub
     ''' <summary>
     ''' Runs on every change, including text set by code. NumCodeD stays 0 until the text matches an
