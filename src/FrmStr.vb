@@ -19,7 +19,7 @@ Public Class FrmStr
 #End Region
 
   Private Sub CmdOk_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmdOk.Click
-    On Error Resume Next
+    On Error GoTo CmdOk_Error
     Me.Cursor = Cursors.WaitCursor
     Open_Net()
     ' Both buttons stay disabled while DoEvents runs, so no click can restart or close the form
@@ -110,6 +110,19 @@ Public Class FrmStr
     CmdOk.Enabled = True
     CmdCancel.Enabled = True
     Me.Close()
+    Exit Sub
+
+CmdOk_Error:
+    Dim ErrMsg As String = Err.Description
+    If GDR IsNot Nothing AndAlso Not GDR.IsClosed Then GDR.Close()
+    If AccessDR IsNot Nothing AndAlso Not AccessDR.IsClosed Then AccessDR.Close()
+    DS.Clear()
+    DT1.Clear()
+    Me.Cursor = Cursors.Default
+    Close_Net()
+    CmdOk.Enabled = True
+    CmdCancel.Enabled = True
+    MsgBox(ErrMsg, MsgBoxStyle.Critical)
   End Sub
 
   Private Sub CmdCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmdCancel.Click
