@@ -202,7 +202,7 @@ Module MdlConnection
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.OkOnly, STitle)
         Finally
-            Cn.Close()
+            If Cn IsNot Nothing Then Cn.Close()
         End Try
     End Sub
 
@@ -330,6 +330,7 @@ Module MdlConnection
                 Return True
             End If
         Catch ex As Exception
+            Connecter.Close()
             MessageBox.Show(ex.ToString)
             Return False
         End Try
@@ -360,6 +361,7 @@ Module MdlConnection
                 Return True
             End If
         Catch ex As Exception
+            Connecter.Close()
             MessageBox.Show(ex.ToString)
             Return False
         End Try
@@ -396,7 +398,7 @@ L0:
         Catch ex As Exception
             Open_Rec = 0
         Finally
-            Open_Rec = DataRc.RecordCount
+            If DataRc.State = 1 Then Open_Rec = DataRc.RecordCount
         End Try
     End Function
 
@@ -412,6 +414,7 @@ L0:
                 GDR.Read()
                 NT = GDR("Net")
                 GDR.Close()
+                If Err.Number <> 0 Then Exit Sub
             Loop
             Data_UpDate("Users", "[Net] = 'True'", "")
         Else
@@ -421,6 +424,7 @@ L0:
                 AccessDR.Read()
                 NT = AccessDR("Net")
                 AccessDR.Close()
+                If Err.Number <> 0 Then Exit Sub
             Loop
             Data_UpDate("Users", "[Net] = True", "")
         End If
@@ -450,6 +454,10 @@ L0:
             Users_RmzMoney = AccessDR("RMoney")
             Users_SolM = AccessDR("SolM")
             AccessDR.Close()
+        End If
+        If Err.Number <> 0 Then
+            Users_RmzMoney = ""
+            Users_SolM = 1
         End If
     End Sub
 
