@@ -30,7 +30,11 @@ Module MdlExcel
             ' the default first-sheet name in Arabic-language Excel.
             xlWorkSheet = xlWorkBook.Sheets("sheet1")
         Catch ex As Exception
-            xlWorkSheet = xlWorkBook.Sheets("ورقة1")
+            Try
+                xlWorkSheet = xlWorkBook.Sheets("ورقة1")
+            Catch ex2 As Exception
+                xlWorkSheet = xlWorkBook.Sheets(1)
+            End Try
         Finally
 
             ' K counts written columns. Headers go in row 2, column K+1, so the first visible
@@ -75,17 +79,20 @@ Module MdlExcel
             Next
 
             ' A=1 saves in Excel's default format; any other value saves as xlExcel7.
-            If A = 1 Then
-                xlWorkSheet.SaveAs(Filename)
-            Else
-                xlWorkSheet.SaveAs(Filename, XlFileFormat.xlExcel7)
-            End If
-            xlWorkBook.Close()
-            xlApp.Quit()
-            ' Releasing the COM references lets the Excel process exit after Quit.
-            ReleaseObject(xlApp)
-            ReleaseObject(xlWorkBook)
-            ReleaseObject(xlWorkSheet)
+            Try
+                If A = 1 Then
+                    xlWorkSheet.SaveAs(Filename)
+                Else
+                    xlWorkSheet.SaveAs(Filename, XlFileFormat.xlExcel7)
+                End If
+            Finally
+                xlWorkBook.Close(False)
+                xlApp.Quit()
+                ' Releasing the COM references lets the Excel process exit after Quit.
+                ReleaseObject(xlApp)
+                ReleaseObject(xlWorkBook)
+                ReleaseObject(xlWorkSheet)
+            End Try
             MsgBox("تمت عملية التصدير بنجاح", , STitle)
         End Try
     End Sub
@@ -101,7 +108,11 @@ Module MdlExcel
         Try
             xlWorkSheet = xlWorkBook.Sheets("sheet1")
         Catch ex As Exception
-            xlWorkSheet = xlWorkBook.Sheets("ورقة1")
+            Try
+                xlWorkSheet = xlWorkBook.Sheets("ورقة1")
+            Catch ex2 As Exception
+                xlWorkSheet = xlWorkBook.Sheets(1)
+            End Try
         Finally
 
             K = 1
@@ -125,16 +136,19 @@ Module MdlExcel
                 System.Windows.Forms.Application.DoEvents()
             Next
 
-            If A = 1 Then
-                xlWorkSheet.SaveAs(Filename)
-            Else
-                xlWorkSheet.SaveAs(Filename, XlFileFormat.xlExcel7)
-            End If
-            xlWorkBook.Close()
-            xlApp.Quit()
-            ReleaseObject(xlApp)
-            ReleaseObject(xlWorkBook)
-            ReleaseObject(xlWorkSheet)
+            Try
+                If A = 1 Then
+                    xlWorkSheet.SaveAs(Filename)
+                Else
+                    xlWorkSheet.SaveAs(Filename, XlFileFormat.xlExcel7)
+                End If
+            Finally
+                xlWorkBook.Close(False)
+                xlApp.Quit()
+                ReleaseObject(xlApp)
+                ReleaseObject(xlWorkBook)
+                ReleaseObject(xlWorkSheet)
+            End Try
             MsgBox("تمت عملية التصدير بنجاح", , STitle)
         End Try
     End Sub
@@ -171,8 +185,11 @@ Module MdlExcel
             ReleaseObject(xlWorkSheet)
         Catch ex As Exception
             MsgBox("خطأ في عملية قراءة الملف", , STitle)
-            ' On error, Excel is quit but the COM references are not released.
+            ' On error, Excel is quit and the COM references are released.
             xlApp.Quit()
+            ReleaseObject(xlApp)
+            ReleaseObject(xlWorkBook)
+            ReleaseObject(xlWorkSheet)
             Exit Sub
         Finally
         End Try
