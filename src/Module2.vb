@@ -48,7 +48,7 @@ Module Module2
         DS.Clear()
     End Function
     Public Sub Read_NumB_ACC_D(ByVal NoInv As String, ByRef NumB As Integer, ByRef NumRec As String)
-        On Error Resume Next
+        On Error GoTo 0
         If DatabaseType Then
             Adapt = New SqlDataAdapter("SELECT * FROM ACC_D Where [NoInv] = @NoInv Order By [NumB], [Number]", GSQLConnection)
             Adapt.SelectCommand.Parameters.AddWithValue("@NoInv", If(NoInv, ""))
@@ -99,7 +99,7 @@ Module Module2
     End Sub
 
     Public Sub Read_NumRec_Ship_E(ByRef NumRec As String, ByRef Tard As String, ByRef NumB As Integer, ByVal NumInv As Integer)
-        On Error Resume Next
+        On Error GoTo 0
         If DatabaseType Then
             Adapt = New SqlDataAdapter("SELECT * FROM Ship_E Order By [NumB]", GSQLConnection)
             Adapt.Fill(DS, "Ship_E") : Adapt.Dispose()
@@ -415,7 +415,7 @@ Module Module2
                     Else
                         Check_STard = Check_STard & " - " & A_FromTard(I)
                     End If
-                ElseIf A_ToTard(I - 1) = A_FromTard(I) Then
+                ElseIf A_ToTard(I - 1) >= A_FromTard(I) Then
                     If Not Check_B And Not Check_C Then
                         Check_STard = Check_STard & ".." & A_ToTard(I)
                     ElseIf Check_B And Not Check_C Then
