@@ -3,7 +3,7 @@ Module Module4
     Private Adapt As New SqlClient.SqlDataAdapter
     Private AAdapt As New OleDb.OleDbDataAdapter
     Public Function Make_HR(ByVal Soler As Double, ByVal SolM As Double, ByVal Money As String, ByVal Cod As Boolean, ByVal SCode As String) As Double
-        On Error Resume Next
+        On Error GoTo Make_HR_Err
         Dim Bak, Daen, Maden, TotMak As Double
         Dim Rased As Double
         Dim SRased As String
@@ -28,9 +28,9 @@ Module Module4
             ' An unknown code ends the walk and makes the result 0, even after earlier accounts
             ' were updated.
             If DS.Tables("ACC_A").Rows.Count > 0 Then
-                Dim OSolm As Double = CDbl(DS.Tables("ACC_A").Rows(0)("Sol").ToString)
-                Daen = CDbl(DS.Tables("ACC_A").Rows(0)("Daen").ToString)
-                Maden = CDbl(DS.Tables("ACC_A").Rows(0)("Maden").ToString)
+                Dim OSolm As Double = ToDbl(DS.Tables("ACC_A").Rows(0)("Sol"))
+                Daen = ToDbl(DS.Tables("ACC_A").Rows(0)("Daen"))
+                Maden = ToDbl(DS.Tables("ACC_A").Rows(0)("Maden"))
                 If DS.Tables("ACC_A").Rows(0)("Money").ToString <> Money Then
                     If DatabaseType = True Then
                         Adapt = New SqlClient.SqlDataAdapter("SELECT * FROM [ACC_Y] Where [Money] = @Money", GSQLConnection)
@@ -103,5 +103,14 @@ Module Module4
 
         Loop
         Return TotMak
+Make_HR_Err:
+        Dim HrEx As Exception = Err.GetException()
+        DS.Clear()
+        Throw HrEx
+    End Function
+
+    Private Function ToDbl(ByVal V As Object) As Double
+        If V Is Nothing OrElse IsDBNull(V) OrElse V.ToString = "" Then Return 0
+        Return CDbl(V.ToString)
     End Function
 End Module
