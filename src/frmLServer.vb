@@ -16,7 +16,7 @@ Partial Public Class FrmLServer
     End Sub
 
     Private Sub FrmLServer_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        Dim objConn As New SqlConnection(SrvrConnectionString)
+        Using objConn As New SqlConnection(SrvrConnectionString)
         Dim objSvrConnection As New ServerConnection(objConn)
         Dim objSvrSMO As New Server(objSvrConnection)
         Dim objDatabase As Database
@@ -30,6 +30,7 @@ Partial Public Class FrmLServer
         ' List1 is Sorted, so this selects the alphabetically first database name. If the server
         ' returns no databases, Items(0) throws.
         List1.Text = CStr(List1.Items(0))
+        End Using
 
     End Sub
 End Class
