@@ -244,7 +244,7 @@ Public Class FrmBA3
                     AAdapt.Fill(DS, "Ship_E")
                 End If
                 ' Num_G links the notice to its ledger entry in ACC_E and ACC_D.
-                tNumInv = DS.Tables("Ship_E").Rows(0)("Num_G").ToString
+                tNumInv = Val(DS.Tables("Ship_E").Rows(0)("Num_G").ToString)
                 If DatabaseType = True Then
                     Adapt = New SqlDataAdapter("SELECT * FROM [ACC_E] Where [Number] = " & tNumInv & " Order By [Num]", GSQLConnection)
                     Adapt.Fill(DS, "ACC_E")
