@@ -664,6 +664,8 @@ Public Class FrmQA4
     End Sub
 
     Private Sub DG_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles DG.MouseDown
+        Dim hti As System.Windows.Forms.DataGridView.HitTestInfo = DG.HitTest(e.X, e.Y)
+        If e.Button = Windows.Forms.MouseButtons.Right And hti.RowIndex >= 0 And hti.ColumnIndex >= 0 Then DG.CurrentCell = DG(hti.ColumnIndex, hti.RowIndex)
         With DG
             If .RowCount = 0 Then Exit Sub
             If .Item(1, .CurrentRow.Index).Value = "" Then Exit Sub

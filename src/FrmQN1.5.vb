@@ -315,6 +315,8 @@ Partial Public Class FrmQN1
     End Sub
 
     Private Sub DG_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles DG.MouseDown
+        Dim hti As System.Windows.Forms.DataGridView.HitTestInfo = DG.HitTest(e.X, e.Y)
+        If e.Button = Windows.Forms.MouseButtons.Right And hti.RowIndex >= 0 And hti.ColumnIndex >= 0 Then DG.CurrentCell = DG(hti.ColumnIndex, hti.RowIndex)
         If DG.RowCount = 0 Then Exit Sub
         ' The menu and lookup only run for rows that have an account code in column 2.
         If DG(2, DG.CurrentRow.Index).Value = "" Then Exit Sub
