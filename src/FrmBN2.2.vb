@@ -486,13 +486,14 @@ Partial Public Class FrmBN2
             NewForm.Dispose()
         End If
     End Sub
+    Dim bF2Key As Boolean
     Private Sub pEditGrid(ByVal KeyCode As Char, ByVal Col As Integer, ByVal Row As Integer)
         On Error Resume Next
         ' Enter (13) and Escape (27) never open an editor.
         If Asc(KeyCode) <> 13 And Asc(KeyCode) <> 27 Then
             ' Code 113 opens the editor with the cell's current value and moves the caret to the
             ' end. Any other key opens it empty and replays that key into it.
-            If Asc(KeyCode) = 113 Then
+            If Asc(KeyCode) = 113 And bF2Key Then
                 If Col = 2 Then
                     ' Columns 2, 3 and 11 get a combo filled from the matching Ship_B field.
                     ' Column 5 gets the type list, and all other columns get the text box.

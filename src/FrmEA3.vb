@@ -310,6 +310,7 @@ Public Class FrmEA3
         End If
 
     End Sub
+    Dim bF2Key As Boolean
     Private Sub pEditGrid(ByVal KeyCode As Char, ByVal Col As Integer, ByVal Row As Integer)
         '================
         On Error Resume Next
@@ -319,7 +320,7 @@ Public Class FrmEA3
         If Asc(KeyCode) <> 13 And Asc(KeyCode) <> 27 Then
             ' 113 is the value of Keys.F2, which DG_KeyDown passes in through Chr. The overlay
             ' then opens with the cell's current text instead of an empty box.
-            If Asc(KeyCode) = 113 Then
+            If Asc(KeyCode) = 113 And bF2Key Then
                 Call Activation_Item(2)
                 Text1.Text = DG.Item(Col, Row).Value
                 'append to the end
@@ -624,7 +625,7 @@ Public Class FrmEA3
 
         If e.KeyCode = Keys.F2 Then '----------------------------------------
 
-            pEditGrid(Chr(e.KeyCode), DG.CurrentCell.ColumnIndex, DG.CurrentCell.RowIndex)
+            bF2Key = True : pEditGrid(Chr(e.KeyCode), DG.CurrentCell.ColumnIndex, DG.CurrentCell.RowIndex) : bF2Key = False
 
         ElseIf e.KeyCode = Keys.F8 And Users_CheckL(43) = True Then '--------
             If MsgBox("هل أنت متأكد من الإلغاء ؟", vbCritical Or vbYesNo, STitle) = vbNo Then Exit Sub

@@ -249,6 +249,7 @@ Public Class FrmEA4
             Text1.Focus()
         End If
     End Sub
+    Dim bF2Key As Boolean
     Private Sub pEditGrid(ByVal KeyCode As Char, ByVal Col As Integer, ByVal Row As Integer)
         On Error Resume Next
         ' Only columns 0 and 1 take a scanned number; Check_Wafa applies the same limit.
@@ -258,7 +259,7 @@ Public Class FrmEA4
                 ' 113 is the key code of F2, which DG_KeyDown passes in as Chr(e.KeyCode). F2
                 ' edits the existing value, while any other key opens an empty editor and replays
                 ' that key into it.
-                If Asc(KeyCode) = 113 Then
+                If Asc(KeyCode) = 113 And bF2Key Then
                     Activation_Item(2)
                     Text1.Text = .Item(Col, Row).Value
                     SendKeys.Send("{End}")
@@ -569,7 +570,7 @@ Public Class FrmEA4
         With DG
             If .RowCount > 0 Then
                 If e.KeyCode = Keys.F2 Then
-                    Call pEditGrid(Chr(e.KeyCode), DG.CurrentCell.ColumnIndex, DG.CurrentCell.RowIndex)
+                    bF2Key = True : Call pEditGrid(Chr(e.KeyCode), DG.CurrentCell.ColumnIndex, DG.CurrentCell.RowIndex) : bF2Key = False
                 ElseIf e.KeyCode = Keys.F8 And Users_CheckL(43) = True Then
                     If MsgBox("هل أنت متأكد من الإلغاء ؟", MsgBoxStyle.YesNo Or MsgBoxStyle.Critical, STitle) = MsgBoxResult.No Then Exit Sub
                     ' Sends one parcel back to Stock2, but only if it is stored at the selected

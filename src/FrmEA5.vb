@@ -241,14 +241,15 @@ Public Class FrmEA5
             End With
         End If
     End Sub
+    Dim bF2Key As Boolean
     Private Sub pEditGrid(KeyCode As Char, Col As Integer, Row As Integer)
         On Error Resume Next
         If Col > 1 Then Exit Sub
         If Asc(KeyCode) <> 13 And Asc(KeyCode) <> 27 Then
             ' DG_KeyDown passes Chr(Keys.F2), code 113, to start editing with the cell's current
-            ' value. A lowercase q typed through DG_KeyPress has the same code and takes this
-            ' branch too.
-            If Asc(KeyCode) = Keys.F2 Then
+            ' value. bF2Key tells it from a lowercase q typed through DG_KeyPress, which has the
+            ' same code.
+            If Asc(KeyCode) = Keys.F2 And bF2Key Then
                 Call Activation_Item(2)
                 Text1.Text = DG.Item(Col, Row).Value
                 SendKeys.Send("{End}")
@@ -491,7 +492,7 @@ Public Class FrmEA5
         With DG
             If .RowCount > 0 Then
                 If e.KeyCode = Keys.F2 Then
-                    Call pEditGrid(Chr(e.KeyCode), .CurrentCell.ColumnIndex, .CurrentCell.RowIndex)
+                    bF2Key = True : Call pEditGrid(Chr(e.KeyCode), .CurrentCell.ColumnIndex, .CurrentCell.RowIndex) : bF2Key = False
                 ElseIf e.KeyCode = Keys.F8 And Users_CheckL(43) = True Then
                     If MsgBox("هل أنت متأكد من الحذف ؟", vbYesNo + vbCritical, STitle) = vbNo Then Exit Sub
                     ' F8 returns only the current row to Stock4, and only if it is already stored

@@ -351,6 +351,7 @@ Public Class FrmQA4
         End If
     End Sub
 
+    Dim bF2Key As Boolean
     ''' <summary>
     ''' Only columns 6 to 10 (settlement, counter code, counter name, note, rate) can be edited.
     ''' Enter and Escape never open the editor.
@@ -362,7 +363,7 @@ Public Class FrmQA4
             If Not (Asc(KeyCode) = 13 Or Asc(KeyCode) = 27) Then
                 ' 113 is the value DG_KeyDown passes for F2; it opens the editor with the cell's
                 ' current text and the caret at the end.
-                If Asc(KeyCode) = 113 Then
+                If Asc(KeyCode) = 113 And bF2Key Then
                     Activation_Item()
                     Text1.Text = .Item(Col, Row).Value
                     SendKeys.Send("{End}")
@@ -602,7 +603,7 @@ Public Class FrmQA4
         With DG
             If .RowCount > 0 Then
                 If e.KeyCode = Keys.F2 Then
-                    pEditGrid(Chr(e.KeyCode), .CurrentCell.ColumnIndex, .CurrentCell.RowIndex)
+                    bF2Key = True : pEditGrid(Chr(e.KeyCode), .CurrentCell.ColumnIndex, .CurrentCell.RowIndex) : bF2Key = False
                 ElseIf e.KeyCode = Keys.F4 And .CurrentCell.ColumnIndex = 7 Then
                     Activation_FrmAL1(.Item(7, .CurrentRow.Index).Value, "", 0)
                 ElseIf e.KeyCode = Keys.F4 And .CurrentCell.ColumnIndex = 8 Then

@@ -3,6 +3,7 @@ Imports System.Data.OleDb
 Partial Public Class FrmQN1
     Inherits System.Windows.Forms.Form
 
+    Dim bF2Key As Boolean
     ''' <summary>
     ''' Routes a grid keystroke into the matching editor: column 4 edits notes, column 5 currency,
     ''' column 8 a date, any other column free text. Enter and Esc do nothing here.
@@ -14,7 +15,7 @@ Partial Public Class FrmQN1
         If Asc(KeyCode) <> 13 And Asc(KeyCode) <> 27 Then
             ' This key opens the editor with the cell's current value; any other key opens it
             ' empty and replays the key.
-            If Asc(KeyCode) = 113 Then 'F2
+            If Asc(KeyCode) = 113 And bF2Key Then 'F2
                 If Col = 4 Then
                     Read_Text(ACombo1, "ACC_X", "Note")
                     Activation_Item(1)

@@ -19,6 +19,7 @@ Partial Public Class FrmQN2
         Return KeyCode
     End Function
 
+    Dim bF2Key As Boolean
     ''' <summary>
     ''' Opens the in-cell editor for a grid cell. Column 4 uses the note list, column 5 the currency
     ''' list, column 8 the date picker, and any other column a plain text box. Keys 13 and 27 open
@@ -30,7 +31,7 @@ Partial Public Class FrmQN2
             ' Key 113 opens the editor holding the current cell value. Any other key opens it
             ' empty and replays that key, so the typed character becomes the first character of
             ' the new value.
-            If Asc(KeyCode) = 113 Then
+            If Asc(KeyCode) = 113 And bF2Key Then
                 If Col = 4 Then
                     Read_Text(ACombo1, "ACC_X", "Note")
                     Activation_Item(1)
