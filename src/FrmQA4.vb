@@ -372,7 +372,7 @@ Public Class FrmQA4
                     ' Any other key opens an empty editor and replays the key into it, so typing
                     ' starts a new value.
                     Text1.Text = ""
-                    SendKeys.Send(KeyCode)
+                    SendKeys.Send(If("+^%~(){}[]".IndexOf(KeyCode) >= 0, "{" & KeyCode & "}", CStr(KeyCode)))
                     SendKeys.Send("{End}")
                 End If
             End If
