@@ -535,6 +535,7 @@ Public Class FrmBM3
                     End If
                     Ok = CBool(InStr(CStr(DG.Rows.Item(J).Cells(i).FormattedValue), SFind))
                     If Ok = True Then
+                        DG.CurrentCell = DG.Rows.Item(J).Cells(i)
                         DG.Rows.Item(J).Cells(i).Selected = True
                         DG.Focus()
                         Exit Sub

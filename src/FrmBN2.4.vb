@@ -111,6 +111,7 @@ Partial Public Class FrmBN2
                     ' value.
                     Ok = InStr(DG.Item(StartColName, StartRowName).FormattedValue, SFind) <> 0
                     If Ok Then
+                        DG.CurrentCell = DG.Rows(StartRowName).Cells(StartColName)
                         DG.Rows(StartRowName).Cells(StartColName).Selected = True
                         DG.Focus()
                         Exit Sub

@@ -263,6 +263,7 @@ Partial Public Class FrmQN1
                         Ok = InStr(DG.Item(C, R).FormattedValue, SFind)
 
                         If Ok Then
+                            DG.CurrentCell = DG.Item(C, R)
                             DG.Item(C, R).Selected = True
                             DG.Focus()
                             Exit Sub
@@ -474,6 +475,7 @@ Partial Public Class FrmQN1
                     Else
                         Ok = InStr(DG.Item(C, R).FormattedValue, SFind)
                         If Ok Then
+                            DG.CurrentCell = DG.Item(C, R)
                             DG.Item(C, R).Selected = True
                             DG.Focus()
                             Exit Sub

@@ -218,6 +218,7 @@ Partial Public Class FrmQN2
                 ' position converts to True.
                 Ok = InStr(DG.Rows(Ri).Cells(Ci).FormattedValue, SFind)
                 If Ok Then
+                    DG.CurrentCell = DG.Rows(Ri).Cells(Ci)
                     DG.Rows(Ri).Cells(Ci).Selected = True
                     DG.Focus()
                     Exit Sub
@@ -378,6 +379,7 @@ Partial Public Class FrmQN2
                     If DG.Columns(Ci).Visible = False Then Continue For
                     Ok = InStr(DG.Rows(Ri).Cells(Ci).FormattedValue, SFind)
                     If Ok Then
+                        DG.CurrentCell = DG.Rows(Ri).Cells(Ci)
                         DG.Rows(Ri).Cells(Ci).Selected = True
                         DG.Focus() : Exit Sub
                     End If
