@@ -242,6 +242,7 @@ Partial Public Class FrmBN2
     ''' skipped.
     ''' </summary>
     Private Sub DG_CellDoubleClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DG.CellDoubleClick
+        If DG.CurrentCell Is Nothing Then Exit Sub
         If DG.CurrentCell.ColumnIndex = 1 Then
             Activation_FrmBL5(DG(1, DG.CurrentRow.Index).Value, 0)
         ElseIf DG.CurrentCell.ColumnIndex = 2 Then
@@ -269,6 +270,7 @@ Partial Public Class FrmBN2
     End Sub
 
     Private Sub DG_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles DG.KeyPress
+        If DG.CurrentCell Is Nothing Then Exit Sub
         ' Every typed character goes through pEditGrid.
         pEditGrid(e.KeyChar, DG.CurrentCell.ColumnIndex, DG.CurrentCell.RowIndex)
     End Sub

@@ -294,6 +294,7 @@ Partial Public Class FrmQN2
     End Sub
 
     Private Sub DG_CellDoubleClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DG.CellDoubleClick
+        If DG.CurrentCell Is Nothing Then Exit Sub
 
         If DG.CurrentCell.ColumnIndex = 2 Then
             Activation_FrmAL1(DG(2, DG.CurrentRow.Index).Value, "", 0)
@@ -330,6 +331,7 @@ Partial Public Class FrmQN2
     End Sub
 
     Private Sub DG_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles DG.KeyPress
+        If DG.CurrentCell Is Nothing Then Exit Sub
         pEditGrid(e.KeyChar, DG.CurrentCell.ColumnIndex, DG.CurrentCell.RowIndex)
     End Sub
 
