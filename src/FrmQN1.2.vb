@@ -220,6 +220,8 @@ Partial Class FrmQN1
                                 .Item(5, Row).Value = DS.Tables("ACC_Y").Rows(0)("Money").ToString : .Item(6, Row).Value = DS.Tables("ACC_Y").Rows(0)("SolM").ToString
                                 .Item(7, Row).Value = DS.Tables("ACC_Y").Rows(0)("RMoney").ToString
                             End If
+                        Else
+                            .Item(5, Row).Value = "" : .Item(6, Row).Value = "" : .Item(7, Row).Value = ""
                         End If
                         ' Totals are recalculated only after an account is actually accepted.
                         Call SumNumbers(False)
@@ -259,6 +261,8 @@ Partial Class FrmQN1
                                 .Item(5, Row).Value = DS.Tables("ACC_Y").Rows(0)("Money").ToString : .Item(6, Row).Value = DS.Tables("ACC_Y").Rows(0)("SolM").ToString
                                 .Item(7, Row).Value = DS.Tables("ACC_Y").Rows(0)("RMoney").ToString
                             End If
+                        Else
+                            .Item(5, Row).Value = "" : .Item(6, Row).Value = "" : .Item(7, Row).Value = ""
                         End If
                         Call SumNumbers(False)
                     End If
