@@ -611,6 +611,7 @@ Public Class FrmAA1
 
     Private Sub DeleteAC_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DeleteAC.Click
         On Error Resume Next
+        If Tree1.SelectedNode Is Nothing Then Exit Sub
         If Users_Check(1) Then
             T_NumRec = MsgBox("هل أنت متأكد من الحذف ؟", MsgBoxStyle.Critical + MsgBoxStyle.YesNo, STitle)
         Else

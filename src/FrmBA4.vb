@@ -389,14 +389,14 @@ Public Class FrmBA4
         New_Edit(1) = True
         T_NumRec = 0
         If DatabaseType Then
-            GSQLCmd.CommandText = "SELECT * FROM [ACC_B] Where [Code] = '" & Val(Tree1.SelectedNode.Text) & "'"
+            GSQLCmd.CommandText = "SELECT * FROM [ACC_B] Where [Code] = '" & If(Tree1.SelectedNode Is Nothing, "", CStr(Val(Tree1.SelectedNode.Text))) & "'"
             GDR = GSQLCmd.ExecuteReader
             GDR.Read()
             If GDR.HasRows Then If GDR("NoName") Then tCodeR = GDR("Code") Else tCodeR = GDR("CodeR")
             GDR.Close()
             Is_Save(1) = False
         Else
-            AccessCmd.CommandText = "SELECT * FROM [ACC_B] Where [Code] = '" & Val(Tree1.SelectedNode.Text) & "'"
+            AccessCmd.CommandText = "SELECT * FROM [ACC_B] Where [Code] = '" & If(Tree1.SelectedNode Is Nothing, "", CStr(Val(Tree1.SelectedNode.Text))) & "'"
             AccessDR = AccessCmd.ExecuteReader
             AccessDR.Read()
             If AccessDR.HasRows Then If AccessDR("NoName") Then tCodeR = AccessDR("Code") Else tCodeR = AccessDR("CodeR")
@@ -411,7 +411,7 @@ Public Class FrmBA4
         If DG.RowCount = 0 Or Tree1.SelectedNode Is Nothing Then Exit Sub
         Dim Fa As New FrmBN4
         tCodeR = ""
-        New_Edit(1) = P04.Enabled
+        New_Edit(1) = P04.Enabled : T_NumRec = 0
         If DatabaseType Then
             GSQLCmd.CommandText = "SELECT * FROM [ACC_B] Where [Code] = '" & Val(Tree1.SelectedNode.Text) & "'"
             GDR = GSQLCmd.ExecuteReader
@@ -427,11 +427,13 @@ Public Class FrmBA4
             AccessDR.Close()
             Is_Save(1) = False
         End If
+        If T_NumRec = 0 Then Exit Sub
         If Users_Check(10) Then Fa.Show(Me) Else Fa.ShowDialog(Me)
         If Is_Save(1) Then Flex_Ref()
     End Sub
     Private Sub DeleteAC_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles DeleteAC.Click
         On Error Resume Next
+        If Tree1.SelectedNode Is Nothing Then Exit Sub
         If Users_Check(1) Then
             T_NumRec = MsgBox("هل أنت متأكد من الحذف ؟", MsgBoxStyle.Critical + MsgBoxStyle.YesNo, STitle)
         Else
