@@ -561,7 +561,7 @@ Module Module5
             Dim appAccess
             ' Appends the extension when the last four characters are not ".MDB". For example,
             ' "D:\Copy" becomes "D:\Copy.MDB", while "D:\Copy.MDB" is left unchanged.
-            If Mid(FrmMain.SaveFileDialog1.FileName, Len(FrmMain.SaveFileDialog1.FileName) - 3, 4) <> ".MDB" Then
+            If UCase(Mid(FrmMain.SaveFileDialog1.FileName, Len(FrmMain.SaveFileDialog1.FileName) - 3, 4)) <> ".MDB" Then
                 FrmMain.SaveFileDialog1.FileName = FrmMain.SaveFileDialog1.FileName & ".MDB"
             End If
             ' JRO CompactDatabase will not write over an existing file. Any file already at the
