@@ -249,6 +249,7 @@ Public Class FrmAA3
             tCode = sender.Text
             Dim Res As DialogResult = F.ShowDialog(Me)
             If Res = DialogResult.OK Or Res = DialogResult.Yes Then sender.Text = F.DG.Item(1, F.DG.CurrentRow.Index).Value
+            F.Dispose()
         End If
     End Sub
     Private Sub SMoney_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SMoney.SelectedIndexChanged

@@ -423,6 +423,7 @@ MezanClean:
             If Res = DialogResult.OK Or Res = DialogResult.Yes Then
                 Me.Code1.Text = F.DG.Item(1, F.DG.CurrentRow.Index).Value
             End If
+            F.Dispose()
         End If
     End Sub
 
@@ -435,6 +436,7 @@ MezanClean:
             If Res = DialogResult.OK Or Res = DialogResult.Yes Then
                 Me.Code2.Text = F.DG.Item(1, F.DG.CurrentRow.Index).Value
             End If
+            F.Dispose()
         End If
     End Sub
 

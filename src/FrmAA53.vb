@@ -469,6 +469,7 @@ Public Class FrmAA53
                 C1 = FAL1.DG.Item(1, FAL1.DG.CurrentRow.Index).Value
                 Code1.Text = C1
             End If
+            FAL1.Dispose()
         End If
     End Sub
     Private Sub Code2_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Code2.KeyDown
@@ -482,6 +483,7 @@ Public Class FrmAA53
                 C1 = FAL1.DG.Item(1, FAL1.DG.CurrentRow.Index).Value
                 Code2.Text = C1
             End If
+            FAL1.Dispose()
         End If
     End Sub
 

@@ -602,6 +602,7 @@ Public Class FrmBN1
         tCode = B(P).Text : tName = B(P + 1).Text
         Dim R As DialogResult = F.ShowDialog(Me)
         If R = Windows.Forms.DialogResult.OK Or R = Windows.Forms.DialogResult.Yes Then B(P).Text = F.DG.Item(1, F.DG.CurrentRow.Index).Value
+        F.Dispose()
     End Sub
 
     Private Sub Box_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles SNumRec.KeyDown, SDate.KeyDown, City.KeyDown, NumErs.KeyDown, FromTard.KeyDown, Text04.KeyDown, FAddrA.KeyDown, FPhone.KeyDown, FNameE.KeyDown, FAddrE.KeyDown, TAddrA.KeyDown, TPhone.KeyDown, TNameE.KeyDown, TAddrE.KeyDown, OAddrA.KeyDown, OPhone.KeyDown, ONameE.KeyDown, OAddrE.KeyDown, SCode1.KeyDown, SCode2.KeyDown, SCode3.KeyDown, SolKg.KeyDown, Sum01.KeyDown, Sum02.KeyDown, Money2.KeyDown, SolM2.KeyDown, Sum03.KeyDown, Money1.KeyDown, SolM1.KeyDown, Note.KeyDown

@@ -18,6 +18,7 @@ Partial Public Class FrmBN2
                 ' current row becomes the code. With no current row the error is skipped and Code1
                 ' is unchanged.
                 If i = 1 Or i = 6 Then Code1.Text = ShowForm.DG(1, ShowForm.DG.CurrentRow.Index).Value
+                ShowForm.Dispose()
             End If
         End If
     End Sub
@@ -32,6 +33,7 @@ Partial Public Class FrmBN2
                 tName = Name2.Text
                 i = ShowForm.ShowDialog(Me)
                 If i = 1 Or i = 6 Then Code2.Text = ShowForm.DG(1, ShowForm.DG.CurrentRow.Index).Value
+                ShowForm.Dispose()
             End If
         End If
     End Sub

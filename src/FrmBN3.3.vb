@@ -414,6 +414,7 @@ Partial Public Class FrmBN3
             If i = 1 Or i = 6 Then
                 F_Code.Text = FrmBL4_1.DG.Item(1, FrmBL4_1.DG.CurrentRow.Index).Value
             End If
+            FrmBL4_1.Dispose()
         End If
     End Sub
 
@@ -429,6 +430,7 @@ Partial Public Class FrmBN3
             If i = 1 Or i = 6 Then
                 F_Code.Text = FrmBL4_1.DG.Item(1, FrmBL4_1.DG.CurrentRow.Index).Value
             End If
+            FrmBL4_1.Dispose()
         End If
     End Sub
 

@@ -348,6 +348,7 @@ Public Class FrmQA4
                 DG.Item(7, Row).Value = Frm.DG.Item(1, Frm.DG.CurrentRow.Index).Value
                 DG.Item(8, Row).Value = Frm.DG.Item(2, Frm.DG.CurrentRow.Index).Value
             End If
+            Frm.Dispose()
         End If
     End Sub
 

@@ -382,6 +382,7 @@ Partial Public Class FrmQN1
             XSetup.Show(Me)
         Else
             XSetup.ShowDialog(Me)
+            XSetup.Dispose()
         End If
     End Sub
 
@@ -392,6 +393,7 @@ Partial Public Class FrmQN1
             XSetup.Show(Me)
         Else
             XSetup.ShowDialog(Me)
+            XSetup.Dispose()
         End If
     End Sub
 

@@ -467,6 +467,7 @@ Partial Public Class FrmQN2
                 ' Column 1 of the list holds the code. Setting CodeD starts the account lookup.
                 CodeD.Text = FrmL.DG.Item(1, FrmL.DG.CurrentRow.Index).Value
             End If
+            FrmL.Dispose()
         End If
     End Sub
 End Class

@@ -590,6 +590,7 @@ Public Class FrmQN3
             If i = 1 Or i = 6 Then
                 CodeD.Text = f.DG(1, f.DG.CurrentRow.Index).Value
             End If
+            f.Dispose()
         End If
     End Sub
     Private Sub SCode_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles SCode.KeyDown
@@ -604,6 +605,7 @@ Public Class FrmQN3
             If i = 1 Or i = 6 Then
                 SCode.Text = f.DG(1, f.DG.CurrentRow.Index).Value
             End If
+            f.Dispose()
         End If
     End Sub
     ''' <summary>
