@@ -670,9 +670,9 @@ Public Class FrmAA2
         RMoney.Text = LRMoney.Text
     End Sub
 
-    Private Sub SolM_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles SolM.TextChanged
+    Private Sub SolM_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles SolM.TextChanged, SolM.LostFocus
         ' SolM is a divisor in every conversion, so a zero or non-numeric rate is replaced by 1.
-        If Val(SolM.Text) = 0 Then SolM.Text = 1
+        If Val(SolM.Text) = 0 And Not SolM.Focused Then SolM.Text = 1
     End Sub
 
     ''' <summary>

@@ -559,10 +559,10 @@ Public Class FrmBN1
         SolM2.Text = LSolM2.Text : RMoney2.Text = LRMoney2.Text
     End Sub
 
-    Private Sub SolM_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SolM1.TextChanged, SolM2.TextChanged
+    Private Sub SolM_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SolM1.TextChanged, SolM2.TextChanged, SolM1.LostFocus, SolM2.LostFocus
         If Busy Then Exit Sub
-        If Val(SolM1.Text) = 0 Then SolM1.Text = 1
-        If Val(SolM2.Text) = 0 Then SolM2.Text = 1
+        If Val(SolM1.Text) = 0 And Not SolM1.Focused Then SolM1.Text = 1
+        If Val(SolM2.Text) = 0 And Not SolM2.Focused Then SolM2.Text = 1
         Sum01_TextChanged(Nothing, Nothing)
     End Sub
 

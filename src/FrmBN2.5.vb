@@ -364,10 +364,10 @@ Kokol:
         SolM.Text = LSolM.Text
         RMoney.Text = LRMoney.Text
     End Sub
-    Private Sub SolM_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SolM.TextChanged
+    Private Sub SolM_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SolM.TextChanged, SolM.LostFocus
         ' An empty, zero or non-numeric rate becomes 1. The change fires this handler again, which
         ' stops because Val is then 1.
-        If Val(SolM.Text) = 0 Then SolM.Text = 1
+        If Val(SolM.Text) = 0 And Not SolM.Focused Then SolM.Text = 1
     End Sub
     Private Sub SLocked_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SLocked.CheckedChanged
         If SLocked.Checked Then

@@ -369,14 +369,14 @@ Partial Public Class FrmBN3
         RMoney2.Text = LRMoney2.Text
     End Sub
 
-    Private Sub SolM1_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SolM1.TextChanged
+    Private Sub SolM1_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SolM1.TextChanged, SolM1.LostFocus
         ' A zero rate would make the division in Sum01_TextChanged meaningless, so 0 or
         ' non-numeric text becomes 1.
-        If Val(SolM1.Text) = 0 Then SolM1.Text = 1
+        If Val(SolM1.Text) = 0 And Not SolM1.Focused Then SolM1.Text = 1
     End Sub
 
-    Private Sub SolM2_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SolM2.TextChanged
-        If Val(SolM2.Text) = 0 Then SolM2.Text = 1
+    Private Sub SolM2_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SolM2.TextChanged, SolM2.LostFocus
+        If Val(SolM2.Text) = 0 And Not SolM2.Focused Then SolM2.Text = 1
     End Sub
 
     Private Sub SolKg_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SolKg.TextChanged, KgAll.TextChanged

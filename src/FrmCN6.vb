@@ -222,10 +222,10 @@ Public Class FrmCN6
         SolM.Text = LSolM.Text
         RMoney.Text = LRMoney.Text
     End Sub
-    Private Sub SolM_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles SolM.TextChanged
+    Private Sub SolM_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles SolM.TextChanged, SolM.LostFocus
         ' An empty box, "0", "." or "-" all become "1", so the rate is never zero. The handler
         ' runs again on "1" but stops because Val gives 1.
-        If Val(SolM.Text) = 0 Then SolM.Text = 1
+        If Val(SolM.Text) = 0 And Not SolM.Focused Then SolM.Text = 1
     End Sub
     ''' <summary>
     ''' Stage5 is not in this list, so Enter there does not move focus.

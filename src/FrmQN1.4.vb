@@ -117,7 +117,7 @@ Partial Public Class FrmQN1
         Betwen.Text = 0
         ' SolM is the divisor of both totals, so a zero or blank rate is forced to 1 to avoid
         ' dividing by zero.
-        If Val(SolM.Text) = 0 Then SolM.Text = 1
+        If Val(SolM.Text) = 0 And Not SolM.Focused Then SolM.Text = 1
 
         If DG.RowCount > 0 Then
             For i = 0 To DG.RowCount - 1
@@ -518,9 +518,9 @@ Partial Public Class FrmQN1
         RMoney.Text = LRMoney.Text
     End Sub
 
-    Private Sub SolM_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SolM.TextChanged
+    Private Sub SolM_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SolM.TextChanged, SolM.LostFocus
         ' Setting SolM.Text to 1 raises this event once more. Val is then 1, so it stops.
-        If Val(SolM.Text) = 0 Then SolM.Text = 1
+        If Val(SolM.Text) = 0 And Not SolM.Focused Then SolM.Text = 1
 
         SumNumbers(False)
     End Sub

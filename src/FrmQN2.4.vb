@@ -78,7 +78,7 @@ Partial Public Class FrmQN2
 
         Maden.Text = 0 : Daen.Text = 0 : Betwen.Text = 0
         ' A zero rate is forced to 1 so the divisions below never divide by zero.
-        If Val(SolM.Text) = 0 Then SolM.Text = 1
+        If Val(SolM.Text) = 0 And Not SolM.Focused Then SolM.Text = 1
 
         If DG.RowCount > 0 Then
             For R As Integer = 0 To DG.RowCount - 1
@@ -411,10 +411,10 @@ Partial Public Class FrmQN2
         RMoney.Text = LRMoney.Text
     End Sub
 
-    Private Sub SolM_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SolM.TextChanged
+    Private Sub SolM_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SolM.TextChanged, SolM.LostFocus
         ' Setting the text to 1 raises this event once more, and that second pass sees 1 and only
         ' recalculates.
-        If Val(SolM.Text) = 0 Then SolM.Text = 1
+        If Val(SolM.Text) = 0 And Not SolM.Focused Then SolM.Text = 1
         SumNumbers(False)
     End Sub
 
