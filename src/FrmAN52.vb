@@ -92,7 +92,9 @@ F_R:
         DG.DataSource = Nothing
         DataRc = New OleDbDataAdapter("SELECT [Number], " & STable & " FROM [" & TableName & "] " & _
         "Where [Number] > 0" & TSFilter & " Order By [Code]", TempCon)
+        Err.Clear()
         DataRc.Fill(DataSet1, TableName)
+        If Err.Number <> 0 Then MsgBox(Err.Description) : Err.Clear()
         DG.DataSource = DataSet1
         DG.DataMember = TableName
         S_Enabled()
@@ -101,7 +103,9 @@ F_R:
         If DG.RowCount > 0 Then
             DataRc = New OleDbDataAdapter("Select Sum([Maden] * [SolM]) AS SMaden, Sum([Daen] * [SolM]) AS SDaen, Sum([RMaden] * [SolM]) AS SRMaden, " & _
             "Sum([RDaen] * [SolM]) AS SRDaen FROM [" & TableName & "] Where [NoName] = False" & TSFilter, TempCon)
+            Err.Clear()
             DataRc.Fill(DataSet2, TableName)
+            If Err.Number <> 0 Then MsgBox(Err.Description) : Err.Clear() : Maden.Text = "" : Daen.Text = "" : RMaden.Text = "" : RDaen.Text = ""
 
             Maden.Text = "مجموع مدين : " & Math.Round(Val(DataSet2.Tables(TableName).Rows(0).Item("SMaden").ToString), Users_Digits)
             Daen.Text = "مجموع دائن : " & Math.Round(Val(DataSet2.Tables(TableName).Rows(0).Item("SDaen").ToString), Users_Digits)
