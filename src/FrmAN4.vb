@@ -119,6 +119,7 @@ Public Class FrmAN4
             Betwen.Text = "الفرق = 0"
         End If
         TempCon.Close() : Me.Cursor = Cursors.Default
+        If Err.Number <> 0 Then MsgBox(Err.Description, MsgBoxStyle.Critical, STitle)
     End Sub
     Private Sub FrmAN4_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
         If e.KeyCode = Keys.Escape Then
