@@ -223,6 +223,7 @@ Public Class FrmQA2
         ' Only posted vouchers have their balance effects reversed first. Unposted ones are just
         ' deleted.
         If DG.Item(8, DGRow.Index).Value = "مرحل" Then
+          Err.Clear()
           If DatabaseType Then
             Adapt = New SqlDataAdapter("SELECT * FROM [ACC_D] Where [Number] = " & DG.Item(0, DGRow.Index).Value, GSQLConnection)
             Adapt.Fill(DS, "ACC_D")
@@ -247,10 +248,12 @@ Public Class FrmQA2
               Make_HR(-Val(DS.Tables("ACC_E").Rows(J).Item("Daen").ToString), Val(DS.Tables("ACC_E").Rows(J).Item("SolM").ToString), DS.Tables("ACC_E").Rows(J).Item("Money").ToString, True, DS.Tables("ACC_D").Rows(0).Item("CodeD").ToString)
             End If
             Application.DoEvents()
+            If Err.Number <> 0 Then Exit For
           Next
           ' Clearing after each voucher keeps ACC_D Rows(0) pointing at the voucher currently
           ' being reversed.
           DS.Clear()
+          If Err.Number <> 0 Then MsgBox(Err.Description, vbCritical, STitle) : Exit For
         End If
         Data_Delete("ACC_D", " Where [Number] = " & DG.Item(0, DGRow.Index).Value)
         Data_Delete("ACC_E", " Where [Number] = " & DG.Item(0, DGRow.Index).Value)
