@@ -230,7 +230,9 @@ Public Class FrmAA3
     End Sub
     Private Sub CmdOk_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmdOk.Click
         Dim F As New FrmAN3
+        CmdOk.Enabled = False
         Mezan()
+        CmdOk.Enabled = True
         tCodeR = SMoney.Text
         F_Date = FDate.Value
         T_Date = TDate.Value

@@ -278,7 +278,9 @@ Public Class FrmAA4
     End Sub
     Private Sub CmdOk_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmdOk.Click
         Dim F As New FrmAN4
+        CmdOk.Enabled = False
         Mezan()
+        CmdOk.Enabled = True
         tName = SNameKh.Text
         CardG_Money = SMoney.Text
         CardG_RMoney = RMoney.Text

@@ -574,11 +574,14 @@ Mezan_Err:
     Private Sub CmdOk_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmdOk.Click
         Dim tFrmR As New FrmAN52
 
+        CmdOk.Enabled = False
         Try
             Mezan()
         Catch ex As Exception
             MsgBox(ex.Message)
             Exit Sub
+        Finally
+            CmdOk.Enabled = True
         End Try
 
         tCodeR = SMoney.Text
