@@ -377,5 +377,11 @@ Public Class AccountsTests
                      Grid(R.DG, "رمز الحساب", "مدين 2", "دائن 2", "مدين 3", "دائن 3", "مدين 5", "دائن 5", "مدين 6", "دائن 6"))
         Assert.Equal("مجموع مدين : 1000/مجموع دائن : 1000", R.Maden.Text & "/" & R.Daen.Text)
         R.Close()
+        ' A range that leaves out the main account above its first account still ends.
+        R = Run(Of FrmAA53, FrmAN53)(Main.MenuA53, Sub(A)
+                                                   A.Code1.Text = "11" : A.Code2.Text = "41"
+                                               End Sub)
+        Assert.Equal("11/500/0 12/0/0 2/0/0 21/0/0 4/0/500 41/0/500", Grid(R.DG, "رمز الحساب", "مدين 2", "دائن 2"))
+        R.Close()
     End Sub
 End Class

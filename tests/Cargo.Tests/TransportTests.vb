@@ -334,6 +334,8 @@ Public Class TransportTests
                                      O.Check1.Checked = False : O.KgNet.Text = "90" : O.BtnOK.PerformClick()
                                  End Sub)
         B.CmdSum2.PerformClick()
+        ' A line copied onto itself keeps its total price (column 0), not its quantity.
+        B.DG.CurrentCell = B.DG(0, 0) : B.CmdCopy.PerformClick() : B.CmdPast.PerformClick()
         Assert.Equal({"360", "5", "74", "68"}, {B.SolAll.Text, B.NumTard.Text, B.KgAll.Text, B.KgNet.Text})
         B.Code1.Text = ""
         B.CmdSave.PerformClick()

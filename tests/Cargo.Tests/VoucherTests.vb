@@ -220,6 +220,12 @@ Public Class VoucherTests
         ' A second voucher after جديد keeps the cash account it shows.
         TestEnv.AnswerWith(DialogResult.No)
         QN.CmdNew.PerformClick()
+        ' An account in another currency, replaced by one in the voucher's, leaves no rate behind.
+        Data_Insert("ACC_Y", "[Money], [RMoney], [PMoney], [SolM], [SolN], [SolO]", "'دينار', 'JD', 'فلس', 3, 3, 1000")
+        Data_UpDate("ACC_A", "[Money] = 'دينار'", " Where [Code] = '31'")
+        TypeCell(QN, QN.DG, 2, 0, "31")
+        Assert.Equal("دينار", QN.DG(5, 0).Value)
+        Data_UpDate("ACC_A", "[Money] = 'دولار'", " Where [Code] = '31'")
         TypeCell(QN, QN.DG, 1, 0, "30") : TypeCell(QN, QN.DG, 2, 0, "41")
         TypeCell(QN, QN.DG, 0, 1, "10") : TypeCell(QN, QN.DG, 2, 1, "31")
         TestEnv.AnswerWith(DialogResult.Yes)

@@ -244,6 +244,8 @@ Public Class WarehouseTests
         TypeCell(EN, 0, 1, "101") : TypeCell(EN, 1, 1, "5")
         EN.CmdSave.PerformClick()
         Assert.Equal("1/5/1..5", Col("SELECT [NumRec], [NumTard], [STard] FROM [Ship_G]"))
+        ' Overlapping parcel ranges join into one.
+        Assert.Equal("1..8", Check_STard("1..5 - 3..8"))
 
         TestEnv.AnswerWith(DialogResult.No)
         EN.CmdNew.PerformClick()
