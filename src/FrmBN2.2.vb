@@ -524,26 +524,26 @@ Partial Public Class FrmBN2
                     ACombo1.Text = ""
                     ' The key is sent after Activation_Item has focused the overlay, so the
                     ' keystroke lands in it and not in the grid.
-                    SendKeys.Send(If("+^%~(){}[]".IndexOf(KeyCode) >= 0, "{" & KeyCode & "}", CStr(KeyCode)))
+                    SendKeys.Send(SendKeyText(KeyCode))
                 ElseIf Col = 3 Then
                     Read_Text(Me.ACombo1, "Ship_B", "SSize")
                     Activation_Item(1)
                     ACombo1.Text = ""
-                    SendKeys.Send(If("+^%~(){}[]".IndexOf(KeyCode) >= 0, "{" & KeyCode & "}", CStr(KeyCode)))
+                    SendKeys.Send(SendKeyText(KeyCode))
                 ElseIf Col = 5 Then
                     Read_Type(Me.ACombo1)
                     Activation_Item(1)
                     ACombo1.Text = ""
-                    SendKeys.Send(If("+^%~(){}[]".IndexOf(KeyCode) >= 0, "{" & KeyCode & "}", CStr(KeyCode)))
+                    SendKeys.Send(SendKeyText(KeyCode))
                 ElseIf Col = 11 Then
                     Read_Text(Me.ACombo1, "Ship_B", "Gomrok")
                     Activation_Item(1)
                     ACombo1.Text = ""
-                    SendKeys.Send(If("+^%~(){}[]".IndexOf(KeyCode) >= 0, "{" & KeyCode & "}", CStr(KeyCode)))
+                    SendKeys.Send(SendKeyText(KeyCode))
                 Else
                     Activation_Item(2)
                     Text1.Text = ""
-                    SendKeys.Send(If("+^%~(){}[]".IndexOf(KeyCode) >= 0, "{" & KeyCode & "}", CStr(KeyCode)))
+                    SendKeys.Send(SendKeyText(KeyCode))
                     SendKeys.Send("{End}")
                 End If
             End If

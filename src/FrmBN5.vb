@@ -360,13 +360,6 @@ Public Class FrmBN5
         Return Replace(CStr(Value) & "", "'", "''")
     End Function
     ''' <summary>
-    ''' Wraps a SendKeys command character in braces so it is sent as the character itself.
-    ''' </summary>
-    Private Function SendKeyText(ByVal KeyCode As Char) As String
-        If "+^%~(){}[]".IndexOf(KeyCode) >= 0 Then Return "{" & KeyCode & "}"
-        Return KeyCode
-    End Function
-    ''' <summary>
     ''' Existing sub-rows are deleted and all of them are written again from the grids. [Num] is
     ''' renumbered from 1 in grid order, and DG1 rows with an empty Item or DG2 rows with an empty
     ''' City are skipped. Rows removed with F8 therefore disappear only here.

@@ -329,7 +329,7 @@ Public Class FrmEA3
                 Call Activation_Item(2)
                 Text1.Text = ""
                 'diplay the current character
-                SendKeys.Send(If("+^%~(){}[]".IndexOf(KeyCode) >= 0, "{" & KeyCode & "}", CStr(KeyCode)))
+                SendKeys.Send(SendKeyText(KeyCode))
                 'append to the end
                 SendKeys.Send("{End}")
             End If

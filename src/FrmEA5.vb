@@ -256,7 +256,7 @@ Public Class FrmEA5
             Else
                 ' The editor opens empty and the key that opened it is replayed into it, so the
                 ' first typed character is kept.
-                Call Activation_Item(2) : Text1.Text = "" : SendKeys.Send(If("+^%~(){}[]".IndexOf(KeyCode) >= 0, "{" & KeyCode & "}", CStr(KeyCode)))
+                Call Activation_Item(2) : Text1.Text = "" : SendKeys.Send(SendKeyText(KeyCode))
                 SendKeys.Send("{End}")
             End If
         End If

@@ -189,7 +189,7 @@ Public Class FrmEN2
                 Call Activation_Item()
                 Text1.Text = ""
                 ' The key that opened the editor is forwarded to Text1, which now has focus.
-                SendKeys.Send(If("+^%~(){}[]".IndexOf(KeyCode) >= 0, "{" & KeyCode & "}", CStr(KeyCode)))
+                SendKeys.Send(SendKeyText(KeyCode))
                 SendKeys.Send("{End}")
             End If
         End If

@@ -373,7 +373,7 @@ Public Class FrmQA4
                     ' Any other key opens an empty editor and replays the key into it, so typing
                     ' starts a new value.
                     Text1.Text = ""
-                    SendKeys.Send(If("+^%~(){}[]".IndexOf(KeyCode) >= 0, "{" & KeyCode & "}", CStr(KeyCode)))
+                    SendKeys.Send(SendKeyText(KeyCode))
                     SendKeys.Send("{End}")
                 End If
             End If

@@ -47,12 +47,12 @@ Partial Public Class FrmQN1
                     ACombo1.Text = ""
                     ' Replaying the typed key puts the first character into the now-empty editor
                     ' instead of losing it.
-                    SendKeys.Send(pKeyText(KeyCode))
+                    SendKeys.Send(SendKeyText(KeyCode))
                 ElseIf Col = 5 Then
                     Read_SMoney(ACombo1)
                     Activation_Item(1)
                     ACombo1.Text = ""
-                    SendKeys.Send(pKeyText(KeyCode))
+                    SendKeys.Send(SendKeyText(KeyCode))
                 ElseIf Col = 8 Then
                     Activation_Item(3)
                     If DG.Item(Col, Row).Value = "" Then
@@ -63,18 +63,12 @@ Partial Public Class FrmQN1
                 Else
                     Activation_Item(2)
                     Text1.Text = ""
-                    SendKeys.Send(pKeyText(KeyCode))
+                    SendKeys.Send(SendKeyText(KeyCode))
                     SendKeys.Send("{End}")
                 End If
             End If
         End If
     End Sub
-    Private Function pKeyText(ByVal KeyCode As Char) As String
-        If "+^%~(){}[]".IndexOf(KeyCode) >= 0 Then
-            Return "{" & KeyCode & "}"
-        End If
-        Return KeyCode
-    End Function
     ''' <summary>
     ''' Loads the header of voucher NumRec into the form; when no row exists it prepares a new
     ''' voucher with the next number. MR also resets the currency fields to the user's defaults.

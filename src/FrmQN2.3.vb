@@ -10,15 +10,6 @@ Partial Public Class FrmQN2
         Return Convert.ToString(Value).Replace("'", "''")
     End Function
 
-    ''' <summary>
-    ''' Wraps a character that SendKeys reads as a modifier or grouping in braces so it is sent
-    ''' as itself.
-    ''' </summary>
-    Private Function Send_Key(ByVal KeyCode As Char) As String
-        If "+^%~(){}[]".IndexOf(KeyCode) >= 0 Then Return "{" & KeyCode & "}"
-        Return KeyCode
-    End Function
-
     Dim bF2Key As Boolean
     ''' <summary>
     ''' Opens the in-cell editor for a grid cell. Column 4 uses the note list, column 5 the currency
@@ -64,13 +55,13 @@ Partial Public Class FrmQN2
                     Read_Text(ACombo1, "ACC_X", "Note")
                     Activation_Item(1)
                     ACombo1.Text = ""
-                    SendKeys.Send(Send_Key(KeyCode))
+                    SendKeys.Send(SendKeyText(KeyCode))
                 Else
                     If Col = 5 Then
                         Read_SMoney(ACombo1)
                         Activation_Item(1)
                         ACombo1.Text = ""
-                        SendKeys.Send(Send_Key(KeyCode))
+                        SendKeys.Send(SendKeyText(KeyCode))
                     Else
                         If Col = 8 Then
                             Activation_Item(3)
@@ -82,7 +73,7 @@ Partial Public Class FrmQN2
                         Else
                             Activation_Item(2)
                             Text1.Text = ""
-                            SendKeys.Send(Send_Key(KeyCode))
+                            SendKeys.Send(SendKeyText(KeyCode))
                             SendKeys.Send("{End}")
                         End If
                     End If

@@ -1,8 +1,9 @@
 ''' <summary>
 ''' Shared data and text helpers called from the forms: writes to the open company database, the
 ''' empty row a new record starts from, the grid columns of the List table, the literals the
-''' hand-written SQL takes for bit columns, and amounts in words. DatabaseType True selects
-''' SQL Server (GSQLConnection), False the Access file (AccessConnection).
+''' hand-written SQL takes for bit columns, amounts in words, and the keys the grid editors
+''' replay. DatabaseType True selects SQL Server (GSQLConnection), False the Access file
+''' (AccessConnection).
 ''' </summary>
 Module Module1
 
@@ -340,6 +341,19 @@ Module Module1
             End If
         End If
         Return S
+    End Function
+
+#End Region
+
+#Region "Grid editors"
+
+    ''' <summary>
+    ''' The SendKeys text that types KeyCode as itself: a character SendKeys reads as a modifier or
+    ''' grouping (+ ^ % ~ ( ) { } [ ]) is wrapped in braces.
+    ''' </summary>
+    Public Function SendKeyText(ByVal KeyCode As Char) As String
+        If "+^%~(){}[]".IndexOf(KeyCode) >= 0 Then Return "{" & KeyCode & "}"
+        Return KeyCode
     End Function
 
 #End Region
