@@ -1,7 +1,7 @@
 ''' <summary>
 ''' شهادة المنشأ (certificate of origin) of the consignment T_NumRec (Ship_A.Number) for invoice
 ''' model Type_Code: its lines in Ship_C (the fields of Ship_B with Notes) and the note Note4 of
-''' Ship_A, which FrmBN2 reads back from Note4 when this closes (FrmBN2.5 CmdBM2). CmdImp1 takes
+''' Ship_A, which FrmBN2 reads back from Note4 when this closes (FrmBN2.Commands CmdBM2). CmdImp1 takes
 ''' the lines of the invoice (Ship_B). Laid out like its sibling FrmBM3 (driver invoice).
 ''' </summary>
 Public Class FrmBM2

@@ -253,7 +253,7 @@ Module Module1
     End Function
 
     ''' <summary>
-    ''' A check box kept in a text column: "X" when ticked, "" when not (FrmBN3.2 reads back "X",
+    ''' A check box kept in a text column: "X" when ticked, "" when not (FrmBN3.Card reads back "X",
     ''' FrmIA3 filters on [Text02] = '' / &lt;&gt; '').
     ''' </summary>
     Public Function Change_To_Char(ByVal B As Boolean) As String

@@ -1,5 +1,5 @@
 -- Backup.dat: empty company database, the file a backup or export starts from
--- (Module5.BackUp_Database and FrmImp2.3 compact it to the chosen .MDB, then fill it).
+-- (Module5.BackUp_Database and FrmImp2.Transfer compact it to the chosen .MDB, then fill it).
 -- Also the schema of Data.dat: the build runs this file, then Data.sql, to make Data.dat.
 -- Tables and views of Module3.Create_Tables_Data written for SQLite:
 --   IDENTITY key -> INTEGER PRIMARY KEY AUTOINCREMENT; bit NOT NULL -> DEFAULT 0 (an Access

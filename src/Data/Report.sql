@@ -1,6 +1,6 @@
 -- Report\Report.mdb: scratch tables the two Report.mdb print paths fill and empty
 -- (FrmAN2 P12: Save, ACC_A, FrmAN2; FrmQN3: Constants, ACC_D, ACC_E, Temp) and the tables
--- the Repair menu empties (FrmMain.4.vb). Layouts as the same-named company tables;
+-- the Repair menu empties (FrmMain.Menus.vb). Layouts as the same-named company tables;
 -- FrmAN2 = Module3.Create_Tables layout 1 (filled by INSERT ... SELECT * from Temp.mdb).
 
 CREATE TABLE [ACC_A] (

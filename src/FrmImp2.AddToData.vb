@@ -5,7 +5,7 @@
 Partial Public Class FrmImp2
 
     ''' <summary>
-    ''' Copies the current record of the recordset FrmImp2.3 has positioned for STable into the
+    ''' Copies the current record of the recordset FrmImp2.Transfer has positioned for STable into the
     ''' company database. Tables whose row the caller made with Add_Rec_Empty (ACC_A, ACC_B, ACC_W,
     ''' Ship_A, Ship_E, Items1) are updated at [Number] = Num; the line tables (Ship_B/C/D, Ship_F,
     ''' ACC_E, Items2/3) get a new row with [Number] = Num. An imported account starts with zero
