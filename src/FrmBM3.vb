@@ -385,7 +385,7 @@ Public Class FrmBM3
     End Sub
     Private Sub SS_Save()
 
-        On Error Resume Next
+        On Error GoTo SaveError
 
         j = 1
         Open_Net()
@@ -414,6 +414,12 @@ Public Class FrmBM3
 
         Close_Net()
         Me.Cursor = Cursors.Default
+        Exit Sub
+SaveError:
+        Ok = False
+        Me.Cursor = Cursors.Default
+        MsgBox(Err.Description, MsgBoxStyle.Exclamation, STitle)
+        Close_Net()
     End Sub
     Private Function SqlStr(ByVal V As Object) As String
         Return Convert.ToString(V).Replace("'", "''")

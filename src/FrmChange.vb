@@ -415,15 +415,18 @@ Public Class FrmChange
             ' value.
             Data_UpDate("Ship_E", SSet, SFilter)
             Select Case Me.Field_List.Text
-                Case "[SolKg]"
+                Case "[SolKg]", "[KgO]"
                     ' Rows with SolKg = 0 keep their Sum01. Example: SolKg 2, KgAll 10, KgO 5
                     ' gives Sum01 = 30.
                     Data_UpDate("Ship_E", "[Sum01] = [SolKg] * ([KgAll] + [KgO])", SFilter & " And [SolKg] <> 0")
                     ' The total is then redone on all filtered rows. Example: Sum01 30 and Sum02 5
                     ' give Sum04 = 35.
                     Data_UpDate("Ship_E", "[Sum04] = [Sum01] + [Sum02]", SFilter)
+                    ' The commission follows the new freight charge.
+                    Data_UpDate("Ship_E", "[Sum06] = ([Sum01] * [Sum05]) / 100", SFilter & " And [SolKg] <> 0")
                 Case "[Sum01]", "[Sum02]"
                     Data_UpDate("Ship_E", "[Sum04] = [Sum01] + [Sum02]", SFilter)
+                    If Me.Field_List.Text = "[Sum01]" Then Data_UpDate("Ship_E", "[Sum06] = ([Sum01] * [Sum05]) / 100", SFilter)
                 Case "[Sum05]"
                     ' Sum05 is a percentage. Example: Sum01 200 and Sum05 5 give Sum06 = 10.
                     Data_UpDate("Ship_E", "[Sum06] = ([Sum01] * [Sum05]) / 100", SFilter)

@@ -274,7 +274,7 @@ Public Class FrmEN2
         End If
     End Sub
     Private Sub SS_Save()
-        On Error Resume Next
+        On Error GoTo SaveError
         Dim ItemDesc As String = "", STard As String = ""
         Cursor = Cursors.WaitCursor : Call Open_Net()
         ' Lines already tied to this receipt are set back to Num_G = 0 before the grid rows are
@@ -358,6 +358,12 @@ Public Class FrmEN2
         End If
         Me.Text = "إيصال تسليم بضائع /  " & Users_UserName & " - " & NumB
         Call Close_Net() : Cursor = Cursors.Default
+        Exit Sub
+SaveError:
+        Ok = False
+        Me.Cursor = Cursors.Default
+        MsgBox(Err.Description, MsgBoxStyle.Exclamation, STitle)
+        Close_Net()
     End Sub
     Private Sub S_Save()
         On Error Resume Next
@@ -365,6 +371,7 @@ Public Class FrmEN2
         Ok = True : Call Is_Older()
         If Ok = True Then
             Call SS_Save()
+            If Not Ok Then Exit Sub
             Call Majed()
             Is_Save(13) = True
             SNumRec.Focus()

@@ -20,6 +20,8 @@ Partial Public Class FrmImp2
             If UCase(Mid(FrmMain.SaveFileDialog1.FileName, Len(FrmMain.SaveFileDialog1.FileName) - 3, 4)) <> ".MDB" Then
                 FrmMain.SaveFileDialog1.FileName = FrmMain.SaveFileDialog1.FileName & ".MDB"
             End If
+            ' A failure from here to the opening of the new file stops the export (TransferError).
+            Err.Clear()
             If System.IO.File.Exists(FrmMain.SaveFileDialog1.FileName) = True Then System.IO.File.Delete(FrmMain.SaveFileDialog1.FileName)
             Me.Cursor = Cursors.WaitCursor
             SS = ""
@@ -39,6 +41,7 @@ Partial Public Class FrmImp2
             Next
             If dbTemp.State = 1 Then dbTemp.Close()
             dbTemp.Open("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & FrmMain.SaveFileDialog1.FileName)
+            If Err.Number <> 0 Then GoTo TransferError
             Label1.Text = "جاري نسخ جدول المدن والوجهات"
             Open_Rec(dbTemp, TDataRc1, "Select * From ACC_W")
             If DatabaseType Then
@@ -352,6 +355,7 @@ Partial Public Class FrmImp2
         End If
         If MsgBox("هل أنت متأكد من الاستيراد ؟", MsgBoxStyle.Question + MsgBoxStyle.YesNo, STitle) = MsgBoxResult.Yes Then
             Me.Cursor = Cursors.WaitCursor
+            Err.Clear()
             If System.IO.File.Exists(Application.StartupPath & "\SSS.dat") = True Then System.IO.File.Delete(Application.StartupPath & "\SSS.dat")
             dbEngine = CreateObject("JRO.JetEngine")
             dbEngine.CompactDatabase("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & FrmMain.OpenFileDialog1.FileName, "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Application.StartupPath & "\SSS.dat")
@@ -360,6 +364,7 @@ Partial Public Class FrmImp2
             CmdEdit.Enabled = False
             If dbTemp.State = 1 Then dbTemp.Close()
             dbTemp.Open("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Application.StartupPath & "\SSS.dat")
+            If Err.Number <> 0 Then GoTo TransferError
             Open_Rec(dbTemp, TDataRc1, "Select * From ACC_W Order By [Number]")
             i = 0
             Do While TDataRc1.EOF = False
@@ -793,6 +798,13 @@ Partial Public Class FrmImp2
             Me.Close()
             Exit Sub
         End If
+        Exit Sub
+TransferError:
+        Me.Cursor = Cursors.Default
+        MsgBox(Err.Description, MsgBoxStyle.Exclamation, STitle)
+        CmdOk.Enabled = True
+        CmdCancel.Enabled = True
+        CmdEdit.Enabled = True
     End Sub
 
     Private Function Sql_Text(ByVal Value As Object) As String

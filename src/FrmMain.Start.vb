@@ -170,7 +170,12 @@ Partial Public Class FrmMain
         End If
         SP5.Text = Format(Now, "T")
         SP6.Text = Format(Now, "dd/MM/yyyy")
+        ' Set while the default open runs. A tick that comes in meanwhile (the login and its
+        ' messages keep the clock running) leaves the alerts alone, so none of a database that is
+        ' not yet logged in is read.
+        Static Opening As Boolean
         If Def_Open = True Then
+            Opening = True
             PassGo = Open_DatabaseAccess(Cn, Application.StartupPath & "\DataBase.Mdb")
             ' DatabaseType is joined in as True or False, picking the default Files row for the
             ' current engine.
@@ -249,10 +254,11 @@ Partial Public Class FrmMain
                 End If
             End If
             If DataName <> "" Then Call Open_AC()
+            Opening = False
         End If
         ' Panel_Open is raised by Open_AC and by a date change. The alert list is rebuilt once,
         ' then the flag drops until the next trigger.
-        If Panel_Open = True And DataName <> "" Then
+        If Panel_Open = True And DataName <> "" And Not Opening Then
             If DatabaseType = True Then
                 Adapt = New SqlDataAdapter("SELECT * FROM [Panel]", GSQLConnection)
                 Adapt.Fill(DS, "Panel")
@@ -265,9 +271,9 @@ Partial Public Class FrmMain
                 Panel_Open = False
             End If
             For i As Integer = 0 To DS.Tables("Panel").Rows.Count - 1
-                ' N is the alert date's day of the year minus today's. Date on day 40 and today
-                ' day 35 gives N = 5; a date earlier in the same year gives a negative N.
-                Dim N As Integer = CDate(DS.Tables("Panel").Rows(i).Item("Date").ToString).DayOfYear - Now.Date.DayOfYear
+                ' N is the number of days from today to the alert date. A date five days ahead
+                ' gives N = 5, also across the new year; an earlier date gives a negative N.
+                Dim N As Integer = (CDate(DS.Tables("Panel").Rows(i).Item("Date").ToString).Date - Now.Date).Days
                 Dim NN As Integer = Val(DS.Tables("Panel").Rows(i).Item("Alert").ToString)
                 Dim NNN As String = DS.Tables("Panel").Rows(i).Item("SAlert").ToString
                 Select Case NNN
@@ -276,9 +282,9 @@ Partial Public Class FrmMain
                         ' = 5 shows it; any negative N also passes.
                         If NN >= N Then
                             If Label1.Text = "" Then
-                                Label1.Text = "'' " & DS.Tables("Panel").Rows(i).Item("Desc").ToString & " '' - " & DS.Tables("Panel").Rows(i).Item("Type").ToString & " : " & CDate(DS.Tables("Panel").Rows(i).Item("Date").ToString) & " متبقي " & CDate(DS.Tables("Panel").Rows(i).Item("Date").ToString).DayOfYear - Now.Date.DayOfYear & " يوم"
+                                Label1.Text = "'' " & DS.Tables("Panel").Rows(i).Item("Desc").ToString & " '' - " & DS.Tables("Panel").Rows(i).Item("Type").ToString & " : " & CDate(DS.Tables("Panel").Rows(i).Item("Date").ToString) & " متبقي " & N & " يوم"
                             Else
-                                Label1.Text = Label1.Text & Space(10) & " ^_^ " & Space(10) & "'' " & DS.Tables("Panel").Rows(i).Item("Desc").ToString & " '' - " & DS.Tables("Panel").Rows(i).Item("Type").ToString & " : " & CDate(DS.Tables("Panel").Rows(i).Item("Date").ToString) & " متبقي " & CDate(DS.Tables("Panel").Rows(i).Item("Date").ToString).DayOfYear - Now.Date.DayOfYear & " يوم"
+                                Label1.Text = Label1.Text & Space(10) & " ^_^ " & Space(10) & "'' " & DS.Tables("Panel").Rows(i).Item("Desc").ToString & " '' - " & DS.Tables("Panel").Rows(i).Item("Type").ToString & " : " & CDate(DS.Tables("Panel").Rows(i).Item("Date").ToString) & " متبقي " & N & " يوم"
                             End If
                         End If
                     Case "بعد"
@@ -286,9 +292,9 @@ Partial Public Class FrmMain
                         ' direction. Alert 3 with N = -5 passes because 3 <= 5.
                         If NN <= Math.Abs(N) Then
                             If Label1.Text = "" Then
-                                Label1.Text = "'' " & DS.Tables("Panel").Rows(i).Item("Desc").ToString & " '' - " & DS.Tables("Panel").Rows(i).Item("Type").ToString & " : " & CDate(DS.Tables("Panel").Rows(i).Item("Date").ToString) & " متبقي " & CDate(DS.Tables("Panel").Rows(i).Item("Date").ToString).DayOfYear - Now.Date.DayOfYear & " يوم"
+                                Label1.Text = "'' " & DS.Tables("Panel").Rows(i).Item("Desc").ToString & " '' - " & DS.Tables("Panel").Rows(i).Item("Type").ToString & " : " & CDate(DS.Tables("Panel").Rows(i).Item("Date").ToString) & " متبقي " & N & " يوم"
                             Else
-                                Label1.Text = Label1.Text & Space(10) & " ^_^ " & Space(10) & "'' " & DS.Tables("Panel").Rows(i).Item("Desc").ToString & " '' - " & DS.Tables("Panel").Rows(i).Item("Type").ToString & " : " & CDate(DS.Tables("Panel").Rows(i).Item("Date").ToString) & " متبقي " & CDate(DS.Tables("Panel").Rows(i).Item("Date").ToString).DayOfYear - Now.Date.DayOfYear & " يوم"
+                                Label1.Text = Label1.Text & Space(10) & " ^_^ " & Space(10) & "'' " & DS.Tables("Panel").Rows(i).Item("Desc").ToString & " '' - " & DS.Tables("Panel").Rows(i).Item("Type").ToString & " : " & CDate(DS.Tables("Panel").Rows(i).Item("Date").ToString) & " متبقي " & N & " يوم"
                             End If
                         End If
                     Case ""
@@ -392,6 +398,9 @@ Partial Public Class FrmMain
         On Error Resume Next
         Dim dbR1 As New ADODB.Recordset
         Call Open_Rec(dbTemp, dbR1, "Select * From [Temp]")
+        ' A recordset that did not open would fail the loop test, and Resume Next would then run
+        ' the body again and again.
+        If dbR1.State <> 1 Then Exit Sub
         While dbR1.EOF = False
             dbTemp.Execute("Drop table [" & dbR1.Fields("Number").Value & "]")
             dbR1.MoveNext()

@@ -333,8 +333,8 @@ Public Class FrmQA4
     End Sub
 
     ''' <summary>
-    ''' The picked account is written to the grid's current row; the Row argument is overwritten
-    ''' before use. Results 6 and 1 are DialogResult Yes and OK.
+    ''' The picked account is written to row Row, the row being edited. Results 6 and 1 are
+    ''' DialogResult Yes and OK.
     ''' </summary>
     Private Sub Activation_FrmAL1(ByVal ttCode As String, ByVal ttName As String, ByVal Row As Integer)
         On Error Resume Next
@@ -343,7 +343,6 @@ Public Class FrmQA4
             tCode = ttCode
             tName = ttName
             i = Frm.ShowDialog(Me)
-            Row = DG.CurrentRow.Index
             If i = 6 Or i = 1 Then
                 DG.Item(7, Row).Value = Frm.DG.Item(1, Frm.DG.CurrentRow.Index).Value
                 DG.Item(8, Row).Value = Frm.DG.Item(2, Frm.DG.CurrentRow.Index).Value
@@ -393,7 +392,7 @@ Public Class FrmQA4
     ''' voucher totals. NumRec, j, SM, RM and SO must already be set by S_Save.
     ''' </summary>
     Private Sub Add_Rec(ByVal Soler As Double, ByVal SCode As String, ByVal TF As Boolean, ByVal X As Integer)
-        On Error Resume Next
+        ' A failed lookup or insert is passed on to S_Save, so no total counts a line not written.
         If DatabaseType = True Then
             Adapt = New SqlDataAdapter("SELECT * FROM [ACC_A] Where [Code] = @Code", GSQLConnection)
             Adapt.SelectCommand.Parameters.AddWithValue("@Code", SCode)
@@ -431,7 +430,7 @@ Public Class FrmQA4
     End Sub
 
     Private Sub S_Save()
-        On Error Resume Next
+        On Error GoTo SaveError
         If MsgBox("هل أنت متأكد من حفظ التسوية ؟", MsgBoxStyle.Question + MsgBoxStyle.YesNo, STitle) = MsgBoxResult.Yes Then
             Cursor = Cursors.WaitCursor
             Open_Net()
@@ -504,6 +503,12 @@ Public Class FrmQA4
             Ref()
             Cursor = Cursors.Default
         End If
+        Exit Sub
+SaveError:
+        Ok = False
+        Me.Cursor = Cursors.Default
+        MsgBox(Err.Description, MsgBoxStyle.Exclamation, STitle)
+        Close_Net()
     End Sub
 
     Private Sub CmdXls_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmdXLS.Click
@@ -606,9 +611,9 @@ Public Class FrmQA4
                 If e.KeyCode = Keys.F2 Then
                     bF2Key = True : pEditGrid(Chr(e.KeyCode), .CurrentCell.ColumnIndex, .CurrentCell.RowIndex) : bF2Key = False
                 ElseIf e.KeyCode = Keys.F4 And .CurrentCell.ColumnIndex = 7 Then
-                    Activation_FrmAL1(.Item(7, .CurrentRow.Index).Value, "", 0)
+                    Activation_FrmAL1(.Item(7, .CurrentRow.Index).Value, "", .CurrentRow.Index)
                 ElseIf e.KeyCode = Keys.F4 And .CurrentCell.ColumnIndex = 8 Then
-                    Activation_FrmAL1("", .Item(8, .CurrentRow.Index).Value, 0)
+                    Activation_FrmAL1("", .Item(8, .CurrentRow.Index).Value, .CurrentRow.Index)
                 ElseIf e.KeyCode = Keys.F8 Then
                     ' F8 removes the row from the grid only, which keeps that account out of the
                     ' saved voucher until the next reload.
@@ -640,9 +645,9 @@ Public Class FrmQA4
     Private Sub DG_CellDoubleClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DG.CellDoubleClick
         With DG
             If .CurrentCell.ColumnIndex = 7 Then
-                Activation_FrmAL1(.Item(7, .CurrentRow.Index).Value, "", 0)
+                Activation_FrmAL1(.Item(7, .CurrentRow.Index).Value, "", .CurrentRow.Index)
             ElseIf .CurrentCell.ColumnIndex = 8 Then
-                Activation_FrmAL1("", .Item(8, .CurrentRow.Index).Value, 0)
+                Activation_FrmAL1("", .Item(8, .CurrentRow.Index).Value, .CurrentRow.Index)
             End If
         End With
     End Sub

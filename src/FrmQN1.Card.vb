@@ -187,7 +187,7 @@ Partial Public Class FrmQN1
     ''' rewritten and the lines are reinserted and reposted.
     ''' </summary>
     Private Sub SS_Save(ByVal Is_Ref As Boolean)
-        On Error Resume Next
+        On Error GoTo SaveError
         Dim SNumCode As String = ""
         Dim StrMoney As String = ""
         Dim STime As String = ""
@@ -384,6 +384,12 @@ Partial Public Class FrmQN1
             Ref()
         End If
         Me.Cursor = Cursors.Default
+        Exit Sub
+SaveError:
+        Ok = False
+        Me.Cursor = Cursors.Default
+        MsgBox(Err.Description, MsgBoxStyle.Exclamation, STitle)
+        Close_Net()
     End Sub
 
 End Class

@@ -43,13 +43,8 @@ Partial Public Class FrmQN1
             End If
 
             If Ok Then
-                Err.Clear()
                 SS_Save(Is_Ref)
-                If Err.Number <> 0 Then
-                    MsgBox(Err.Description, vbExclamation + vbOKOnly, STitle)
-                    Ok = False
-                    Exit Sub
-                End If
+                If Not Ok Then Exit Sub
                 Majed()
 
                 Is_Save(10) = True

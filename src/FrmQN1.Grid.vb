@@ -409,8 +409,6 @@ Partial Class FrmQN1
             ' ShowDialog returns a DialogResult, where 6 is Yes and 1 is OK.
             tCode = ttCode : tName = ttName : i = FrmALU.ShowDialog(Me)
             If i = 6 Then
-                ' The Row argument is replaced by the grid's current row on both result paths.
-                Row = DG.CurrentRow.Index
                 If DatabaseType Then
                     ' The Yes path takes every account marked with Select = 'X', ordered by code.
                     Adapt = New SqlClient.SqlDataAdapter("SELECT * FROM [ACC_A] Where [Select] = 'X' Order By [Code]", GSQLConnection)
@@ -449,7 +447,7 @@ Partial Class FrmQN1
             ElseIf i = 1 Then
                 ' The i counter is reused to count the picker rows handled, so insertion stops
                 ' once the last selected row is placed.
-                i = 0 : Row = DG.CurrentRow.Index
+                i = 0
                 For Each rwFrm As DataGridViewRow In FrmALU.DG.SelectedRows
                     If DatabaseType Then
                         ' Each picker row is looked up by the number in its first column.

@@ -159,9 +159,9 @@ Partial Public Class FrmQN1
             ElseIf e.KeyCode = Keys.F3 And DG.CurrentCell.RowIndex > 0 Then
                 DG(DG.CurrentCell.ColumnIndex, DG.CurrentRow.Index).Value = DG(DG.CurrentCell.ColumnIndex, DG.CurrentRow.Index - 1).Value
             ElseIf e.KeyCode = Keys.F4 And DG.CurrentCell.ColumnIndex = 2 Then
-                Activation_FrmAL1(DG(2, DG.CurrentRow.Index).Value, "", 0)
+                Activation_FrmAL1(DG(2, DG.CurrentRow.Index).Value, "", DG.CurrentRow.Index)
             ElseIf e.KeyCode = Keys.F4 And DG.CurrentCell.ColumnIndex = 3 Then
-                Activation_FrmAL1("", DG(3, DG.CurrentRow.Index).Value, 0)
+                Activation_FrmAL1("", DG(3, DG.CurrentRow.Index).Value, DG.CurrentRow.Index)
             ElseIf e.KeyCode = Keys.F4 And DG.CurrentCell.ColumnIndex = 4 Then
                 Read_Text(ACombo1, "ACC_X", "Note")
                 Activation_Item(1)
@@ -276,9 +276,9 @@ Partial Public Class FrmQN1
     Private Sub DG_CellDoubleClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DG.CellDoubleClick
         If DG.CurrentCell Is Nothing Then Exit Sub
         If DG.CurrentCell.ColumnIndex = 2 Then
-            Activation_FrmAL1(DG(2, DG.CurrentRow.Index).Value, "", 0)
+            Activation_FrmAL1(DG(2, DG.CurrentRow.Index).Value, "", DG.CurrentRow.Index)
         ElseIf DG.CurrentCell.ColumnIndex = 3 Then
-            Activation_FrmAL1("", DG(3, DG.CurrentRow.Index).Value, 0)
+            Activation_FrmAL1("", DG(3, DG.CurrentRow.Index).Value, DG.CurrentRow.Index)
         ElseIf DG.CurrentCell.ColumnIndex = 4 Then
             Read_Text(ACombo1, "ACC_X", "Note")
             Activation_Item(1)

@@ -189,7 +189,7 @@ Partial Public Class FrmQN2
     ''' balance effects are undone first and then reapplied from the grid.
     ''' </summary>
     Private Sub SS_Save(ByVal Is_Ref As Boolean)
-        On Error Resume Next
+        On Error GoTo SaveError
         ' This local Ok hides the form-level Ok that Is_Older sets.
         Dim Ok As Boolean
         Dim Send1 As String = ""
@@ -370,5 +370,11 @@ Partial Public Class FrmQN2
         Close_Net()
         If Is_Ref = True Then Ref()
         Me.Cursor = Cursors.Default
+        Exit Sub
+SaveError:
+        Me.Ok = False
+        Me.Cursor = Cursors.Default
+        MsgBox(Err.Description, MsgBoxStyle.Exclamation, STitle)
+        Close_Net()
     End Sub
 End Class

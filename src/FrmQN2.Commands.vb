@@ -41,6 +41,7 @@ Partial Public Class FrmQN2
                 End If
                 If Ok Then
                     SS_Save(Is_Ref)
+                    If Not Ok Then Exit Sub
                     Majed()
                     Is_Save(11) = True
                     SNumRec.Focus()

@@ -481,8 +481,6 @@ Partial Public Class FrmQN2
             ' DialogResult.Yes (6) means the accounts marked [Select] = 'X' are loaded, in code
             ' order.
             If i = 6 Then
-                ' The Row argument is replaced by the current grid row.
-                Row = DG.CurrentRow.Index
                 If DatabaseType Then
                     Adapt = New SqlDataAdapter("SELECT * FROM [ACC_A] Where [Select] = 'X' Order By [Code]", GSQLConnection)
                     Adapt.Fill(DS, "ACC_A")
@@ -532,7 +530,6 @@ Partial Public Class FrmQN2
             ElseIf i = 1 Then
                 ' i counts processed selections, so no row is inserted after the last one.
                 i = 0
-                Row = DG.CurrentRow.Index
                 For Each R In Frm.DG.SelectedRows
                     If DatabaseType Then
                         Adapt = New SqlDataAdapter("SELECT * FROM [ACC_A] Where [Number] = " & Frm.DG.Item(0, R.Index).Value, GSQLConnection)

@@ -166,10 +166,10 @@ Partial Public Class FrmQN2
         ElseIf e.KeyCode = Keys.F4 And DG.CurrentCell.ColumnIndex = 2 Then
             ' F4 on the code column looks the account up by code. On the name column it looks it
             ' up by name.
-            Activation_FrmAL1(DG(2, DG.CurrentRow.Index).Value, "", 0)
+            Activation_FrmAL1(DG(2, DG.CurrentRow.Index).Value, "", DG.CurrentRow.Index)
 
         ElseIf e.KeyCode = Keys.F4 And DG.CurrentCell.ColumnIndex = 3 Then
-            Activation_FrmAL1("", DG(3, DG.CurrentRow.Index).Value, 0)
+            Activation_FrmAL1("", DG(3, DG.CurrentRow.Index).Value, DG.CurrentRow.Index)
 
         ElseIf e.KeyCode = Keys.F4 And DG.CurrentCell.ColumnIndex = 4 Then
             ' The note list is filled from the Note field of ACC_X before the editor is shown. The
@@ -297,10 +297,10 @@ Partial Public Class FrmQN2
         If DG.CurrentCell Is Nothing Then Exit Sub
 
         If DG.CurrentCell.ColumnIndex = 2 Then
-            Activation_FrmAL1(DG(2, DG.CurrentRow.Index).Value, "", 0)
+            Activation_FrmAL1(DG(2, DG.CurrentRow.Index).Value, "", DG.CurrentRow.Index)
 
         ElseIf DG.CurrentCell.ColumnIndex = 3 Then
-            Activation_FrmAL1("", DG(3, DG.CurrentRow.Index).Value, 0)
+            Activation_FrmAL1("", DG(3, DG.CurrentRow.Index).Value, DG.CurrentRow.Index)
 
         ElseIf DG.CurrentCell.ColumnIndex = 4 Then
             Read_Text(ACombo1, "ACC_X", "Note")

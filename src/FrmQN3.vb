@@ -156,7 +156,7 @@ Public Class FrmQN3
     ''' without the reversal would count its amount twice.
     ''' </summary>
     Private Sub SS_Save()
-        On Error Resume Next
+        On Error GoTo SaveError
         Me.Cursor = Cursors.WaitCursor
         Open_Net()
         If NumRec > 0 Then
@@ -242,6 +242,12 @@ Public Class FrmQN3
         Me.Text = NoInv.Text & " / " & Users_UserName
         Close_Net()
         Me.Cursor = Cursors.Default
+        Exit Sub
+SaveError:
+        Ok = False
+        Me.Cursor = Cursors.Default
+        MsgBox(Err.Description, MsgBoxStyle.Exclamation, STitle)
+        Close_Net()
     End Sub
     ''' <summary>
     ''' Validates and saves. Ok carries the outcome back to CmdNew and CmdExit. It is False after a
@@ -288,6 +294,7 @@ Public Class FrmQN3
                 End If
                 If Ok Then
                     SS_Save()
+                    If Not Ok Then Exit Sub
                     Majed()
                     Is_Save(12) = True
                     SNumRec.Focus()

@@ -546,9 +546,9 @@ Module Module5
     ''' five steps plus a matching Case in Add_To_Temp.
     ''' </summary>
     Public Sub BackUp_Database()
-        ' Any failing statement in this procedure is passed over, and execution continues with the
-        ' next line.
-        On Error Resume Next
+        ' A failing statement stops the copy and is shown (BackUpError); the file is then not a
+        ' whole backup.
+        On Error GoTo BackUpError
         FrmMain.SaveFileDialog1.Filter = "Microsoft Office Access Files (*.MDB) | *.MDB"
         ' Cleared so that cancelling the dialog leaves an empty name, which the check below treats
         ' as no backup requested.
@@ -991,7 +991,14 @@ Module Module5
             FrmMain.SP7.Text = NameData
             MessageBox.Show("تمت عملية نسخة قاعدة البيانات بنجاح", STitle, MessageBoxButtons.OK, MessageBoxIcon.Information)
         End If
-
+        Exit Sub
+BackUpError:
+        FrmMain.Cursor = Cursors.Default
+        FrmMain.Bar1.Visible = False
+        FrmMain.SP7.Text = NameData
+        MsgBox(Err.Description, MsgBoxStyle.Exclamation, STitle)
+        DS.Clear()
+        If dbTemp.State = 1 Then dbTemp.Close()
     End Sub
     ''' <summary>
     ''' For Access, returns the file name without its folder or extension; the daily backup name is
@@ -1135,14 +1142,14 @@ Module Module5
             Try
                 Dim appAccess = CreateObject("JRO.JetEngine")
                 AccessConnection.Close()
-                ' CompactDatabase cannot write over an existing file, so the current file is
-                ' deleted first. From this point, DataName holds no data until the compact below
-                ' completes.
-                If File.Exists(DataName) Then File.Delete(DataName)
-                ' Compacting the backup file into DataName makes it the live database again. SS
-                ' itself is only read.
+                ' CompactDatabase cannot write over an existing file, so the backup is compacted
+                ' into a new file beside DataName first; only when that succeeds is the current
+                ' file deleted and replaced by it. SS itself is only read.
+                If File.Exists(DataName & ".tmp") Then File.Delete(DataName & ".tmp")
                 appAccess.CompactDatabase("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & SS, _
-                                        "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & DataName)
+                                        "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & DataName & ".tmp")
+                If File.Exists(DataName) Then File.Delete(DataName)
+                File.Move(DataName & ".tmp", DataName)
                 ' Reopens the application's connection on the restored file.
                 GeneralConnection(DataName, False)
             Catch ex As Exception

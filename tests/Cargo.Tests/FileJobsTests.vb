@@ -244,6 +244,11 @@ Public Class FileJobsTests
         Assert.Contains("تمت عملية استعادة النسخة الإحتياطية بنجاح", TestEnv.Boxes)
         Assert.Equal("3|2", Q(F, "SELECT (SELECT count(*) FROM Ship_A), (SELECT count(*) FROM ACC_B)"))
         Assert.Equal(3, Live("Ship_A"))
+        ' A file that is no backup fails and leaves the company file as it was.
+        Dim Junk As String = Path.Combine(Application.StartupPath, "Data", "junk1.BAK")
+        File.WriteAllText(Junk, "not a backup")
+        Assert.True(Database_Restore(Junk))
+        Assert.Equal(3, Count(F, "Ship_A"))
     End Sub
     ' SQL Server: the .BAK from FrmImp1, restored over the catalog (FrmImp1 would then end the
     ' program, so Database_Restore is called as it calls it). A file that is no backup is refused
@@ -295,6 +300,10 @@ Public Class FileJobsTests
     <InlineData(True)>
     Public Sub MenuF6_CopiesEveryTableToAccessFile(ByVal Sql As Boolean)
         Dim F As String = Company(Sql), Copy As String = Path.Combine(Application.StartupPath, "Data", "fjcopy" & Date.Now.Ticks)
+        ' A file in a folder that does not exist: the failure is shown, not success.
+        Files.Enqueue(Path.Combine(Application.StartupPath, "Data", "nodir", "x"))
+        Main.MenuF6.PerformClick()
+        Assert.DoesNotContain("تمت عملية نسخة قاعدة البيانات بنجاح", TestEnv.Boxes)
         Files.Enqueue(Copy)
         Main.MenuF6.PerformClick()
         Assert.Contains("تمت عملية نسخة قاعدة البيانات بنجاح", TestEnv.Boxes)
@@ -376,6 +385,18 @@ Public Class FileJobsTests
         Main.MenuF7.PerformClick()
         Assert.False(Ok)
         Assert.Equal(3, Live("Ship_A"))
+        ' An export into a folder that does not exist shows the failure, not success.
+        Handlers("FrmImp2") = Sub(X)
+                                  Dim I As FrmImp2 = X
+                                  I.RadioButton1.Checked = True : I.Check2.Checked = True
+                                  Ok = I.CmdOk.Enabled
+                                  I.CmdOk.PerformClick()
+                                  I.Close()
+                              End Sub
+        Files.Enqueue(Path.Combine(Application.StartupPath, "Data", "nodir", "x.MDB"))
+        Main.MenuF7.PerformClick()
+        Assert.True(Ok)
+        Assert.DoesNotContain("تمت عملية التصدير بنجاح", TestEnv.Boxes)
     End Sub
 
     '------------------------------------------------------------------ F9

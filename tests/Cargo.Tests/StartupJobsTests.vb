@@ -117,7 +117,7 @@ Public Class StartupJobsTests
         Dim db As String = NewAccess("owner", "pw")
         Exec(db, "UPDATE Constants SET Check2 = 1")
         AccD(db, 100)
-        Exec(db, "INSERT INTO Panel ([Desc], [Type], [Alert], [SAlert], [Date]) VALUES ('Renew licence', 'Office', 7, 'قبل', @p0), ('Far', 'X', 0, '', @p0)", Format(Now.AddDays(3), "yyyy-MM-dd 00:00:00"))
+        Exec(db, "INSERT INTO Panel ([Desc], [Type], [Alert], [SAlert], [Date]) VALUES ('Renew licence', 'Office', 7, 'قبل', @p0), ('Far', 'X', 0, '', @p0), ('Next year', 'X', 7, 'قبل', @p1)", Format(Now.AddDays(3), "yyyy-MM-dd 00:00:00"), Format(Now.AddYears(1), "yyyy-MM-dd 00:00:00"))
         Register("Other", NewAccess("x", "x"), False, False)
         Register("Main Co", db, True, False)
         ' A wrong password is refused and the user tries again.
@@ -133,7 +133,9 @@ Public Class StartupJobsTests
             Assert.True(f.MenuA1.Enabled AndAlso f.MenuF1.Enabled AndAlso f.ToolS2.Enabled)
             Assert.True(File.Exists(Bak(db)))
             Assert.Contains("Renew licence", f.Label1.Text)
+            Assert.Contains(" متبقي 3 يوم", f.Label1.Text)
             Assert.DoesNotContain("Far", f.Label1.Text)
+            Assert.DoesNotContain("Next year", f.Label1.Text)
         End Using
     End Sub
 

@@ -607,7 +607,8 @@ Public Class TransportTests
     End Sub
 
     ' P13 changes a field of the listed statements only: a value added to the services (balance
-    ' follows), a price per kilo (freight = price x (weight + extra weight)).
+    ' follows), a price per kilo and an extra weight (freight = price x (weight + extra weight);
+    ' balance and commission follow).
     <Fact>
     Public Sub T9_BulkChange_ListedStatementsOnly_RecomputesTotals()
         Company(False)
@@ -617,10 +618,10 @@ Public Class TransportTests
         L.NumErs.Text = "100"
         TestEnv.Pump()
         Statement(L, "-|1|ألبسة|1|10") : Statement(L, "-|2|عطور|1|5")
-        Data_UpDate("Ship_E", "[KgO] = 1, [Sum01] = 7, [Sum02] = 3, [Sum04] = 10", "")
+        Data_UpDate("Ship_E", "[KgO] = 1, [Sum01] = 7, [Sum02] = 3, [Sum04] = 10, [Sum05] = 10, [Sum06] = 0.7", "")
         L.P07.PerformClick()
         Assert.Equal(2, L.DG.RowCount)
-        For Each Change In {"الخدمات|= الحقل + قيمة|5", "سعر الكيلو|= قيمة ثابتة|2"}
+        For Each Change In {"الخدمات|= الحقل + قيمة|5", "سعر الكيلو|= قيمة ثابتة|2", "وزن إضافي|= قيمة ثابتة|2"}
             Dim C = Change.Split("|"c)
             OnForm("FrmChange", Sub(F)
                                     Dim O = DirectCast(F, FrmChange)
@@ -630,7 +631,7 @@ Public Class TransportTests
                                 End Sub)
             L.P13.PerformClick()
         Next
-        Assert.Equal({"2|22|8|30", "2|22|8|30"}, Rows("SELECT [SolKg], [Sum01], [Sum02], [Sum04] FROM [Ship_E] Where [NumErs] = '100'").Rows.Cast(Of DataRow).Select(Function(R) String.Join("|", R.ItemArray)))
+        Assert.Equal({"2|24|8|32|2.4", "2|24|8|32|2.4"}, Rows("SELECT [SolKg], [Sum01], [Sum02], [Sum04], [Sum06] FROM [Ship_E] Where [NumErs] = '100'").Rows.Cast(Of DataRow).Select(Function(R) String.Join("|", R.ItemArray)))
         Assert.Equal("0|7|3|10", String.Join("|", Row("SELECT [SolKg], [Sum01], [Sum02], [Sum04] FROM [Ship_E] Where [Number] = " & Other).ItemArray))
     End Sub
 

@@ -304,6 +304,19 @@ Public Class VoucherTests
         Users_Check(12) = True
         Dim QA = Job(Of FrmQA4)(Main.MenuQ4)
         Assert.Equal("11 21", String.Join(" ", Enumerable.Range(0, QA.DG.RowCount).Select(Function(R) QA.DG(1, R).Value)))
+        ' A counter code typed in row 0 and not found opens the picker when row 1 is clicked; the
+        ' pick goes into row 0.
+        QA.DG.CurrentCell = QA.DG(7, 0) : Invoke(QA, "Activation_Item")
+        DirectCast(QA.GetType.GetField("_Text1", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(QA), TextBox).Text = "39"
+        OnForm("FrmAL1", Sub(f)
+                             Dim P = DirectCast(f, FrmAL1)
+                             P.SCode.Text = "31"
+                             P.DG.CurrentCell = P.DG(1, 0)
+                             P.P03.PerformClick()
+                         End Sub)
+        QA.DG.CurrentCell = QA.DG(7, 1)
+        Invoke(QA, "DG_CellClick", QA.DG, New DataGridViewCellEventArgs(7, 1))
+        Assert.Equal("31/", QA.DG(7, 0).Value & "/" & QA.DG(7, 1).Value)
         For R = 0 To 1
             TypeCell(QA, QA.DG, 6, R, "=") : TypeCell(QA, QA.DG, 7, R, "31")
             Assert.Equal("الأرباح والخسائر", QA.DG(8, R).Value)
